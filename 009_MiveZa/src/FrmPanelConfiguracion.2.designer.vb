@@ -1,0 +1,55 @@
+Partial Class FrmPanelConfiguracion
+    Inherits DevComponents.DotNetBar.Metro.MetroForm
+
+    Friend WithEvents ckNoNotificarError As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents dgEstaciones As System.Windows.Forms.DataGridView
+    Friend WithEvents lblMaxItSt As DevComponents.DotNetBar.LabelX
+    Private WithEvents intMaxItSt As DevComponents.Editors.IntegerInput
+    Friend WithEvents ckCorrel As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents ckDocHoy As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents listImp As DevComponents.DotNetBar.ListBoxAdv
+    Friend WithEvents lblImp As DevComponents.DotNetBar.LabelX
+    Friend WithEvents ckEstaView As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents lbEstacion As DevComponents.DotNetBar.LabelX
+    Friend WithEvents cbPuertos As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend WithEvents txEsta As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents lbPuerto As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbInfoBema As DevComponents.DotNetBar.LabelX
+    Friend WithEvents ckSupervisar As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents ckUpFirm As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents btLicencia As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents lbCredencial3 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txCredencial3 As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents btProbarNCredito As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btProbarFactura As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btCrearPruebas As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents cbImpresoraWindows As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend WithEvents ckFacElecTesteo As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents LabelX17 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents cbPais As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend WithEvents lbCredencial2 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txCredencial2 As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents btGuardar As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents cbSASUCURSAL As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend WithEvents lbImpresora As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbSucursal As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbInicial As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbFinal As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbProxima As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbPrefijo As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txFacturaPrefijo As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents iiFacturaDesde As DevComponents.Editors.IntegerInput
+    Friend WithEvents iiFacturaProxima As DevComponents.Editors.IntegerInput
+    Friend WithEvents iiFacturaHasta As DevComponents.Editors.IntegerInput
+    Friend WithEvents txNCreditoPrefijo As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents iiNCreditoDesde As DevComponents.Editors.IntegerInput
+    Friend WithEvents iiNCreditoProxima As DevComponents.Editors.IntegerInput
+    Friend WithEvents iiNCreditoHasta As DevComponents.Editors.IntegerInput
+    Friend WithEvents lbFENCredito As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbFEFactura As DevComponents.DotNetBar.LabelX
+    Friend WithEvents cbProveedorFiscal As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend WithEvents lbFEProveedor As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbCredencial1 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbCredencial0 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txCredencial1 As DevComponents.DotNetBar.Controls.TextBoxX
+End Class

@@ -1,0 +1,4 @@
+Public Class cUnitMeasure
+    Public Property UMGUID As String
+    Public Property UMID As String
+End Class

@@ -1,0 +1,68 @@
+Imports DevComponents
+Imports App
+Imports TalteRex
+Imports CydeTra
+
+Public Class FrmConf
+
+#Region "Eventos"
+
+    Private Sub FrmConf_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+
+
+        Me.Icon = Resources2.Icon
+        ' The withholding clients entry stays hidden unless the stored configuration enables it.
+        SideNavClientesRet.Visible = ConfigStore.LoadConfig().ClietesReten
+
+        CType(MyServices.Forms.FormSeguridad, Form).Close()
+
+        CargaForm(SideNavPanelConfiguracion, MyServices.Forms.FormConfiguracion)
+
+    End Sub
+
+    Private Sub SideNav1_SelectedItemChanged(sender As Object, e As EventArgs) Handles SideNav1.SelectedItemChanged
+        Debug.Print(SideNav1.SelectedItem.Name)
+        ' Matches designer item names; the Configuracion panel is filled once in Load, not here.
+        Select Case SideNav1.SelectedItem.Name
+            Case "SideNavActualizacion"
+                CType(MyServices.Forms.FormActualizacion, Form).Close()
+                CargaForm(SideNavPanelActualizacion, MyServices.Forms.FormActualizacion)
+            Case "SideNavMetodosPagos"
+                CType(MyServices.Forms.FormMetodosPago, Form).Close()
+                CargaForm(SideNavPanelMetodosPago, MyServices.Forms.FormMetodosPago)
+            Case "SideNavClientesRet"
+                CType(MyServices.Forms.FormClientesRet, Form).Close()
+                CargaForm(SideNavPanelClientesRet, MyServices.Forms.FormClientesRet)
+        End Select
+
+
+    End Sub
+
+    Private Sub SideNavConfiguracion_Click(sender As Object, e As EventArgs) Handles SideNavConfiguracion.Click
+    End Sub
+
+#End Region
+
+
+#Region "Metodos"
+    Private Sub CargaForm(ByRef Panel2 As DotNetBar.Controls.SideNavPanel,
+                          ByVal Formulario As Form)   'Elemento del IU que acogera al formulario
+        Try
+            Panel2.Controls.Clear()  'Borramos el control actual
+            ' TopLevel must be False before the Add below, or WinForms rejects adding a top-level
+            ' form to a panel.
+            Formulario.TopLevel = False  'Asignamos que sera un formulario hijo
+            Panel2.Controls.Add(Formulario)  'Agregamos el nuevo formulario al PAnel
+            Formulario.Show()         'Arrancamos
+        Catch ex As Exception
+            ' Errors are only logged; the panel was already cleared, so it stays empty.
+            SharedServices.Logger.TXTLogJson(String.Format("Error : {0} {1}", ex.Message, ex.StackTrace))
+        End Try
+
+    End Sub
+
+
+#End Region
+
+
+End Class

@@ -1,0 +1,52 @@
+using System.Data;
+using Newtonsoft.Json;
+using System.ComponentModel.DataAnnotations;
+using System.Collections.Generic;
+namespace App.Extensions
+{ 
+    /// <summary>
+    /// Connection, command, reader, transaction and parameters are exposed as state, so calls share
+    /// one open connection and one parameter set between executions.
+    /// </summary>
+    interface IDatabase 
+    {
+        Level Settings { get; set; }
+        string ConnectionString { get; set; }
+        IDbConnection Connection { get; }
+        IDbTransaction Transaction { get; }
+        IDataReader Reader { get; }
+        IDbCommand Command { get; }
+        IDbDataParameter[] Parameters { get; }
+        string Exception { get; }
+        int Error { get; }
+        int CommandTimeout { get; set; }
+        IDataReader ExecuteReader(string query, CommandType type);
+        /// <summary>
+        /// Unlike ExecuteReader, these take the command type before the query text.
+        /// </summary>
+        DataSet ExecuteDataSet(CommandType type, string query);
+        List<T> ExecuteList<T>(CommandType type, string query) where T : class;
+        T ExecuteSingle<T>(CommandType type, string query) where T : class;
+        object ExecuteScalar(CommandType type, string query);
+        int ExecuteNonQuery(CommandType type, string query);
+        void OpenConnection();
+        /// <summary>
+        /// Transaction calls assume an open connection, so OpenConnection comes first and Commit or
+        /// Rollback ends the transaction.
+        /// </summary>
+        void BeginTransaction();
+        void CommitTransaction();
+        void RollbackTransaction();
+        void SetIsolationLevel(int level);
+        /// <summary>
+        /// Overloads add direction, length, type, scale and precision; the index places the
+        /// parameter in the Parameters array.
+        /// </summary>
+        void AddParameter(int index, string oname, object ovalue);
+        void AddParameter(int index, string oname, object ovalue, ParameterDirection oirection, int length);
+        void AddParameter(int index, string oname, object ovalue, ParameterDirection oirection, int length, DbType type, byte scale);
+        void AddParameter(int index, string oname, object ovalue, ParameterDirection oirection, int length, DbType type, byte scale, byte precision);
+        void CloseConnection();
+        void Dispose();
+    }
+}
