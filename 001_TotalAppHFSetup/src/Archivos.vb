@@ -4,8 +4,8 @@ Imports System.Web.Script.Serialization
 Imports System.Linq
 
 Public Class Archivos
-    Private Shared infoURL_HF As String = "http://updates.example/actualizador/info.json"
-    Private Shared FTP_Server_String As String = "ftp://203.0.113.10/Ventas/TOTALAPP_SETUP/"
+    Private Shared infoURL_HF As String = If(System.Configuration.ConfigurationManager.AppSettings("infoURL_HF"), "http://updates.example/actualizador/info.json")
+    Private Shared FTP_Server_String As String = If(System.Configuration.ConfigurationManager.AppSettings("FTP_Server_String"), "ftp://203.0.113.10/Ventas/TOTALAPP_SETUP/")
     Private Shared UserName As String = "<FTP_USER>"
     Private Shared Password As String = "<FTP_PASSWORD>"
 

@@ -92,19 +92,19 @@ Public Class FrmPpal
         sNombre = If((txStartupNombre.Text <> "Ventas Fiscales"), txStartupNombre.Text, "Ventas Fiscales")
 
         If ckInterfazFiscalDesk.Checked Then
-            ShortcutHelper.CreateShortCut(strAppPath, "\TotalAppHF.lnk", lpDesktopCS, sNombre)
+            ShortcutHelper.CreateShortCut(strAppPath, "TotalAppHF.lnk", lpDesktopCS, sNombre)
         End If
 
         If ckInterfazFiscalIni.Checked Then
-            ShortcutHelper.CreateShortCut(strAppPath, "\TotalAppHF.lnk", lpStartupCS, sNombre)
+            ShortcutHelper.CreateShortCut(strAppPath, "TotalAppHF.lnk", lpStartupCS, sNombre)
         End If
 
         If ckVentasFiscalesDesk.Checked Then
-            ShortcutHelper.CreateShortCut(strAppPath, "\TotalVentasHF.lnk", lpDesktopCS, "Despacho Virtual")
+            ShortcutHelper.CreateShortCut(strAppPath, "TotalVentasHF.lnk", lpDesktopCS, "Despacho Virtual")
         End If
 
         If ckDespachoVirtualDesk.Checked Then
-            ShortcutHelper.CreateShortCut(strAppPath, "\TotalDespachoHF.lnk", lpDesktopCS, "Interfaz Fiscal")
+            ShortcutHelper.CreateShortCut(strAppPath, "TotalDespachoHF.lnk", lpDesktopCS, "Interfaz Fiscal")
         End If
 
         ' The form closes only after every checked shortcut has been attempted.
@@ -137,14 +137,14 @@ Public Class FrmPpal
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs)
         Dim lp As Object = strAppPath
-        BajarArchivosDesdeURL("https://updates.example/wp-content/uploads/totalvirtualdesk/Instalador/", lp, xinfo.lArchivos)
+        BajarArchivosDesdeURL(If(System.Configuration.ConfigurationManager.AppSettings("urlDirectorio"), "https://updates.example/wp-content/uploads/totalvirtualdesk/Instalador/"), lp, xinfo.lArchivos)
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs)
         lbNuevaVersion.Text = ""
         Const mensaje = "Los archivos han sido descargados" & vbNewLine & vbNewLine &
                           "Deseas ejecutar el instalador ?"
-        Dim boton = MsgBox(mensaje, MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.YesNo, "Actualización TotalAppEvrara")
+        Dim boton = MsgBox(mensaje, MsgBoxStyle.YesNo, "Actualización TotalAppEvrara")
 
     End Sub
 
@@ -171,26 +171,26 @@ Public Class FrmPpal
 
     ''' <summary>
     ''' Thresholds are tested from highest to lowest, and the first match wins. For example, 461808
-    ''' passes the third test and returns "4.6".
+    ''' passes the third test and returns "4.7.2".
     ''' </summary>
     Private Function CheckFor45PlusVersion(releaseKey As Integer) As String
 
         If (releaseKey >= 533325) Then
-            Return "4.6.2"
+            Return "4.8.1"
         ElseIf (releaseKey >= 528040) Then
-            Return "4.6.1"
+            Return "4.8"
         ElseIf (releaseKey >= 461808) Then
-            Return "4.6"
+            Return "4.7.2"
         ElseIf (releaseKey >= 461308) Then
-            Return "4.5.2"
+            Return "4.7.1"
         ElseIf (releaseKey >= 460798) Then
-            Return "4.5.1"
+            Return "4.7"
         ElseIf (releaseKey >= 394802) Then
-            Return "4.6.2 (win 8.1)"
+            Return "4.6.2"
         ElseIf (releaseKey >= 394254) Then
-            Return "4.5.1"
+            Return "4.6.1"
         ElseIf (releaseKey >= 393295) Then
-            Return "4.6 (win 8.1)"
+            Return "4.6"
         ElseIf (releaseKey >= 379893) Then
             Return "4.5.2"
         ElseIf (releaseKey >= 378675) Then

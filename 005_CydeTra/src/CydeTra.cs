@@ -111,6 +111,10 @@ namespace CydeTra
         public cTransERP oTransERP { get; set; }
         // oConfig
         public cConfig oConfig { get; set; }
+
+        public enum eSiNo { No = 0, Si = 1 }
+        /// <summary> TipoIVA of a line: 0 exempt (Service.TaxType.Exentas), 1 taxed at the general rate. </summary>
+        public enum eTipoIVA { Exento = 0, Gravable = 1 }
     }
 
     /// <summary>

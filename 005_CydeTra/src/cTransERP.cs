@@ -15,6 +15,9 @@ namespace CydeTra
         public cTransERP()
         { }
 
+        /// <summary> Client types of cClient.TipoCli (1 consumer without tax id, 2 foreign), as the senders read them. </summary>
+        public enum TIPOCLI { PERSONA = 1, EXTRANJERO = 2 }
+
         #region   === Propiedades de Cabecera de la Factura ====
         /// <summary> Valor leido de la columna NROUNICO de la Tabla FAVE, se marca como input para que no se refresque cuando quieren actualizar campos de Erp </summary> 
         public int NroUnico { get; set; }

@@ -17,12 +17,12 @@ namespace PellaRa
         /// GetAdditionalDocumentInfo read it, so two conversions running at once on different
         /// threads would share it.
         /// </summary>
-        static cEmisorPanama vmEmiso;
+        static Credencial vmEmiso;
         public static PellaRa.DigiFact.cTransFEL cCydeTraToInterfaceFEL(CydeTra.cCydeTra ocTFHKA)
         {
             // Must run before the object initializer below, since the header, seller and reference
             // helpers all read vmEmiso.
-            vmEmiso = cEmisorPanama.GetEmisor(ocTFHKA);
+            vmEmiso = Credencial.getCredencial(ocTFHKA);
             CydeTra.cTransERP oFEL = ocTFHKA.oTransERP;
 
             // Every section is built from the same transaction; Seller reads the static issuer
@@ -53,7 +53,7 @@ namespace PellaRa
                 TaxID = vmEmiso.TaxID, //RUC
                 TaxIDType = vmEmiso.TaxIDType, //Tipo de RUC
                 TaxIDAdditionalInfo = new List<PellaRa.DigiFact.cInfo>()
-                    { new PellaRa.DigiFact.cInfo("DV", vmEmiso.DigitoVerificador) }, //DV DEL RUC
+                    { PellaRa.DigiFact.cInfo.ctr("DV", vmEmiso.DigitoVerificador) }, //DV DEL RUC
                 Name = vmEmiso.Name, //NOMBRE O RAZON SOCIAL
                 Contact = new PellaRa.DigiFact.cContact()
                 {
@@ -74,7 +74,7 @@ namespace PellaRa
                         Country = "PA"
                     },
                     AdditionalBranchInfo = new List<cInfo>() { 
-                        new cInfo("SourceSystemKey", "TotalApp"), new cInfo("CodubicacionPanama", vmEmiso.CodUbi)
+                        cInfo.ctr("SourceSystemKey", "TotalApp"), cInfo.ctr("CodubicacionPanama", vmEmiso.CodUbi)
                     }
                 }
             };
@@ -134,16 +134,16 @@ namespace PellaRa
                 IssuedDateTime = oFEL.FechaE, 
                 AdditionalIssueType = ocTFHKA.oConfig.oFactElec.Testeo ? 2 : 1,
                 AdditionalIssueDocInfo = new List<cInfo>() {
-                    new cInfo("ServerCode", "01"),
-                    new cInfo("ReceptionPoint", ptoFactDF),
-                    new cInfo("PtoFacturacionPAC", vmEmiso.PtoFactDF),
-                    new cInfo("EstablishmentType", fechaStamp),
-                    new cInfo("SucursalCode", branchCode),
-                    new cInfo("DocumentoFiscalAsociado", "N"),
-                    new cInfo("TipoSerieFiscalAsociado", "N"),
-                    new cInfo("TIPO_SERIE", "N"),
-                    new cInfo("PuntoFacturacionCYTAVIA", "N"),
-                    new cInfo("truncadoFiscal", "N"), new cInfo("ignoreFiscalPreview", "N"), new cInfo("ignoreLimitLinesTicket", "N") }
+                    cInfo.ctr("ServerCode", "01"),
+                    cInfo.ctr("ReceptionPoint", ptoFactDF),
+                    cInfo.ctr("PtoFacturacionPAC", vmEmiso.PtoFactDF),
+                    cInfo.ctr("EstablishmentType", fechaStamp),
+                    cInfo.ctr("SucursalCode", branchCode),
+                    cInfo.ctr("DocumentoFiscalAsociado", "N"),
+                    cInfo.ctr("TipoSerieFiscalAsociado", "N"),
+                    cInfo.ctr("TIPO_SERIE", "N"),
+                    cInfo.ctr("PuntoFacturacionCYTAVIA", "N"),
+                    cInfo.ctr("truncadoFiscal", "N"), cInfo.ctr("ignoreFiscalPreview", "N"), cInfo.ctr("ignoreLimitLinesTicket", "N") }
             };
 
         }
@@ -207,9 +207,9 @@ namespace PellaRa
                 TaxID = taxID, //TaxID de dcu_client (RUC COLOCAR GUION POR CADA DV, POR TIPO 1,2) del cliente   
                 TaxIDType = taxIDType.ToString(),//Tipo de RUC  TaxIDType
                 TaxIDAdditionalInfo = new List<PellaRa.DigiFact.cInfo>() { 
-                    new PellaRa.DigiFact.cInfo("bClientCodeType", serie), //Serie del cliente
-                    new PellaRa.DigiFact.cInfo("DV", digitoVerificador), //DV del cliente
-                    new PellaRa.DigiFact.cInfo("CodubicacionPanama", DistritoCode) //Codigo del Distrito
+                    PellaRa.DigiFact.cInfo.ctr("bClientCodeType", serie), //Serie del cliente
+                    PellaRa.DigiFact.cInfo.ctr("DV", digitoVerificador), //DV del cliente
+                    PellaRa.DigiFact.cInfo.ctr("CodubicacionPanama", DistritoCode) //Codigo del Distrito
                 },
                 Name = oTransERP.getClieDescrip, //fdp_customer descripcion
                 Contact = new PellaRa.DigiFact.cContact()
@@ -224,7 +224,7 @@ namespace PellaRa
                     }
                     ,
                 },
-                AdditionlInfo = new List<cInfo>() { new cInfo("tipoContribuyente", "PA") },
+                AdditionlInfo = new List<cInfo>() { cInfo.ctr("tipoContribuyente", "PA") },
                 AddressInfo = new PellaRa.DigiFact.cAddressInfo()
                 {
                     Address = oTransERP.oClient.DirecCompleta,
@@ -284,10 +284,10 @@ namespace PellaRa
                 cItem item = new PellaRa.DigiFact.cItem()
                 {
                     Codes = new List<cInfo>() { 
-                        new cInfo("CodigoCPBSAbrev", Regex.Replace(items.CodItem, @"^[0-9]{4}\-","")),
-                        new cInfo("InformationOfInterestFamily", cFamilyItem),
-                        new cInfo("InformationOfInterestSubFamily", cDescripUnidad), //fdp_factprov
-                        new cInfo("InformationOfInterestProductType", unitCode) //fdp_factprov
+                        cInfo.ctr("CodigoCPBSAbrev", Regex.Replace(items.CodItem, @"^[0-9]{4}\-","")),
+                        cInfo.ctr("InformationOfInterestFamily", cFamilyItem),
+                        cInfo.ctr("InformationOfInterestSubFamily", cDescripUnidad), //fdp_factprov
+                        cInfo.ctr("InformationOfInterestProductType", unitCode) //fdp_factprov
                     },
                     Description = cDescripCompleta,
                     Qty = items.Cantidad,
@@ -385,9 +385,9 @@ namespace PellaRa
                         {
                             Info = new List<cInfo>()
                             {
-                                new cInfo("DocumentoOriginalEmisor", vmEmiso.Name),
-                                new cInfo("FechaEmisionOriginal",oFEL.oReferencia.Fecha.ToString("yyyy-MM-dd") + "T00:00:00-05:00"),
-                                new cInfo("ReferenceFiscalInvoice",oFEL.oReferencia.HaciendaRespuesta),
+                                cInfo.ctr("DocumentoOriginalEmisor", vmEmiso.Name),
+                                cInfo.ctr("FechaEmisionOriginal",oFEL.oReferencia.Fecha.ToString("yyyy-MM-dd") + "T00:00:00-05:00"),
+                                cInfo.ctr("ReferenceFiscalInvoice",oFEL.oReferencia.HaciendaRespuesta),
                             }
                         }
                     }
@@ -403,7 +403,7 @@ namespace PellaRa
             // becomes "4567"; an order that is empty after trimming is omitted.
             var orden = System.Text.RegularExpressions.Regex.Replace(oFEL.OrdenC, @"^[0-9]{3}-", "").Trim();
             if(orden.Length > 0)
-                additional1.AditionalInfo.Add(new cInfo("OrderNumberPanama", orden));
+                additional1.AditionalInfo.Add(cInfo.ctr("OrderNumberPanama", orden));
             // The first additional block is added before the notes block, so it always comes first
             // in the list.
             ocAdditionalDocumentInfo.AdditionalInfo.Add(additional1);

@@ -2,8 +2,8 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using CydeTra;
-using CydeTra.DatosFactElec;
-using LanvoVik;
+// using CydeTra.DatosFactElec; (a namespace that exists nowhere; nothing in this file uses it)
+// using LanvoVik; (a namespace that exists nowhere; nothing in this file uses it)
 using System.Runtime.Remoting.Contexts;
 using CydeTra.Extensiones;
 using RestSharp;

@@ -122,7 +122,7 @@ Public Class ADAPIEXPAN
 
             Dim iLinea As Integer = 0
             Dim lItemsTrans As New List(Of cItemTrans)
-            Dim lItemsTax As New List(Of TaxLine)
+            Dim lItemsTax As New List(Of cTax)
 
             For Each oDet As cDetalles In lDetalles
                 Dim oItemTrans As New cItemTrans
@@ -181,7 +181,7 @@ Public Class ADAPIEXPAN
 
                 ' Add Impuestos....
                 If bTax Then
-                    Dim oTax As New TaxLine
+                    Dim oTax As New cTax
                     With oTax
                         .CodSucu = App.EmbeddedStrings.ReadString(110445)
                         .TipoFac = sTipo

@@ -460,37 +460,37 @@ Public Class ADAPIQBO
         ' Method.GET. Query kinds set POST and carry the query in the body.
         Dim oMethod As Method
         Select Case sTipo
-            Case AppResources.EmbeddedStrings.ReadString(137656)
+            Case App.EmbeddedStrings.ReadString(137656)
                 Metodo = String.Format("companyinfo", sRealm)
 
-            Case AppResources.EmbeddedStrings.ReadString(137671)
+            Case App.EmbeddedStrings.ReadString(137671)
                 Metodo = String.Format("customer/{0}", oBusq)
 
-            Case AppResources.EmbeddedStrings.ReadString(137686)
+            Case App.EmbeddedStrings.ReadString(137686)
                 Metodo = "query"
-                sParam = String.Format(AppResources.EmbeddedStrings.ReadString(137878), oBusq)
+                sParam = String.Format(App.EmbeddedStrings.ReadString(137878), oBusq)
                 oMethod = Method.POST
-            Case AppResources.EmbeddedStrings.ReadString(137703)
+            Case App.EmbeddedStrings.ReadString(137703)
                 Metodo = "query"
-                sParam = String.Format(AppResources.EmbeddedStrings.ReadString(137971), oBusq)
+                sParam = String.Format(App.EmbeddedStrings.ReadString(137971), oBusq)
                 oMethod = Method.POST
-            Case AppResources.EmbeddedStrings.ReadString(137728)
+            Case App.EmbeddedStrings.ReadString(137728)
                 Metodo = String.Format("invoice/{0}", oBusq)
-            Case AppResources.EmbeddedStrings.ReadString(137743)
+            Case App.EmbeddedStrings.ReadString(137743)
                 Metodo = String.Format("creditmemo/{0}", oBusq)
-                adding_needle = AppResources.EmbeddedStrings.ReadString(138126)
-                element_value = AppResources.EmbeddedStrings.ReadString(128170)
-            Case AppResources.EmbeddedStrings.ReadString(137764)
+                adding_needle = App.EmbeddedStrings.ReadString(138126)
+                element_value = App.EmbeddedStrings.ReadString(128170)
+            Case App.EmbeddedStrings.ReadString(137764)
                 Metodo = "query"
-                sParam = String.Format(AppResources.EmbeddedStrings.ReadString(138147), oBusq)
+                sParam = String.Format(App.EmbeddedStrings.ReadString(138147), oBusq)
                 oMethod = Method.POST
-            Case AppResources.EmbeddedStrings.ReadString(137775)
+            Case App.EmbeddedStrings.ReadString(137775)
                 Metodo = "query"
-                sParam = AppResources.EmbeddedStrings.ReadString(138250)
+                sParam = App.EmbeddedStrings.ReadString(138250)
                 oMethod = Method.POST
-            Case AppResources.EmbeddedStrings.ReadString(137790)
+            Case App.EmbeddedStrings.ReadString(137790)
                 Metodo = "query"
-                sParam = AppResources.EmbeddedStrings.ReadString(138323)
+                sParam = App.EmbeddedStrings.ReadString(138323)
                 oMethod = Method.POST
         End Select
 
@@ -508,7 +508,7 @@ Public Class ADAPIQBO
         _client.UserAgent = "TotalAppEC"
 
         Dim request As New RestRequest(oMethod)
-        request.AddHeader(AppResources.EmbeddedStrings.ReadString(109897), AppResources.EmbeddedStrings.ReadString(109924))
+        request.AddHeader(App.EmbeddedStrings.ReadString(109897), App.EmbeddedStrings.ReadString(109924))
         request.AddHeader("Accept", "application/json")
         request.AddHeader("Content-Type", "application/json")
         request.AddHeader("Authorization", String.Format("Bearer {0}", token))
@@ -527,15 +527,15 @@ Public Class ADAPIQBO
             If response.Content.Contains("AuthenticationFailed") Or response.Content.Contains("Token signature validation failed") Then
                 oDataTotalAppAuth = ObtenerTokenAutorizacionUsuario_RTOKEN()
             ElseIf response.Content.Contains("ApplicationAuthorizationFailed") Then
-                Dim dlgConfirm = MsgBox("Error de autorizacion en la Aplicacion", MsgBoxStyle.OkOnly, AppResources.EmbeddedStrings.ReadString(138788))
-                AppResources.FiscalGlobals.IsTestMode = False
+                Dim dlgConfirm = MsgBox("Error de autorizacion en la Aplicacion", MsgBoxStyle.OkOnly, App.EmbeddedStrings.ReadString(138788))
+                App.FiscalGlobals.IsTestMode = False
             ElseIf response.StatusCode = 666 Then
-                Dim dlgConfirm = MsgBox("El Servicio FAT del Concentrador no está disponible", MsgBoxStyle.OkOnly, AppResources.EmbeddedStrings.ReadString(138788))
-                AppResources.FiscalGlobals.IsTestMode = False
+                Dim dlgConfirm = MsgBox("El Servicio FAT del Concentrador no está disponible", MsgBoxStyle.OkOnly, App.EmbeddedStrings.ReadString(138788))
+                App.FiscalGlobals.IsTestMode = False
             End If
 
-            If AppResources.FiscalGlobals.AuditEnabled Then
-                AppResources.SharedServices.Logger.WriteText(String.Format("LogTotalAppAdQBO {0} ({1}) StatusCode: {2} ", AppResources.FiscalGlobals.ErrorLogPath, sTipo, response.StatusCode), response.Content)
+            If App.FiscalGlobals.AuditEnabled Then
+                App.SharedServices.TextLogger.WriteTextFile(String.Format("LogTotalAppAdQBO {0} ({1}) StatusCode: {2} ", App.FiscalGlobals.ErrorLogPath, sTipo, response.StatusCode), response.Content)
             End If
 
             Dim olRest = New cRestResponse
@@ -590,14 +590,14 @@ Public Class ADAPIQBO
     Private Shared Function ObtenerTokenAutorizacionUsuario() As cDataTotalAppAuth
         System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12 Or SecurityProtocolType.Tls11
         Dim sUrl As String = "https://integrations.example:8443/integrations/multi/CallBack/QBO/authorization"
-        Dim _client = New RestClient(String.Format(AppResources.EmbeddedStrings.ReadString(124949), sUrl))
+        Dim _client = New RestClient(String.Format(App.EmbeddedStrings.ReadString(124949), sUrl))
         ' Anonymous type member names are inferred from the source properties, so the JSON keys
         ' are ID_Programa, Licencia and gd_64String.
-        Dim oJson = New With {AppResources.ProgramSettings.Session.ID_Programa, AppResources.SharedServices.LicenseInfo.Licencia, .gd_64String = AppResources.EmbeddedStrings.ReadString(139433)}
+        Dim oJson = New With {App.ProgramSettings.ProgramInfo.ID_Programa, App.SharedServices.LicenseResponse.Licencia, .gd_64String = App.EmbeddedStrings.ReadString(139433)}
         Dim request As New RestRequest(Method.POST)
         Dim sJson As String = ""
 
-        request.AddHeader(AppResources.EmbeddedStrings.ReadString(109897), AppResources.EmbeddedStrings.ReadString(109924))
+        request.AddHeader(App.EmbeddedStrings.ReadString(109897), App.EmbeddedStrings.ReadString(109924))
         request.AddHeader("Accept", "application/json")
         request.AddHeader("Content-Type", "application/json")
         request.AddJsonBody(oJson)
@@ -614,12 +614,12 @@ Public Class ADAPIQBO
                 Return oResp.data
 
             Else
-                AppResources.SharedServices.Logger.TXTLogJson(String.Format("CallbackAPI-ObtenerTokenAutorizacionUsuario: {0} ", response.Content))
+                App.SharedServices.TextLogger.TXTLogJson(String.Format("CallbackAPI-ObtenerTokenAutorizacionUsuario: {0} ", response.Content))
             End If
         End If
         ' This runs both on a non-OK status and after a short token, so the short-token case is
         ' logged twice.
-        AppResources.SharedServices.Logger.TXTLogJson(String.Format("CallbackAPI-ObtenerTokenAutorizacionUsuario: {0} StatusDescription: {1} ", response.StatusCode, response.StatusDescription))
+        App.SharedServices.TextLogger.TXTLogJson(String.Format("CallbackAPI-ObtenerTokenAutorizacionUsuario: {0} StatusDescription: {1} ", response.StatusCode, response.StatusDescription))
         Return New cDataTotalAppAuth With {.Mensaje = "", .access_token = ""}
     End Function
 
@@ -630,7 +630,7 @@ Public Class ADAPIQBO
     Private Shared Function ObtenerTokenAutorizacionUsuario_RTOKEN() As cDataTotalAppAuth
         System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12 Or SecurityProtocolType.Tls11
         Dim sUrl As String = "https://integrations.example:8443/integrations/multi/CallBack/QBO/authorization"
-        Dim _client = New RestClient(String.Format(AppResources.EmbeddedStrings.ReadString(124949), sUrl))
+        Dim _client = New RestClient(String.Format(App.EmbeddedStrings.ReadString(124949), sUrl))
         ' Uses Basic authentication with the integration id and secret. grant_type and
         ' refresh_token travel in the form-encoded body.
         _client.Authenticator = New Authenticators.HttpBasicAuthenticator(CStr(sIntegracion_id), CStr(sClient_Secret))
@@ -655,10 +655,10 @@ Public Class ADAPIQBO
                 Return oResp
 
             Else
-                AppResources.SharedServices.Logger.TXTLogJson(String.Format("CallbackAPI-ObtenerTokenAutorizacionUsuario: {0} ", response.Content))
+                App.SharedServices.TextLogger.TXTLogJson(String.Format("CallbackAPI-ObtenerTokenAutorizacionUsuario: {0} ", response.Content))
             End If
         End If
-        AppResources.SharedServices.Logger.TXTLogJson(String.Format("CallbackAPI-ObtenerTokenAutorizacionUsuario: {0} StatusDescription: {1} ", response.StatusCode, response.StatusDescription))
+        App.SharedServices.TextLogger.TXTLogJson(String.Format("CallbackAPI-ObtenerTokenAutorizacionUsuario: {0} StatusDescription: {1} ", response.StatusCode, response.StatusDescription))
         Return New cDataTotalAppAuth With {.Mensaje = "", .access_token = ""}
     End Function
     ''' <summary>
@@ -669,7 +669,7 @@ Public Class ADAPIQBO
     Public Shared Function getCliente(iCliente As Long, oConfig As cConfig) As cCliente
         ' Any non-OK status, including 0 from a transport exception, returns an empty cCliente
         ' whose Customer is Nothing.
-        Dim response As cRestResponse = doCallAPIQBO(AppResources.EmbeddedStrings.ReadString(137671), iCliente, oConfig)
+        Dim response As cRestResponse = doCallAPIQBO(App.EmbeddedStrings.ReadString(137671), iCliente, oConfig)
 
         If response.StatusCode = System.Net.HttpStatusCode.OK Then
 
@@ -677,7 +677,7 @@ Public Class ADAPIQBO
             Return cli
 
         Else
-            AppResources.SharedServices.Logger.TXTLogJson(String.Format("QBO-getCliente: {0} StatusDescription: {1}", response.StatusCode, response.StatusDescription))
+            App.SharedServices.TextLogger.TXTLogJson(String.Format("QBO-getCliente: {0} StatusDescription: {1}", response.StatusCode, response.StatusDescription))
             Return New cCliente
         End If
 
@@ -688,7 +688,7 @@ Public Class ADAPIQBO
     ''' </summary>
     ''' <returns>datos de companyinfo</returns>
     Public Shared Function getCompanyinfo(oConfig As cConfig) As cCompanyinfo
-        Dim response As cRestResponse = doCallAPIQBO(AppResources.EmbeddedStrings.ReadString(137656), 0, oConfig)
+        Dim response As cRestResponse = doCallAPIQBO(App.EmbeddedStrings.ReadString(137656), 0, oConfig)
 
         If response.StatusCode = System.Net.HttpStatusCode.OK Then
 
@@ -698,7 +698,7 @@ Public Class ADAPIQBO
             Return oCia
 
         Else
-            AppResources.SharedServices.Logger.TXTLogJson(String.Format("QBO-getComanyInfo: {0} StatusDescription: {1}", response.StatusCode, response.StatusDescription))
+            App.SharedServices.TextLogger.TXTLogJson(String.Format("QBO-getComanyInfo: {0} StatusDescription: {1}", response.StatusCode, response.StatusDescription))
             Return New cCompanyinfo
         End If
 
@@ -737,8 +737,8 @@ Public Class ADAPIQBO
                     nDevERP = nDev
                 End If
                 If nFact = -1 Then
-                    AppResources.FiscalGlobals.IsTestMode = False
-                    Dim dlgConfirm = MsgBox("Error de comunicacion con QuickBooks Online", MsgBoxStyle.OkOnly, AppResources.EmbeddedStrings.ReadString(140135))
+                    App.FiscalGlobals.IsTestMode = False
+                    Dim dlgConfirm = MsgBox("Error de comunicacion con QuickBooks Online", MsgBoxStyle.OkOnly, App.EmbeddedStrings.ReadString(140135))
                     Return New List(Of cTransERP)
 
                 End If
@@ -748,10 +748,10 @@ Public Class ADAPIQBO
                 ' the sTipoDF search.
                 Select Case oTran.Tipo
                     Case sTipoFAC
-                        sNumero = If(oTran.oNumero.Length > 0, sTipoDF, AppResources.EmbeddedStrings.ReadString(8961))
+                        sNumero = If(oTran.oNumero.Length > 0, sTipoDF, App.EmbeddedStrings.ReadString(8961))
                         nFactERP = If(oTran.oNumero.Length > 0, oTran.oNumero, oTran.Numero)
                     Case sTipoND
-                        sNumeroDev = If(oTran.oNumero.Length > 0, sTipoDF, AppResources.EmbeddedStrings.ReadString(8961))
+                        sNumeroDev = If(oTran.oNumero.Length > 0, sTipoDF, App.EmbeddedStrings.ReadString(8961))
                         nDevERP = If(oTran.oNumero.Length > 0, oTran.oNumero, oTran.Numero)
                 End Select
 
@@ -765,7 +765,7 @@ Public Class ADAPIQBO
             Return (From t In lTra Order By CInt(t.ONumero) Ascending).ToList
 
         Catch ex As Exception
-            AppResources.SharedServices.Logger.TXTLogJson(String.Format("QBO-Data: {0} StackTrace: {1}", ex.Message, ex.StackTrace))
+            App.SharedServices.TextLogger.TXTLogJson(String.Format("QBO-Data: {0} StackTrace: {1}", ex.Message, ex.StackTrace))
             Return New List(Of cTransERP)
         End Try
 
@@ -777,7 +777,7 @@ Public Class ADAPIQBO
     ''' <returns></returns>
     Public Shared Function getNC(iDev As Long, oConfig As cConfig) As cCreditmemo
         ' Reads one credit memo directly by its service Id.
-        Dim response As cRestResponse = doCallAPIQBO(AppResources.EmbeddedStrings.ReadString(137743), iDev, oConfig)
+        Dim response As cRestResponse = doCallAPIQBO(App.EmbeddedStrings.ReadString(137743), iDev, oConfig)
 
         If response.StatusCode = System.Net.HttpStatusCode.OK Then
 
@@ -785,7 +785,7 @@ Public Class ADAPIQBO
             Return oTrans
 
         Else
-            AppResources.SharedServices.Logger.TXTLogJson(String.Format("QBO-getTrans: {0} StatusDescription: {1}", response.StatusCode, response.StatusDescription))
+            App.SharedServices.TextLogger.TXTLogJson(String.Format("QBO-getTrans: {0} StatusDescription: {1}", response.StatusCode, response.StatusDescription))
             Return New cCreditmemo
         End If
     End Function
@@ -801,18 +801,18 @@ Public Class ADAPIQBO
         Dim sParam As String = ""
         Select Case sTipoBusqueda
             Case sTipoDF
-                sParam = String.Format(AppResources.EmbeddedStrings.ReadString(140320), oBusqueda)
-            Case AppResources.EmbeddedStrings.ReadString(8961)
-                sParam = String.Format(AppResources.EmbeddedStrings.ReadString(140341), oBusqueda)
+                sParam = String.Format(App.EmbeddedStrings.ReadString(140320), oBusqueda)
+            Case App.EmbeddedStrings.ReadString(8961)
+                sParam = String.Format(App.EmbeddedStrings.ReadString(140341), oBusqueda)
             Case Else
                 If IsNumeric(oBusqueda) AndAlso oBusqueda <> 0 Then
-                    sParam = String.Format(AppResources.EmbeddedStrings.ReadString(140376), oBusqueda)
+                    sParam = String.Format(App.EmbeddedStrings.ReadString(140376), oBusqueda)
                 Else
                     Return New List(Of cCreditmemo)
                 End If
         End Select
 
-        Dim response As cRestResponse = doCallAPIQBO(AppResources.EmbeddedStrings.ReadString(137703), sParam, oConfig)
+        Dim response As cRestResponse = doCallAPIQBO(App.EmbeddedStrings.ReadString(137703), sParam, oConfig)
         If response.StatusCode = System.Net.HttpStatusCode.OK Then
 
             ' CreditMemo is Nothing when the response carries no such list, so callers may receive
@@ -821,16 +821,16 @@ Public Class ADAPIQBO
             Return lTrans
 
         Else
-            AppResources.SharedServices.Logger.TXTLogJson(String.Format("QBO-getlCreditMemos: {0} StatusDescription: {1}", response.StatusCode, response.StatusDescription))
+            App.SharedServices.TextLogger.TXTLogJson(String.Format("QBO-getlCreditMemos: {0} StatusDescription: {1}", response.StatusCode, response.StatusDescription))
             Return New List(Of cCreditmemo)
         End If
     End Function
     Public Shared Function getTranERP(sTipo As String, iFact As Long, oConfig As cConfig) As cInvoice
         ' Reads an invoice by default. Only sTipoND switches to the credit memo read.
-        Dim sTipoDoc As String = AppResources.EmbeddedStrings.ReadString(137728)
+        Dim sTipoDoc As String = App.EmbeddedStrings.ReadString(137728)
         Select Case sTipo
             Case sTipoND
-                sTipoDoc = AppResources.EmbeddedStrings.ReadString(137743)
+                sTipoDoc = App.EmbeddedStrings.ReadString(137743)
         End Select
         Dim response As cRestResponse = doCallAPIQBO(sTipoDoc, iFact, oConfig)
 
@@ -840,7 +840,7 @@ Public Class ADAPIQBO
             Return cli
 
         Else
-            AppResources.SharedServices.Logger.TXTLogJson(String.Format("QBO-getTran: {0} StatusDescription: {1}", response.StatusCode, response.StatusDescription))
+            App.SharedServices.TextLogger.TXTLogJson(String.Format("QBO-getTran: {0} StatusDescription: {1}", response.StatusCode, response.StatusDescription))
             Return New cInvoice
         End If
     End Function
@@ -851,25 +851,25 @@ Public Class ADAPIQBO
         Dim sParam As String = ""
         Select Case sTipoBusqueda
             Case sTipoDF
-                sParam = String.Format(AppResources.EmbeddedStrings.ReadString(140320), oBusqueda)
-            Case AppResources.EmbeddedStrings.ReadString(8961)
-                sParam = String.Format(AppResources.EmbeddedStrings.ReadString(140341), oBusqueda)
+                sParam = String.Format(App.EmbeddedStrings.ReadString(140320), oBusqueda)
+            Case App.EmbeddedStrings.ReadString(8961)
+                sParam = String.Format(App.EmbeddedStrings.ReadString(140341), oBusqueda)
             Case Else
                 If IsNumeric(oBusqueda) AndAlso oBusqueda <> 0 Then
-                    sParam = String.Format(AppResources.EmbeddedStrings.ReadString(140376), oBusqueda)
+                    sParam = String.Format(App.EmbeddedStrings.ReadString(140376), oBusqueda)
                 Else
                     Return New List(Of cInvoice)
                 End If
         End Select
 
-        Dim response As cRestResponse = doCallAPIQBO(AppResources.EmbeddedStrings.ReadString(137686), sParam, oConfig)
+        Dim response As cRestResponse = doCallAPIQBO(App.EmbeddedStrings.ReadString(137686), sParam, oConfig)
         If response.StatusCode = System.Net.HttpStatusCode.OK Then
 
             Dim lTrans As List(Of cInvoice) = JsonConvert.DeserializeObject(Of cQryR)(response.Content).QueryResponse.Invoice
             Return lTrans
 
         Else
-            AppResources.SharedServices.Logger.TXTLogJson(String.Format("QBO-getlFacts: {0} StatusDescription: {1}", response.StatusCode, response.StatusDescription))
+            App.SharedServices.TextLogger.TXTLogJson(String.Format("QBO-getlFacts: {0} StatusDescription: {1}", response.StatusCode, response.StatusDescription))
             Return New List(Of cInvoice)
         End If
     End Function
@@ -877,7 +877,7 @@ Public Class ADAPIQBO
     ''' sItems is substituted into the item query template exactly as given.
     ''' </summary>
     Public Shared Function getItems(sItems As String, oConfig As cConfig) As List(Of cItem)
-        Dim response As cRestResponse = doCallAPIQBO(AppResources.EmbeddedStrings.ReadString(137764), sItems, oConfig)
+        Dim response As cRestResponse = doCallAPIQBO(App.EmbeddedStrings.ReadString(137764), sItems, oConfig)
 
         If response.StatusCode = System.Net.HttpStatusCode.OK Then
 
@@ -885,14 +885,14 @@ Public Class ADAPIQBO
             Return lTrans
 
         Else
-            AppResources.SharedServices.Logger.TXTLogJson(String.Format("QBO-getlItems: {0} StatusDescription: {1}", response.StatusCode, response.StatusDescription))
+            App.SharedServices.TextLogger.TXTLogJson(String.Format("QBO-getlItems: {0} StatusDescription: {1}", response.StatusCode, response.StatusDescription))
             Return New List(Of cItem)
         End If
     End Function
     Public Shared Function getTaxCode(oConfig As cConfig) As List(Of cTaxcode)
         ' Takes no search value; the whole tax code list is queried. getTaxRate below works the
         ' same way.
-        Dim response As cRestResponse = doCallAPIQBO(AppResources.EmbeddedStrings.ReadString(137775), "", oConfig)
+        Dim response As cRestResponse = doCallAPIQBO(App.EmbeddedStrings.ReadString(137775), "", oConfig)
 
         If response.StatusCode = System.Net.HttpStatusCode.OK Then
 
@@ -900,12 +900,12 @@ Public Class ADAPIQBO
             Return rootT
 
         Else
-            AppResources.SharedServices.Logger.TXTLogJson(String.Format("QBO-getTaxcode: {0} StatusDescription: {1}", response.StatusCode, response.StatusDescription))
+            App.SharedServices.TextLogger.TXTLogJson(String.Format("QBO-getTaxcode: {0} StatusDescription: {1}", response.StatusCode, response.StatusDescription))
             Return New List(Of cTaxcode)
         End If
     End Function
     Public Shared Function getTaxRate(oConfig As cConfig) As List(Of cTaxRate)
-        Dim response As cRestResponse = doCallAPIQBO(AppResources.EmbeddedStrings.ReadString(137790), "", oConfig)
+        Dim response As cRestResponse = doCallAPIQBO(App.EmbeddedStrings.ReadString(137790), "", oConfig)
 
         If response.StatusCode = System.Net.HttpStatusCode.OK Then
 
@@ -913,7 +913,7 @@ Public Class ADAPIQBO
             Return rootT
 
         Else
-            AppResources.SharedServices.Logger.TXTLogJson(String.Format("QBO-getTaxRate: {0} StatusDescription: {1}", response.StatusCode, response.StatusDescription))
+            App.SharedServices.TextLogger.TXTLogJson(String.Format("QBO-getTaxRate: {0} StatusDescription: {1}", response.StatusCode, response.StatusDescription))
             Return New List(Of cTaxRate)
         End If
     End Function
@@ -945,9 +945,9 @@ Public Class ADAPIQBO
 
         oTransRet = QBOToTran(oT.TipoFac, oModTrans)
         ' The audit file holds the combined source data, not the mapped result.
-        If AppResources.FiscalGlobals.AuditEnabled Then
+        If App.FiscalGlobals.AuditEnabled Then
             Dim sjson As String = oModTrans.toJson
-            AppResources.SharedServices.Logger.WriteText(String.Format("LogTotalAppAdQBO {0}.json", AppResources.FiscalGlobals.ErrorLogPath), sjson)
+            App.SharedServices.TextLogger.WriteTextFile(String.Format("LogTotalAppAdQBO {0}.json", App.FiscalGlobals.ErrorLogPath), sjson)
         End If
 
         Return oTransRet
@@ -1086,7 +1086,7 @@ Public Class ADAPIQBO
 
             'obtener lTItems y su Totales
             Dim lITrans As New List(Of cItemTrans)
-            Dim lITax As New List(Of TaxLine)
+            Dim lITax As New List(Of cTax)
 
             Dim i As Integer = 0
             ' Subtotal lines and "Descuento" item lines are skipped here. loadDataItemGrupoSub
@@ -1129,7 +1129,7 @@ Public Class ADAPIQBO
 
             ' Notes and customer memo are joined and cut into 60-character pieces. Only the first
             ' nine fill Notas1 to Notas9; Notas10 always carries the service Id.
-            Dim lNotas = (sNotas & AppResources.EmbeddedStrings.ReadString(141002) & oFact.CustomerMemo?.value).SplitXChar(60).ToList
+            Dim lNotas = (sNotas & App.EmbeddedStrings.ReadString(141002) & oFact.CustomerMemo?.value).SplitXChar(60).ToList
 
             With oTrans
                 .Notas1 = deleteQuotes(lNotas.lGetValue(0))
@@ -1158,7 +1158,7 @@ Public Class ADAPIQBO
                 End If
             End If
         Catch ex As Exception
-            AppResources.SharedServices.Logger.TXTLogJson(String.Format("QBO-toTran: {0} StackTrace: {1}", ex.Message, ex.StackTrace))
+            App.SharedServices.TextLogger.TXTLogJson(String.Format("QBO-toTran: {0} StackTrace: {1}", ex.Message, ex.StackTrace))
             Return New cTransERP
         End Try
 
@@ -1173,7 +1173,7 @@ Public Class ADAPIQBO
     Private Shared Function loadDataItemGrupo(ByVal nNumLinea As Integer, ByVal sTipoFac As String, ByVal sNumeroDoc As String, ByVal nMontoImp As Decimal, oL As cLine, oInvoice As cTranResponse, lLines As List(Of cLine)) As cTransERP
         Dim oTrans As New cTransERP
         Dim lITrans As New List(Of cItemTrans)
-        Dim lITax As New List(Of TaxLine)
+        Dim lITax As New List(Of cTax)
 
         Dim sDes = oL.Description
         If sDes Is Nothing Then sDes = "Se obvia descripcion"
@@ -1236,7 +1236,7 @@ Public Class ADAPIQBO
     Private Shared Function loadDataItemGrupoSub(ByVal nNumLinea As Integer, ByVal sTipoFac As String, ByVal sNumeroDoc As String, ByVal nMontoImp As Decimal, oL As cLine, oInvoice As cTranResponse, lLines As List(Of cLine)) As cTransERP
         Dim oTrans As New cTransERP
         Dim lITrans As New List(Of cItemTrans)
-        Dim lITax As New List(Of TaxLine)
+        Dim lITax As New List(Of cTax)
 
         Dim sDes = If(oL.Description, "Se obvia descripcion")
         Dim lDes As List(Of String) = sDes.SplitXChar(40).ToList
@@ -1305,7 +1305,7 @@ Public Class ADAPIQBO
         End With
         lITrans.Add(oItem)
         If bIsGravado Then
-            Dim oTax As New TaxLine
+            Dim oTax As New cTax
             With oTax
                 .CodSucu = sCS
                 .TipoFac = sTipoFac

@@ -351,13 +351,13 @@ Public Class ADAPPAN
                     Dim oTxPR = New With {oRespuesta.EsError, oTransERP.OTipo, oRespuesta.Numero, oRespuesta.ExceptionMensaje,
                                           oRespuesta.HaciendaRespuesta, oRespuesta.ProveedorRespuesta, oRespuesta.WSRespuesta,
                                           oRespuesta.XMLBase64Bytes, oRespuesta.TransBase64Bytes}
-                    StringResources.Loggers.TextLogger.Objetos2jsonFiles(String.Format(FORMAT_PATH_CONTIN, directoryName, oTransERP.ONumero), oTxPR)
+                    App.SharedServices.TextLogger.Objetos2jsonFiles(String.Format(FORMAT_PATH_CONTIN, directoryName, oTransERP.ONumero), oTxPR)
                 Case Else
                     Dim Resp As String = String.Format(FormatPosteoOk, oTransERP.NumeroD, oRespuesta.HaciendaRespuesta, oRespuesta.ProveedorRespuesta)
                     If oRespuesta.EsError Then
                         Resp = String.Format(FormatPosteoError, oTransERP.NumeroD, oRespuesta.WSRespuesta)
                     End If
-                    StringResources.Loggers.TextLogger.txt(String.Format(FORMAT_PATH_CONTIN, directoryName, oTransERP.ONumero), Resp)
+                    App.SharedServices.TextLogger.WriteTextFile(String.Format(FORMAT_PATH_CONTIN, directoryName, oTransERP.ONumero), Resp)
             End Select
 
             ' The response is written before the move. The move overwrites any file of the same

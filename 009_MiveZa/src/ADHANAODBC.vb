@@ -27,7 +27,7 @@ Public Class ADHANAODBC
 UNION
     SELECT Codclie as CodClie, Descrip, Direc1, Rif, Cedula, Telef, Email, Postal, 0 as TipoCli, Direc2 FROM {2}::factclie where Codclie = "{4}"
 </SQL>.Value, InicialQuery, InicialQuery, InicialQuery, InicialQuery, Codigo)
-        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.WriteText(String.Format(sAQUI, FiscalGlobals.ErrorLogPath), SharedServices.ConnectionString)
+        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.WriteTextFile(String.Format(sAQUI, FiscalGlobals.ErrorLogPath), SharedServices.ConnectionString)
         Dim odCliente As cClient = getDatosTabla(SharedServices.ConnectionString, mCODCLI, oConfig).toLista(Of cClient).FirstOrDefault()
         If Not IsNothing(odCliente) Then
             Dim TipoCliente As Integer = 0
@@ -150,7 +150,7 @@ UNION
     {7}
 ORDER BY transacc.reng_neto
 ", InicialQuery, InicialQuery, InicialQuery, InicialQuery, InicialQuery, InicialQuery, InicialQuery, CampoUsuario, InicialQuery, InicialQuery, InicialQuery, InicialQuery, InicialQuery, InicialQuery, InicialQuery, CampoUsuario)
-        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.WriteText(String.Format(sAQUI, FiscalGlobals.ErrorLogPath), SharedServices.ConnectionString)
+        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.WriteTextFile(String.Format(sAQUI, FiscalGlobals.ErrorLogPath), SharedServices.ConnectionString)
         Dim lItemsTrans = getDatosTabla(SharedServices.ConnectionString, mITEMSTRANS, oConfig).toLista(Of cItemTrans)
         Dim litemsTemp As New List(Of cItemTrans)
         For Each item In lItemsTrans
@@ -201,7 +201,7 @@ inner join {0}::Distribucion_Pagos
 	and transacc.codusua = {0}::Distribucion_Pagos.codusua
 {4}
 ", InicialQuery, InicialQuery, InicialQuery, InicialQuery, WhereTransacc, InicialQuery, InicialQuery, InicialQuery, InicialQuery, WhereTransacc)
-        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.WriteText(String.Format(sAQUI, FiscalGlobals.ErrorLogPath), SharedServices.ConnectionString)
+        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.WriteTextFile(String.Format(sAQUI, FiscalGlobals.ErrorLogPath), SharedServices.ConnectionString)
         Return getDatosTabla(SharedServices.ConnectionString, mPAGOS, oConfig).toLista(Of cTransERP).FirstOrDefault
 
     End Function
@@ -308,7 +308,7 @@ inner join {5}::factclie fact
 Group by seudoesta, pos_movto.num_fact
 order by transacc.numunico desc, transacc.reng_neto desc
 ", InicialQuery, InicialQuery, FromTransacc, WhereTransacc, InicialQuery, InicialQuery, FromTransacc, WhereTransacc)
-        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.WriteText(String.Format(sAQUI, FiscalGlobals.ErrorLogPath, comentario), SharedServices.ConnectionString)
+        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.WriteTextFile(String.Format(sAQUI, FiscalGlobals.ErrorLogPath, comentario), SharedServices.ConnectionString)
         Return getDatosTabla(SharedServices.ConnectionString, mENCABEZADOS, oConfig).toLista(Of cTransERP)
     End Function
 
@@ -322,7 +322,7 @@ order by transacc.numunico desc, transacc.reng_neto desc
         Dim auxTrans As cTransERP = (getEncabezados(oConfig, oTransBuscar)).FirstOrDefault
         Dim oClinte As cClient = getCliente(auxTrans, oConfig)
         Dim lItemts As List(Of cItemTrans) = getDetalles(auxTrans, oConfig)
-        Dim lItemsTax As List(Of TaxLine) = ADSAPSQL.lItemsTransTolItemsTax(lItemts)
+        Dim lItemsTax As List(Of cTax) = ADSAPSQL.lItemsTransTolItemsTax(lItemts)
         Dim oPays As cTransERP = getPagos(auxTrans, oConfig)
         auxTrans.oClient = oClinte
         auxTrans.lItemsTrans = lItemts
@@ -342,7 +342,7 @@ order by transacc.numunico desc, transacc.reng_neto desc
         End With
         If oTran.TipoFac = mTIPOFAC Then auxTrans.oReferencia = New cReferencia With {.HaciendaRespuesta = ""}
         auxTrans.CodEsta = FiscalGlobals.CodEstacion
-        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.WriteText(String.Format(sAQUI, FiscalGlobals.ErrorLogPath), toJson(auxTrans))
+        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.WriteTextFile(String.Format(sAQUI, FiscalGlobals.ErrorLogPath), toJson(auxTrans))
         Return auxTrans
     End Function
 
@@ -390,7 +390,7 @@ inner join (select * {1} trans
 	and trans.codusua = rep.codestac
 where trans.numunico = '{9}' and trans.codusua = '{8}'
 ", InicialQuery, FromTransacc, Estado, SqlTexto(haciendaRespuesta), SqlTexto(vxbase64), SqlTexto(tbase64), SqlTexto(ProveedorRespuesta), SqlTexto(wsrespuesta.deleteQuotes()), SqlTexto(oTran.CodUsua), SqlTexto(CStr(oTran.NroUnico)))
-        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.WriteText(String.Format(sAQUI, FiscalGlobals.ErrorLogPath), SharedServices.ConnectionString)
+        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.WriteTextFile(String.Format(sAQUI, FiscalGlobals.ErrorLogPath), SharedServices.ConnectionString)
         Return eliminarDocumento(SharedServices.ConnectionString, String.Empty, oConfig)
     End Function
 End Class

@@ -4,7 +4,7 @@ Public Class ADHibrid
 	Public Shared Function getHDoc(oConfig As cConfig, oTrans As cTransaccion) As List(Of cTransERP)
 		Dim oRet As List(Of cTransERP) = New List(Of cTransERP)
 		Try
-			If StringResources.LogSettings.DebugMode Then StringResources.Loggers.TextLogger.TXTLogJson($"Usar hibrido: {Now}")
+			If App.FiscalGlobals.AuditEnabled Then App.SharedServices.TextLogger.TXTLogJson($"Usar hibrido: {Now}")
 			Dim errorCon As Boolean = False
 			' The default source is used when no other source is configured or ErrorIF is set. An
 			' unlisted FuenteDatos returns an empty list.
@@ -39,13 +39,13 @@ Public Class ADHibrid
 				oRet = SpoolerQueries.getSAFACT(oConfig, oTrans)
 			End If
 		Catch ex As Exception
-			StringResources.Loggers.TextLogger.TXTLogJson($"Error getHDoc: {ex.Message} - {ex.StackTrace}")
+			App.SharedServices.TextLogger.TXTLogJson($"Error getHDoc: {ex.Message} - {ex.StackTrace}")
 
 			' Errors give an empty list rather than Nothing, so callers and the Count below always
 			' get a list.
 			oRet = New List(Of cTransERP)
 		End Try
-		If StringResources.LogSettings.DebugMode Then StringResources.Loggers.TextLogger.TXTLogJson($"Retornando desde hibrido: {oRet.Count} {Now}")
+		If App.FiscalGlobals.AuditEnabled Then App.SharedServices.TextLogger.TXTLogJson($"Retornando desde hibrido: {oRet.Count} {Now}")
 
 		Return oRet
 	End Function
@@ -63,10 +63,10 @@ Public Class ADHibrid
 		Dim FechaTicks As Int64 = Now.Ticks
 		Dim oTFJson As String = CydeTra.Extensiones.Extensiones.toJson(oTF)
 		Dim oTFJZ As String = ZipHelper.ComprimirString(oTFJson)
-		StringResources.Loggers.TextLogger.TXTLogJson($"putTotalApp_IFTrans: {Now}")
+		App.SharedServices.TextLogger.TXTLogJson($"putTotalApp_IFTrans: {Now}")
 		Dim o As Object = ADIFTrans.putTotalApp_IFTrans(FechaTicks, Estacion, oTFJZ)
 		Dim oLITE As Object = SQLlite.putTotalApp_IFTrans(FechaTicks, Estacion, oTFJZ)
-		StringResources.Loggers.TextLogger.TXTLogJson($"putTotalApp_IFTrans Retorno: {Now} -  SQLlite {o} SQLlite {oLITE}")
+		App.SharedServices.TextLogger.TXTLogJson($"putTotalApp_IFTrans Retorno: {Now} -  SQLlite {o} SQLlite {oLITE}")
 		oTF.oRespProv.XMLBase64Bytes = XMLBase64Bytes
 		oTF.oRespProv.TransBase64Bytes = TransBase64Bytes
 	End Sub
@@ -74,7 +74,7 @@ Public Class ADHibrid
 		' The local store must exist before it is read.
 		SQLlite.CrearBaseDeDatos()
 		Dim Estacion As String = System.Environment.MachineName
-		StringResources.Loggers.TextLogger.TXTLogJson($"getTotalApp_IFTrans: {Now}")
+		App.SharedServices.TextLogger.TXTLogJson($"getTotalApp_IFTrans: {Now}")
 		Dim oListDestino As List(Of cTotalApp_IFTrans) = ADIFTrans.getTotalApp_IFTrans(Estacion)
 		Dim oListOrigen As List(Of cTotalApp_IFTrans) = SQLlite.getTotalApp_IFTrans()
 		' These are records held centrally for this station but missing locally. Records are
@@ -98,7 +98,7 @@ Public Class ADHibrid
 				ADIFTrans.putTotalApp_IFTrans(o)
 			Next
 		End If
-		StringResources.Loggers.TextLogger.TXTLogJson($"syncTotalApp_IFTrans Retorno: {Now} - Crear:{pObjetosPorCrear} Actualizar: {oObjetosPorCrear}")
+		App.SharedServices.TextLogger.TXTLogJson($"syncTotalApp_IFTrans Retorno: {Now} - Crear:{pObjetosPorCrear} Actualizar: {oObjetosPorCrear}")
 
 	End Sub
 

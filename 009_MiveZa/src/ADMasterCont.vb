@@ -9,6 +9,8 @@ Imports CydeTra.Extensiones
 Imports MiveZa.StringResources
 
 Public Class ADMasterCont
+    Private Shared gbSinConex As Boolean
+    Private Shared gsFwNumeroReal As String
     'Metodos estandar a todos los Master..
 
     Private Shared Function getDataTable(sSql As String, sTabla As String, oCnf As cConfig) As DataTable
@@ -27,7 +29,7 @@ Public Class ADMasterCont
         Dim cncDF = getStringConection(lCredenciales)
         Dim dt As New DataTable
 
-        If LogSettings.gbDebug Then Loggers.TextLogger.txt(String.Format("Ejecutando getDataTable({0}() Seguimiento ({1})", LogSettings.gsFuenteDatos, sTabla), sSql)
+        If App.FiscalGlobals.AuditEnabled Then App.SharedServices.TextLogger.WriteTextFile(String.Format("Ejecutando getDataTable({0}() Seguimiento ({1})", oCnf.oOtraFuenteDatos.FuenteDatos, sTabla), sSql)
 
         Try
             Using cn As New FbConnection(cncDF)
@@ -44,8 +46,8 @@ Public Class ADMasterCont
                 End Using
             End Using
         Catch ex As Exception
-            LogSettings.gbSinConex = False
-            Loggers.TextLogger.txt(String.Format("Error : getDataTable ERP Intente mas Tarde {1}", LogSettings.gsFuenteDatos, Now), sSql)
+            gbSinConex = False
+            App.SharedServices.TextLogger.WriteTextFile(String.Format("Error : getDataTable ERP Intente mas Tarde {1}", oCnf.oOtraFuenteDatos.FuenteDatos, Now), sSql)
             Dim dr As DialogResult = MessageBox.Show("Error getDataTable : " & ex.Message)
             dt = New DataTable
         End Try
@@ -69,7 +71,7 @@ Public Class ADMasterCont
             ' An empty Numero means polling: read the last number per type and fetch newer
             ' documents. Otherwise a single document is fetched by its unique number.
             If oTran.Numero.Length = 0 Then
-                Select Case LogSettings.gsFuenteDatos
+                Select Case oConfig.oOtraFuenteDatos.FuenteDatos
                     Case Else
                         lTrsERPRD = SpoolerQueries.getUltimoONumeroRD(oConfig)
                 End Select
@@ -81,12 +83,12 @@ Public Class ADMasterCont
                 Dim lEncabezados = getTransacciones(sWhere, lTrsERPRD, oConfig)
                 Return lEncabezados
             Else
-                LogSettings.gbSinConex = False
+                gbSinConex = False
                 MsgBox("Error Consultando Encabezados Facturas . Ver Log", MsgBoxStyle.OkOnly, "Conexion")
                 Return New List(Of cTransERP)
             End If
         Catch ex As Exception
-            Loggers.TextLogger.TXTLogJson(String.Format("Error Consultando Encabezados Facturas : {0}{0}{1} ", ex.Message, ex.StackTrace))
+            App.SharedServices.TextLogger.TXTLogJson(String.Format("Error Consultando Encabezados Facturas : {0}{0}{1} ", ex.Message, ex.StackTrace))
             Return New List(Of cTransERP)
         End Try
 
@@ -113,11 +115,11 @@ Public Class ADMasterCont
         End Select
 
         ' The shared query text is overwritten by every call that sets it.
-        Loggers.gsFwNumeroReal = String.Format("SELECT s.numeroD FROM {0} im inner join {0} s on im.numerounicoi = s.numerounico where im.numerounicoi={1} ROWS 1", sPrefijo, iNroUnico)
+        gsFwNumeroReal = String.Format("SELECT s.numeroD FROM {0} im inner join {0} s on im.numerounicoi = s.numerounico where im.numerounicoi={1} ROWS 1", sPrefijo, iNroUnico)
 
-        If LogSettings.gbDebug Then Loggers.TextLogger.txt(String.Format("Consulta Facturas {0}", LogSettings.gsFuenteDatos), Loggers.gsFwNumeroReal)
+        If App.FiscalGlobals.AuditEnabled Then App.SharedServices.TextLogger.WriteTextFile(String.Format("Consulta Facturas {0}", oConfig.oOtraFuenteDatos.FuenteDatos), gsFwNumeroReal)
 
-        Return getDataTable(Loggers.gsFwNumeroReal, "getItems", oConfig).toLista(Of cItemTrans)()
+        Return getDataTable(gsFwNumeroReal, "getItems", oConfig).toLista(Of cItemTrans)()
 
 
     End Function
@@ -135,11 +137,11 @@ Public Class ADMasterCont
                 sPrefijo = "odevolu"
         End Select
 
-        Loggers.gsFwNumeroReal = String.Format("SELECT {0}.iD FROM {0}.DF_VENTA where {0}.numerodoc={1} ", sPrefijo, iNroUnico)
+        gsFwNumeroReal = String.Format("SELECT {0}.iD FROM {0}.DF_VENTA where {0}.numerodoc={1} ", sPrefijo, iNroUnico)
 
-        If LogSettings.gbDebug Then Loggers.TextLogger.txt(String.Format("getREF ({0})", LogSettings.gsFuenteDatos), Loggers.gsFwNumeroReal)
+        If App.FiscalGlobals.AuditEnabled Then App.SharedServices.TextLogger.WriteTextFile(String.Format("getREF ({0})", oConfig.oOtraFuenteDatos.FuenteDatos), gsFwNumeroReal)
 
-        Return getDataTable(Loggers.gsFwNumeroReal, "getItems", oConfig).toLista(Of cTransERP)().FirstOrDefault()
+        Return getDataTable(gsFwNumeroReal, "getItems", oConfig).toLista(Of cTransERP)().FirstOrDefault()
 
     End Function
 
@@ -149,8 +151,8 @@ Public Class ADMasterCont
 
         For Each sTbl As String In aTablas
 
-            Loggers.gsFwNumeroReal = String.Format("SELECT * FROM {0}", sTbl)
-            Dim dt As DataTable = getDataTable(Loggers.gsFwNumeroReal, sTbl, oConfig)
+            gsFwNumeroReal = String.Format("SELECT * FROM {0}", sTbl)
+            Dim dt As DataTable = getDataTable(gsFwNumeroReal, sTbl, oConfig)
 
             ' A table with no columns, as returned after a failed read, stops the loop. Tables
             ' after it are left out of the result.
@@ -226,7 +228,7 @@ Public Class ADMasterCont
         ' Each type branch gets its own "NumeroD greater than last number" filter plus inCondit.
         ' With a number given, every branch ends in "and im.numerounicoi = @NumeroUnico", so the
         ' document matches whatever its type. Only the first 7 rows by iD3 are returned per call.
-        Loggers.gsFwNumeroReal = String.Format("SELECT first 7 im.iD3, im.ID3Fac, im.NumeroD, im.NumeroD NumeroRel, " & _
+        gsFwNumeroReal = String.Format("SELECT first 7 im.iD3, im.ID3Fac, im.NumeroD, im.NumeroD NumeroRel, " & _
                                    "im.NumeroR, im.FechaE, im.Descrip, im.CodClie, coalesce(im.Monto,0) Monto, coalesce(im.MontoItems,0) MontoItems , " & _
                                    "coalesce(im.MontoImp,0) MontoImp, im.MtoTotal, coalesce(im.Descuentos,0) Descuentos, coalesce(im.TGravable,0) TGravable, " & _
                                    "coalesce(im.TExento,0) TExento, coalesce(im.Incluido1,0) Incluido1, coalesce(im.Incluido2,0) Incluido2, coalesce(im.Incluido3,0) Incluido3, " & _
@@ -238,10 +240,10 @@ Public Class ADMasterCont
                                    "(im.TipoFac='Orden de Servicio' {10}{11}) or (im.TipoFac='Exportacion' {12}{13}) " & _
                                    "order by iD3", sFactura, inCondit, sNotaEntre, inCondit, sDevolucion, inCondit, sCotiza, inCondit, sFave, inCondit, sOrden, inCondit, sExportacion, inCondit)
 
-        If LogSettings.gbDebug Then Loggers.TextLogger.txt(String.Format("Consulta Encabezados {0}", LogSettings.gsFuenteDatos), Loggers.gsFwNumeroReal)
+        If App.FiscalGlobals.AuditEnabled Then App.SharedServices.TextLogger.WriteTextFile(String.Format("Consulta Encabezados {0}", oConfig.oOtraFuenteDatos.FuenteDatos), gsFwNumeroReal)
 
         Dim lEncabezados =
-                getDataTable(Loggers.gsFwNumeroReal, "lEncabezados", oConfig, aParams).toLista(Of cTransERP)()
+                getDataTable(gsFwNumeroReal, "lEncabezados", oConfig, aParams).toLista(Of cTransERP)()
 
         Return lEncabezados
 
@@ -293,10 +295,10 @@ Public Class ADMasterCont
 
         ' Itemes de la transaccion
         Dim lItems = New List(Of cItemTrans)
-        Dim lItemsT = New List(Of TaxLine)
-        Dim lItemsG = New List(Of TaxLine)
+        Dim lItemsT = New List(Of cTax)
+        Dim lItemsG = New List(Of cTax)
         Dim iLinea As Integer
-        Dim oTax As cItemTrans, oItemT As TaxLine
+        Dim oTax As cItemTrans, oItemT As cTax
 
         For Each oTranI As cItemTrans In oTR.lItemsTrans
             iLinea += 1
@@ -362,7 +364,7 @@ Public Class ADMasterCont
                     Case "18" : cPorIG = 18
                     Case "16" : cPorIG = 16
                 End Select
-                oItemT = New TaxLine
+                oItemT = New cTax
                 With oItemT
                     .CodSucu = "CodSucu" : .TipoFac = sTipoTrans : .NumeroD = sNumeroD : .NroLinea = iLinea : .CodItem = oTranI.CodItem
                     .CodTaxs = "" : .Monto = nMtoIG : .MtoTax = cPorIG : .TGravable = cMtoG : .EsReten = 0 : .TipoIVA = iPorIva

@@ -48,13 +48,13 @@ Public Class ADOfiBarman
         Dim totItem = item.lItemsTrans.Where(Function(z) z.EsExento = 0)
 
 
-        Dim lItems As New List(Of TaxLine)
+        Dim lItems As New List(Of cTax)
 
         ' Tax lines are built only when the header carries tax. Otherwise every line is marked
         ' exempt and the tax list stays empty.
         If oTran.MontoImp > 0 Then
             totItem.ToList.ForEach(Sub(y)
-                                       lItems.Add(New TaxLine With {
+                                       lItems.Add(New cTax With {
                                                            .CodSucu = "",
                                                            .TipoFac = y.TipoFac,
                                                            .NumeroD = y.Numerod,

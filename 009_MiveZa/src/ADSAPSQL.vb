@@ -9,7 +9,7 @@ Public Class ADSAPSQL
         sClie = oTranERP.CodClie
 
         SharedServices.ConnectionString = String.Format(My.Resources.ADSAPSQL.declareClienteVarListarCliente, sClie)
-        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.txt(String.Format(My.Resources.Auxiliares.logConsulta, FiscalGlobals.ErrorLogPath), SharedServices.ConnectionString)
+        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.WriteTextFile(String.Format(My.Resources.Auxiliares.logConsulta, FiscalGlobals.ErrorLogPath), SharedServices.ConnectionString)
 
         Dim oClie As CydeTra.cClient = SharedServices.ConnectorSecondary.Objeto(Of CydeTra.cClient)(SharedServices.ConnectionString)
 
@@ -45,7 +45,7 @@ Public Class ADSAPSQL
     Public Shared Function getDetalles(oTran As CydeTra.cTransERP, oConfig As CydeTra.cConfig) As List(Of CydeTra.cItemTrans)
         Dim sNroUnicoC As String = String.Format(My.Resources.ADSAPSQL.formatNroUnicoC, oTran.NroUnico, oTran.CodUsua)
         SharedServices.ConnectionString = String.Format(My.Resources.ADSAPSQL.declareDetallesVarListarDetalleTransaccion, sNroUnicoC, sNroUnicoC)
-        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.txt(String.Format(My.Resources.Auxiliares.logDetalles, FiscalGlobals.ErrorLogPath), SharedServices.ConnectionString)
+        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.WriteTextFile(String.Format(My.Resources.Auxiliares.logDetalles, FiscalGlobals.ErrorLogPath), SharedServices.ConnectionString)
         Dim lItem As List(Of CydeTra.cItemTrans) = SharedServices.ConnectorSecondary.Listas(Of CydeTra.cItemTrans)(SharedServices.ConnectionString)
         Dim lItemFin As New List(Of CydeTra.cItemTrans)
         For Each cItem As CydeTra.cItemTrans In lItem
@@ -85,7 +85,7 @@ Public Class ADSAPSQL
     Public Shared Function getPagos(oTran As CydeTra.cTransERP) As CydeTra.cTransERP
         Dim sNroUnicoD As String = String.Format(My.Resources.ADSAPSQL.formatoNroUnicoD, oTran.NroUnico, oTran.CodUsua)
         SharedServices.ConnectionString = String.Format(My.Resources.ADSAPSQL.declarePagosVarListarPagos, sNroUnicoD, sNroUnicoD)
-        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.txt(String.Format(My.Resources.Auxiliares.logPagos, FiscalGlobals.ErrorLogPath), SharedServices.ConnectionString)
+        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.WriteTextFile(String.Format(My.Resources.Auxiliares.logPagos, FiscalGlobals.ErrorLogPath), SharedServices.ConnectionString)
         Return SharedServices.ConnectorSecondary.Objeto(Of CydeTra.cTransERP)(SharedServices.ConnectionString)
     End Function
 
@@ -100,7 +100,7 @@ Public Class ADSAPSQL
         End If
 
         SharedServices.ConnectionString = String.Format(My.Resources.ADSAPSQL.declareLisFacVarListarEncabezadoTransaccion, sFechaT, sNroUnicoC, sFechaT, sNroUnicoC)
-        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.txt(String.Format(My.Resources.Auxiliares.logEncabezados, FiscalGlobals.ErrorLogPath, sNroFactC), SharedServices.ConnectionString)
+        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.WriteTextFile(String.Format(My.Resources.Auxiliares.logEncabezados, FiscalGlobals.ErrorLogPath, sNroFactC), SharedServices.ConnectionString)
         Return SharedServices.ConnectorSecondary.Listas(Of CydeTra.cTransERP)(SharedServices.ConnectionString)
     End Function
 
@@ -116,7 +116,7 @@ Public Class ADSAPSQL
         'Detalles 
         Dim lItemsTrans As List(Of CydeTra.cItemTrans) = getDetalles(oTran, oConfig)
         'Articulos
-        Dim lItemsTax As List(Of CydeTra.TaxLine) = lItemsTransTolItemsTax(lItemsTrans)
+        Dim lItemsTax As List(Of CydeTra.cTax) = lItemsTransTolItemsTax(lItemsTrans)
         'Pagos
         Dim oPagos As CydeTra.cTransERP = getPagos(oTran)
 
@@ -143,7 +143,7 @@ Public Class ADSAPSQL
         End If
         oTran.CodEsta = My.Resources.Auxiliares.codEstablecimiento
 
-        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.txt(String.Format(My.Resources.Auxiliares.logObtenerDato, FiscalGlobals.ErrorLogPath), oTran.toJson)
+        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.WriteTextFile(String.Format(My.Resources.Auxiliares.logObtenerDato, FiscalGlobals.ErrorLogPath), oTran.toJson)
 
         Return oTran
 
@@ -183,8 +183,8 @@ Public Class ADSAPSQL
 
     End Function
 
-    Public Shared Function lItemsTransTolItemsTax(lItemsTrans As List(Of CydeTra.cItemTrans)) As List(Of CydeTra.TaxLine)
-        Dim lItemsTax As New List(Of CydeTra.TaxLine)
+    Public Shared Function lItemsTransTolItemsTax(lItemsTrans As List(Of CydeTra.cItemTrans)) As List(Of CydeTra.cTax)
+        Dim lItemsTax As New List(Of CydeTra.cTax)
         For Each oItem As CydeTra.cItemTrans In lItemsTrans
             If oItem.EsExento = 1 Then
                 Continue For
@@ -201,7 +201,7 @@ Public Class ADSAPSQL
                 Case Else : dPorcIva = 7
                     iTipoIva = 1
             End Select
-            Dim oIva As New CydeTra.TaxLine With {
+            Dim oIva As New CydeTra.cTax With {
             .CodSucu = My.Resources.Auxiliares.defCodSucu,
             .TipoFac = oItem.TipoFac,
             .NumeroD = oItem.Numerod,

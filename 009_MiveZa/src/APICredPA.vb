@@ -74,10 +74,10 @@ Public Class APICredPA
         If rstMJ.StatusCode = EmbeddedStrings.ReadString(110047) Then
             ' The cache is replaced only on success; on failure it keeps the previous list.
             oEncabezados = rstMJ.Content.toObj(Of List(Of cEncabezado))()
-            SharedServices.Logger.TXTLogJson(String.Format(EmbeddedStrings.ReadString(111041), oEncabezados.Count))
+            SharedServices.TextLogger.TXTLogJson(String.Format(EmbeddedStrings.ReadString(111041), oEncabezados.Count))
             Return oEncabezados.Select(Function(cd) New cTransERP With {.NumeroD = cd.Numero, .OTipo = cd.Tipo, .FechaE = cd.Fecha}).OrderBy(Function(mm) mm.NumeroD).ToList()
         Else
-            SharedServices.Logger.TXTLogJson(String.Format(EmbeddedStrings.ReadString(111128), rstMJ.StatusCode, rstMJ.StatusDescription))
+            SharedServices.TextLogger.TXTLogJson(String.Format(EmbeddedStrings.ReadString(111128), rstMJ.StatusCode, rstMJ.StatusDescription))
             Return New List(Of cTransERP)
 
         End If
@@ -93,7 +93,7 @@ Public Class APICredPA
         If rst.StatusCode = EmbeddedStrings.ReadString(111197) Then
             Return rst.Content.toObj(Of cToken)().session_auth
         Else
-            SharedServices.Logger.TXTLogJson(String.Format(EmbeddedStrings.ReadString(111204), rst.StatusCode, rst.StatusDescription))
+            SharedServices.TextLogger.TXTLogJson(String.Format(EmbeddedStrings.ReadString(111204), rst.StatusCode, rst.StatusDescription))
             Return ""
         End If
 
@@ -123,7 +123,7 @@ Public Class APICredPA
 }
 
         Dim rst = consumir(EmbeddedStrings.ReadString(110950), data, sToken)
-        SharedServices.Logger.TXTLogJson(String.Format(EmbeddedStrings.ReadString(111261), rst.StatusCode, rst.StatusDescription))
+        SharedServices.TextLogger.TXTLogJson(String.Format(EmbeddedStrings.ReadString(111261), rst.StatusCode, rst.StatusDescription))
         ' Always returns 0; the reply status is only logged.
         Return 0
     End Function

@@ -60,7 +60,7 @@ Public Class Comun
 
         ' Detalle
         Dim lIt As New List(Of cItemTrans)
-        Dim lTx As New List(Of TaxLine)
+        Dim lTx As New List(Of cTax)
         Dim nCant As Integer = 0
 
         For Each oDet As cDetalles In oEnc.Detalles
@@ -115,7 +115,7 @@ Public Class Comun
 
             ' Crear el Tax
             If bTieneTax Then
-                Dim oItTax As New TaxLine
+                Dim oItTax As New cTax
                 With oItTax
                     .CodSucu = "001"
                     .NroLinea = nCant

@@ -10,32 +10,32 @@ Public Class FiscalDataLoader
         Dim oTransERP = oTF.oTransERP
         Dim oConfig = oTF.oConfig
 
-        App.SharedServices.Logger.TXTLogJson($"Datos Adicionales {Now()} Factura : {oTransERP.NumeroD} Nro Control: {oTransERP.ONumero} Inicio")
+        App.SharedServices.TextLogger.TXTLogJson($"Datos Adicionales {Now()} Factura : {oTransERP.NumeroD} Nro Control: {oTransERP.ONumero} Inicio")
         oTransERP.oClient = SpoolerQueries.getClient(oTransERP)
-        App.SharedServices.Logger.TXTLogJson($"Datos Cliente {Now()}")
+        App.SharedServices.TextLogger.TXTLogJson($"Datos Cliente {Now()}")
         oTransERP.lItemsTrans = SpoolerQueries.getITEMFAC(oTransERP)
-        App.SharedServices.Logger.TXTLogJson($"Items de factura {Now()}")
+        App.SharedServices.TextLogger.TXTLogJson($"Items de factura {Now()}")
         oTransERP.lTAXES = SpoolerQueries.getSATAXVTA(oTransERP)
-        App.SharedServices.Logger.TXTLogJson($"Imp. por linea Encabezado {Now()}")
+        App.SharedServices.TextLogger.TXTLogJson($"Imp. por linea Encabezado {Now()}")
         oTransERP.lItemsTax = SpoolerQueries.getSATAXITF(oTransERP)
-        App.SharedServices.Logger.TXTLogJson($"Imp. por linea detalle {Now()}")
+        App.SharedServices.TextLogger.TXTLogJson($"Imp. por linea detalle {Now()}")
         oTransERP.lItemsSerials = SpoolerQueries.getSASEPRFAC(oTransERP)
-        App.SharedServices.Logger.TXTLogJson($"Serial de productos {Now()}")
+        App.SharedServices.TextLogger.TXTLogJson($"Serial de productos {Now()}")
         oTransERP.lPays = SpoolerQueries.getSAIPAVTA(oTF)
-        App.SharedServices.Logger.TXTLogJson($"Formas de pagos {Now()}")
+        App.SharedServices.TextLogger.TXTLogJson($"Formas de pagos {Now()}")
         oTransERP.oCompanyData = SpoolerQueries.getSACONF(oConfig.CodSucu)
-        App.SharedServices.Logger.TXTLogJson($"Datos de la empresa {Now()}")
+        App.SharedServices.TextLogger.TXTLogJson($"Datos de la empresa {Now()}")
         oTransERP.ImprimirMerchant = ADVPos.getTaSpVpos(oTransERP)
-        App.SharedServices.Logger.TXTLogJson($"Analizar Merchant {Now()}")
+        App.SharedServices.TextLogger.TXTLogJson($"Analizar Merchant {Now()}")
         If oTransERP.lPays.Count > 0 Then
-            App.SharedServices.Logger.TXTLogJson($"Analizar Formas de pagos (Vuelto) {oTransERP.lPays.Count}")
+            App.SharedServices.TextLogger.TXTLogJson($"Analizar Formas de pagos (Vuelto) {oTransERP.lPays.Count}")
             ' Only payments with a positive Factor move from CancelE to CancelT. For example,
             ' payments of 30 and 20 with Factor > 0 lower CancelE by 50 and raise CancelT by 50.
             Dim tPagos As Decimal = oTransERP.lPays.Where(Function(p) p.Factor > 0).Select(Function(p) p.PagoMonto).Sum()
 
             oTransERP.CancelE -= tPagos
             oTransERP.CancelT += tPagos
-            App.SharedServices.Logger.TXTLogJson($"Analizar Formas de pagos (Vuelto) {Extensiones.stNum(tPagos)}")
+            App.SharedServices.TextLogger.TXTLogJson($"Analizar Formas de pagos (Vuelto) {Extensiones.stNum(tPagos)}")
 
         End If
 
@@ -63,12 +63,12 @@ Public Class FiscalDataLoader
                     End If
                 Case "COL"
                     oTransERP.oClient = ADCOL.getSaclieColTransaccion(oTransERP.oClient)
-                    App.SharedServices.Logger.TXTLogJson($"Datos Adicionales Colombia {Now()}")
+                    App.SharedServices.TextLogger.TXTLogJson($"Datos Adicionales Colombia {Now()}")
 
                     If oTransERP.CancelI > 0 Then
 
                         Dim lRetenciones As List(Of CydeTra.cRetencion) = SpoolerQueries.getRetenciones(oTransERP)
-                        App.SharedServices.Logger.TXTLogJson($"Retenciones {Now()}")
+                        App.SharedServices.TextLogger.TXTLogJson($"Retenciones {Now()}")
 
                         If lRetenciones.Count > 0 Then
                             oTransERP.lRetenciones = lRetenciones
@@ -100,7 +100,7 @@ Public Class FiscalDataLoader
                         .oExoneracionClienteCR = CostaRicaDataAccess.getDatosExoneracionCR(oTransERP)
                     End With
 
-                    App.SharedServices.Logger.TXTLogJson($"Datos Adicionales Costa Rica {Now()}")
+                    App.SharedServices.TextLogger.TXTLogJson($"Datos Adicionales Costa Rica {Now()}")
 
                     oTransERP.oAdicionalesCR = oAdicionales
 
@@ -118,11 +118,11 @@ Public Class FiscalDataLoader
             ' The credit note's Notas10 is copied onto its reference to the original invoice.
             oReferencia.Notas10 = oTransERP.Notas10
             oTransERP.oReferencia = oReferencia
-            App.SharedServices.Logger.TXTLogJson($"Nota de Credito Reglones {Now()}")
+            App.SharedServices.TextLogger.TXTLogJson($"Nota de Credito Reglones {Now()}")
         End If
 
         oTF.oTransERP = oTransERP
-        App.SharedServices.Logger.TXTLogJson($"Datos Adicionales {Now()} fin")
+        App.SharedServices.TextLogger.TXTLogJson($"Datos Adicionales {Now()} fin")
 
         Return oTF
 

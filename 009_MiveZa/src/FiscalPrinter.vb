@@ -28,7 +28,7 @@ Public Class FiscalPrinter
                 .LImp = .LImp.Where(Function(p) p.act = True).ToList
 
                 Dim Resp As New cRespProv
-                Dim RespImp As New cRespItem("", 0)
+                Dim RespImp As cRespItem = cRespItem.ctr("", 0)
                 Dim RespFact As Boolean = False
 
                 ' Printing starts only on status "000" or the NAK marker. Any other status returns
@@ -59,7 +59,7 @@ Public Class FiscalPrinter
                     Resp.WSObjeto = LogPrinter
                     Return Resp
                 Else
-                    Return New cRespProv(Resp.Apertura, RespImp.Procesado, RespFact, RespImp, LogPrinter)
+                    Return cRespProv.ctr(Resp.Apertura, RespImp.Procesado, RespFact, RespImp, LogPrinter)
                 End If
             End With
 
@@ -99,7 +99,7 @@ Public Class FiscalPrinter
             End Select
 
             If Serial = "0" Then
-                Return New cRespProv(String.Format(resMensajes.Mensaje24, 0), FiscalGlobals.NoModel, "")
+                Return cRespProv.ctr(String.Format(resMensajes.Mensaje24, 0), FiscalGlobals.NoModel, "")
             Else
                 Return New cRespProv
             End If
@@ -208,7 +208,7 @@ Public Class FiscalPrinter
                 ' cancelled, the failing item's code and line are returned, and the remaining
                 ' items are skipped.
                 If Serial <> "0" Then
-                    Resp = New cRespItem(oItemTrans.CodItem, oItemTrans.NroLinea)
+                    Resp = cRespItem.ctr(oItemTrans.CodItem, oItemTrans.NroLinea)
                     Serial = PrinterApi.Cancelar(resMensajes.Mensaje499, resMensajes.Mensaje500)
                     Exit For
                 Else

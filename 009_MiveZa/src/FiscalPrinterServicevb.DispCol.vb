@@ -242,12 +242,12 @@ Public Class DispCol
             Dim col2 = 0
             ' A tax belongs to the item only when both line number and item code match; with no
             ' match aTax is empty.
-            Dim oImpuestos As List(Of TaxLine) =
+            Dim oImpuestos As List(Of cTax) =
                 cT.lItemsTax.Where(Function(x) x.NroLinea = oIT.NroLinea And x.CodItem = oIT.CodItem).ToList
             Dim aTax(oImpuestos.Count - 1) As felImpuesto
             Dim baseImpo As Decimal = 0
 
-            For Each oIMP As TaxLine In oImpuestos
+            For Each oIMP As cTax In oImpuestos
 
                 baseImpo = oIMP.TGravable
                 Dim codigoImpuesto As String = "01"
@@ -384,7 +384,7 @@ Public Class DispCol
     Private Shared Function getImpuestosCabeza(ByVal cT As cTransERP) As felImpuesto()
         Dim aTax(cT.lTAXES.Count - 1) As felImpuesto
         Dim col = 0
-        For Each oIMP As TaxLine In cT.lTAXES
+        For Each oIMP As cTax In cT.lTAXES
 
             Dim codigoImpuesto As String = "01"
             Dim isAutoRetenido = True

@@ -145,10 +145,10 @@ Public Class FrmAjusteIF
 
         dsg.oClient = oClient
         dsg.lItemsTrans = AumItemsDSG()
-        dsg.lItemsTax = New List(Of TaxLine)
+        dsg.lItemsTax = New List(Of cTax)
         ' The IGTF tax line is added to lTAXES only when its base is positive.
         If doFIGTF.Value > 0 Then
-            Dim itemTaxC As New TaxLine With {
+            Dim itemTaxC As New cTax With {
                .CodSucu = "00000",
                .TipoFac = dsg.TipoFac,
                .NumeroD = "",
@@ -157,7 +157,7 @@ Public Class FrmAjusteIF
                .MtoTax = oTAXES.TaxIGTF,
                .TGravable = CDec(doFIGTF.Value)
             }
-            dsg.lTAXES = New List(Of TaxLine) From {itemTaxC}
+            dsg.lTAXES = New List(Of cTax) From {itemTaxC}
         End If
 
         Return dsg

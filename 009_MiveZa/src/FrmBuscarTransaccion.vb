@@ -142,15 +142,15 @@ Public Class FrmBuscarTransaccion
             ' The audit export runs only for SAGE in audit mode. CLng fails on a non-numeric
             ' ONumero, and that failure lands in the Catch below.
             If Me.oConfig.oOtraFuenteDatos?.FuenteDatos = "SAGE" And App.FiscalGlobals.AuditEnabled Then
-                Dim lSage50Audit = SageOdbcGateway.getTotalApp_SAGE50Audit(CLng(Me.oTrans.ONumero))
-                Dim bJson As Boolean = App.SharedServices.Logger.Objetos2jsonFiles($"INFOADICI_SAGE{App.FiscalGlobals.ErrorLogPath}_{Me.oTrans.ONumero}", lSage50Audit)
+                Dim lSage50Audit = SageOdbcGateway.getGarnoVio_SAGE50Audit(CLng(Me.oTrans.ONumero))
+                Dim bJson As Boolean = App.SharedServices.TextLogger.Objetos2jsonFiles($"INFOADICI_SAGE{App.FiscalGlobals.ErrorLogPath}_{Me.oTrans.ONumero}", lSage50Audit)
             End If
 
             Dim bRet = App.FiscalGlobals.ProcessTransaction(oTA, False)
 
         Catch ex As Exception
             ' Errors are caught inside the worker, so RunWorkerCompleted never receives e.Error.
-            App.SharedServices.Logger.TXTLogJson($"{ex.Message}{vbCrLf}{ex.StackTrace}")
+            App.SharedServices.TextLogger.TXTLogJson($"{ex.Message}{vbCrLf}{ex.StackTrace}")
             Dim msgRet As MsgBoxResult = MsgBox(ex.Message, , $"Respuesta:ID:{App.FiscalGlobals.LastResponse}")
         End Try
 

@@ -266,8 +266,8 @@ Public Class FrmClientes
             ' This passes the same instance the form is editing, so unsaved changes are visible to
             ' FrmRetenciones. My.Forms reuses one default instance across opens.
             Dim osaClieCol As CydeTra.cClient = dgvClientes.SelectedRows(0).DataBoundItem
-            My.Forms.FrmRetenciones.oSaclieCol = osaClieCol
-            Dim iRes As DialogResult = My.Forms.FrmRetenciones.ShowDialog
+            My.Forms.FrmColClientesRetenciones.oSaclieCol = osaClieCol
+            Dim iRes As DialogResult = My.Forms.FrmColClientesRetenciones.ShowDialog
         End If
     End Sub
 End Class

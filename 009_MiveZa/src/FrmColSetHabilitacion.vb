@@ -15,7 +15,7 @@ Public Class FrmColSetHabilitacion
             ' each.
             TFVPCol.putDocumentosPruebas(Me.oConf, Me.iiFacturas.Value, Me.iiNotaCredito.Value, Me.iiNotaDebito.Value)
             msgResp = MsgBox("El conjunto de documentos para habilitación fue creado éxitosamente.", MsgBoxStyle.OkOnly, ProgramSettings.ProgramInfo.sNombre)
-            FrmMenuColombia.Close()
+            My.Forms.FrmConf.Close()
             Me.Close()
         End If
     End Sub
@@ -29,7 +29,7 @@ Public Class FrmColSetHabilitacion
         ' ms.
         Dim oToast As IntPtr = ToastNotification.Show(Me, sErrorMsg, 4000)
         Dim msgResp = MsgBox("Set de documentos para habilitación eliminado éxitosamente.", MsgBoxStyle.OkOnly, ProgramSettings.ProgramInfo.sNombre)
-        FrmMenuColombia.Close()
+        My.Forms.FrmConf.Close()
         Me.Close()
     End Sub
     Private Sub FrmColSetHabilitacion_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles MyBase.KeyPress

@@ -16,7 +16,7 @@ Public Class FrmControl
 
     Private Sub FrmControl_Closed(sender As Object, e As EventArgs) Handles Me.Closed
         ' Closing this panel also closes the main form.
-        MDIPrincipal.Close()
+        My.Forms.FrmPpal.Close()
     End Sub
 
     Private Sub FrmControl_Load(sender As Object, e As EventArgs) Handles Me.Load
@@ -27,7 +27,7 @@ Public Class FrmControl
     Private Sub FrmControl_SettingsButtonClick(sender As Object, e As EventArgs) Handles Me.SettingsButtonClick
         ' Periodic refresh stops here, and this form only starts it in Shown.
         Timer.Enabled = False
-        cFrmConfiguraciondePrinters.ShowDialog()
+        My.Forms.FrmConf.ShowDialog()
     End Sub
 
     Private Sub FrmControl_Shown(sender As Object, e As EventArgs) Handles Me.Shown
@@ -98,10 +98,10 @@ Public Class FrmControl
 
     Private Sub clickMTCaja(sender As Object, e As EventArgs)
         Dim mt As MetroTileItem = DirectCast(sender, MetroTileItem)
-        cFrmControldeDocumentos.sEstaCmd = mt.Name
+        My.Forms.FrmControlSend.sEstaCmd = mt.Name
         ' The document list gets the tile's color from the same five-color cycle.
-        cFrmControldeDocumentos.mtColor = mt.TileStyle.BackColor
-        Dim r = cFrmControldeDocumentos.ShowDialog
+        My.Forms.FrmControlSend.mtColor = mt.TileStyle.BackColor
+        Dim r = My.Forms.FrmControlSend.ShowDialog
     End Sub
 
     Private Sub Timer_Tick(sender As Object, e As EventArgs) Handles Timer.Tick

@@ -149,7 +149,7 @@ Public Class FrmExcel
 
         Catch ex As Exception
 
-            SharedServices.Logger.TXTLogJson($"Causa: {ex.Message} - {ex.StackTrace}")
+            SharedServices.TextLogger.TXTLogJson($"Causa: {ex.Message} - {ex.StackTrace}")
 
             MsgBox(ex.Message, MsgBoxStyle.OkOnly, $"Desde el Origen de datos del {FiscalGlobals.LastResponse}")
 

@@ -14,7 +14,7 @@ Public Class FrmIFTrans
     Private Sub Form2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         dtDesde.Value = Now()
         dtHasta.Value = Now()
-        ADHibrid.syncGarnoVio_IFTrans()
+        ADHibrid.syncTotalApp_IFTrans()
         listCab = New List(Of cCydeTra)
         ' An empty list still gives the grid its columns.
         bsHTrans.DataSource = getCabecera(listCab)
@@ -67,7 +67,7 @@ Public Class FrmIFTrans
     Private Sub btVer_Click(sender As Object, e As EventArgs) Handles btVer.Click
         ' Both pickers start at Now with their time part, so an unedited range covers a single
         ' instant.
-        listCab = ADIFTrans.getGarnoVio_IFTrans(dtDesde.Value, dtHasta.Value)
+        listCab = ADIFTrans.getTotalApp_IFTrans(dtDesde.Value, dtHasta.Value)
         ' listCab is replaced first because rebinding can raise SelectionChanged, which reads
         ' listCab.
         bsHTrans.DataSource = getCabecera(listCab)

@@ -100,7 +100,7 @@ Public Class FrmIGTF
             rta = True
             Me.Close()
         Else
-            StringResources.Loggers.TextLogger.TXTLogJson("Pago IGTF: " & rpta.ErrorMsg)
+            App.SharedServices.TextLogger.TXTLogJson("Pago IGTF: " & rpta.ErrorMsg)
             MsgBox(rpta.ErrorMsg, MsgBoxStyle.OkOnly, "Aviso")
         End If
     End Sub

@@ -66,7 +66,7 @@ Public Class FrmLogin
         If EsSp Or EsPri Then
             Me.Hide()
             SharedServices.TextLogger.TXTLogJson($"Inicia Sesion el Usuario, {txUsuario.Text.ToUpper}")
-            Dim ResDialog As DialogResult = MyServices.Forms.FrmPpal.ShowDialog
+            Dim ResDialog As DialogResult = My.Forms.FrmConf.ShowDialog
         Else
             Dim Message As String = "Usuario sin Acceso"
             Dim h As IntPtr = ToastNotification.Show(Me, Message, 3000)

@@ -62,7 +62,7 @@ Public Class FrmPanelActualizacion
 
     Private Sub btIFTrans_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btIFTrans.Click
         Dim DRes As DialogResult
-        DRes = My.Forms.FrmLog.ShowDialog
+        DRes = My.Forms.FrmIFTrans.ShowDialog
     End Sub
 
 #Region "APP INFO HOSTFORWEB"
@@ -86,8 +86,8 @@ Public Class FrmPanelActualizacion
     End Sub
     Private Sub btBajarUpdate_Click(sender As Object, e As EventArgs) Handles btBajarUpdate.Click
 
-        My.Settings.bUpdateApp = True
-        My.Settings.Save()
+        App.SettingsAccessor.Settings.bUpdateApp = True
+        App.SettingsAccessor.Settings.Save()
         btBajarUpdate.Enabled = False
         lbNuevaVersion.Text = "Bajando actualización..."
 
@@ -112,7 +112,7 @@ Public Class FrmPanelActualizacion
             Shell($"start {sDirPkg}", vbNormalFocus)
             Dim iVersionUpdate As Integer = Shell($"taskkill /f /im {App.FiscalGlobals.BaseDirectory}", vbNormalFocus)
 
-            My.Forms.FrmPrincipal.Close()
+            My.Forms.FrmPpal.Close()
         End If
 
     End Sub

@@ -55,4 +55,6 @@ Partial Class FrmPanelConfiguracion
     Friend WithEvents txCredencial10 As DevComponents.DotNetBar.Controls.TextBoxX
     Friend WithEvents LabelX4 As DevComponents.DotNetBar.LabelX
     Friend WithEvents iiDecimales As DevComponents.Editors.IntegerInput
+    ' The container the designer's components use (the English-named copy, frmPanelConfiguracion.vb, is left out of the build).
+    Private _components As System.ComponentModel.IContainer
 End Class

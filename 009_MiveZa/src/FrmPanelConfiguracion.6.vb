@@ -29,7 +29,7 @@ Partial Public Class FrmPanelConfiguracion
 
             Dim oImpsCod As New List(Of String)
             Dim lEst = CType(dgEstaciones.DataSource, List(Of cEstacion))
-            oImpsCod.AddRange(lEst.Where(Function(x) x.Use).Select(Function(d) d.id).ToList())
+            oImpsCod.AddRange(lEst.Where(Function(x) x.Act).Select(Function(d) d.Codigo).ToList())
 
 
             ' Venezuelan digital-printer providers ignore the station grid and always save the
@@ -47,7 +47,7 @@ Partial Public Class FrmPanelConfiguracion
             Next
             oConf = New cConfig With {
                     .Save = True,
-                    .BaseDatos = App.SharedServices.ConnectionParameters.DefaultDatabase,
+                    .BaseDatos = App.SharedServices.ConnectionParameters.db,
                     .CodPais = cbPais.SelectedValue,
                     .CodEsta = oImpsCod,
                     .CodFabricante = cbProveedorFiscal.SelectedValue,
@@ -272,12 +272,12 @@ Partial Public Class FrmPanelConfiguracion
     End Sub
 
     Private Sub OnSaveClicked(sender As Object, e As EventArgs) Handles btCrearPruebas.Click
-        My.Forms.FrmParametrosIniVen.oConf = _config
+        My.Forms.FrmColSetHabilitacion.oConf = _config
 
         ' The test-parameters form opens only after a saved config or once the COL additional
         ' fields check passes.
         If _config.Save Or ADCOL.getVerificarCamposAdicionales() Then
-            My.Forms.FrmParametrosIniVen.ShowDialog()
+            My.Forms.FrmColSetHabilitacion.ShowDialog()
         Else
             Dim ba = MsgBox("Debe configurar la maquina fiscal primero", vbExclamation, String.Format("{0} {1}", App.ProgramSettings.ProgramInfo.sNombre, App.FiscalGlobals.LastResponse))
         End If

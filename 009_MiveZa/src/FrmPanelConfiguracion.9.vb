@@ -128,12 +128,12 @@ Partial Public Class FrmPanelConfiguracion
                         ' Both shared fields are set before ShowDialog so the dialog opens with
                         ' this package. Several dropped packages open the dialog one after
                         ' another, each waiting for the previous one to close.
-                        FrmPanelInstalador.sRTM = x.FullName.ToString
-                        FrmPanelInstalador.oRTMInfo = x
+                        My.Forms.FrmCargarFormato.sRTM = x.FullName.ToString
+                        My.Forms.FrmCargarFormato.oRTMInfo = x
 
                         Debug.Print(x.FullName.ToString)
 
-                        FrmPanelInstalador.ShowDialog()
+                        My.Forms.FrmCargarFormato.ShowDialog()
 
                 End Select
             Next

@@ -28,7 +28,7 @@ Public Class FrmPpal
         Dim opt As MsgBoxResult = MsgBox("¿Realmente desea salir?", MsgBoxStyle.YesNo, $"{ProgramSettings.ProgramInfo.sNombre}-{FiscalGlobals.LastResponse}")
         If opt = MsgBoxResult.Yes Then
           PrinterDispatcher.ClosePrinter(oConfig)
-          MyServices.Forms.FrmLoader.Close()
+          My.Forms.frm_Splash.Close()
         Else
           e.Cancel = True
         End If
@@ -39,7 +39,7 @@ Public Class FrmPpal
       End If
     Else
       Dim sLimpiar As String = PrinterDispatcher.ClosePrinter(oConfig)
-      MyServices.Forms.FrmLoader.Close()
+      My.Forms.frm_Splash.Close()
     End If
   End Sub
 
@@ -106,7 +106,7 @@ Public Class FrmPpal
     Catch ex As Exception
       SharedServices.TextLogger.TXTLogJson($"{ex.Message}-{ex.StackTrace}")
       Dim sLimpiar = MsgBox($"Ocurrió un error al Validar Versión: {ex.Message}", MsgBoxStyle.OkOnly, $"{ProgramSettings.ProgramInfo.sNombre}-{FiscalGlobals.LastResponse}")
-      MyServices.Forms.FrmLoader.Close()
+      My.Forms.frm_Splash.Close()
     End Try
 
     Try : Me.btAdjuntos.Visible = False
@@ -166,7 +166,7 @@ Public Class FrmPpal
       ' When no configuration is saved, the configuration dialog runs modally, then the
       ' configuration is reloaded and the state is evaluated again.
       If Not oConfig.Save Then
-        MyServices.Forms.FrmConfiguracion.ShowDialog()
+        My.Forms.FrmConf.ShowDialog()
         oConfig = ConfigStore.LoadConfig()
         EstadoSpooler()
       End If
@@ -174,7 +174,7 @@ Public Class FrmPpal
       ' modally.
       If oConfig.EstaSuper Then
         Me.Hide()
-        MyServices.Forms.FrmMnuPpal.ShowDialog()
+        My.Forms.FrmControl.ShowDialog()
       End If
     Catch ex As Exception
       SharedServices.TextLogger.TXTLogJson($"{ex.Message} {ex.StackTrace}")
@@ -352,7 +352,7 @@ Public Class FrmPpal
     ' the counter then grows by 2. The reset therefore runs at most once in a matching minute, and
     ' the next match is two minutes later. Example: counter 8 matches minute 48, becomes 10, then
     ' matches at minute 50.
-    If Right(CStr(Me.contEstadoImpresora), 1) = Right(CStr(Now.Minute), 1) Then
+    If Strings.Right(CStr(Me.contEstadoImpresora), 1) = Strings.Right(CStr(Now.Minute), 1) Then
       ' bVFact is Nothing when oFactElec is Nothing, and an If on a Nothing Boolean? takes the
       ' False path. So the reset runs only with NoNotificarError set, at least one credential, and
       ' UsarOtraFuenteDatos False.
@@ -531,18 +531,18 @@ Public Class FrmPpal
                   ' i counts headers across all dropped files, so the numbering carries on from
                   ' one file to the next.
                   i += 1
-                  MyServices.Forms.FrmEnviarDocLote.oeConfig = oConfig
-                  MyServices.Forms.FrmEnviarDocLote.oFileInfo = oFile
-                  MyServices.Forms.FrmEnviarDocLote.sTipo = det.Tipo
-                  MyServices.Forms.FrmEnviarDocLote.sNumero = det.Numero
-                  MyServices.Forms.FrmEnviarDocLote.sTrans = $"Archivo '{i}' de {lsDocCol.Count}"
-                  Dim dr As DialogResult = MyServices.Forms.FrmEnviarDocLote.ShowDialog()
+                  My.Forms.FrmExcel.oeConfig = oConfig
+                  My.Forms.FrmExcel.oFileInfo = oFile
+                  My.Forms.FrmExcel.sTipo = det.Tipo
+                  My.Forms.FrmExcel.sNumero = det.Numero
+                  My.Forms.FrmExcel.sTrans = $"Archivo '{i}' de {lsDocCol.Count}"
+                  Dim dr As DialogResult = My.Forms.FrmExcel.ShowDialog()
                 Next : Continue For 'End File Loop
 
               Case "SQL"
-                MyServices.Forms.FrmEnviarDoc.oeConfig = oConfig
-                MyServices.Forms.FrmEnviarDoc.oFileInfo = oFile
-                Dim dr As DialogResult = MyServices.Forms.FrmEnviarDoc.ShowDialog()
+                My.Forms.FrmExcelZenlaFen.oeConfig = oConfig
+                My.Forms.FrmExcelZenlaFen.oFileInfo = oFile
+                Dim dr As DialogResult = My.Forms.FrmExcelZenlaFen.ShowDialog()
             End Select
             Continue For
         End Select
@@ -596,8 +596,8 @@ Public Class FrmPpal
     Select Case oConfig.CodFabricante
       ' For "01", FrmDevoPedido opens in place of the X report.
       Case "01"
-        MyServices.Forms.FrmDevoPedido.oaConfig = oConfig
-        MyServices.Forms.FrmDevoPedido.Show()
+        My.Forms.FrmReporteX.oaConfig = oConfig
+        My.Forms.FrmReporteX.Show()
         Return
     End Select
     Imprimir_RepX()
@@ -636,7 +636,7 @@ Public Class FrmPpal
   End Sub
 
   Private Sub btClientes_Click(sender As Object, e As EventArgs) Handles btClientes.Click
-    Dim dr As DialogResult = MyServices.Forms.FrmClientes.ShowDialog()
+    Dim dr As DialogResult = My.Forms.FrmClientes.ShowDialog()
   End Sub
 
   Private Sub lbDocumentosPendientes_Click(sender As Object, e As EventArgs) Handles lbDocumentosPendientes.Click
@@ -646,8 +646,8 @@ Public Class FrmPpal
   Private Sub lbEstacion_DoubleClick(sender As Object, e As EventArgs) Handles lbEstacion.DoubleClick
     If Me.btContinuar.Text = "Iniciar Spooler" Then
       If ModifierKeys = Keys.Control Then
-        MyServices.Forms.FrmLicencia.sNumeroP = Me.lbSerial.Text
-        MyServices.Forms.FrmLicencia.Show()
+        My.Forms.FrmAjusteIF.sNumeroP = Me.lbSerial.Text
+        My.Forms.FrmAjusteIF.Show()
       End If
     End If
   End Sub
@@ -717,8 +717,8 @@ Public Class FrmPpal
     Select Case e.KeyValue
       Case Keys.B
         If Me.btContinuar.Text = "Iniciar Spooler" And Not FiscalGlobals.IsTestMode Then
-          MyServices.Forms.FrmBuscarTransaccion.oConfig = oConfig
-          Dim dr As DialogResult = MyServices.Forms.FrmBuscarTransaccion.ShowDialog()
+          My.Forms.FrmBuscarTransaccion.oConfig = oConfig
+          Dim dr As DialogResult = My.Forms.FrmBuscarTransaccion.ShowDialog()
         End If
       Case Keys.C
         CargarSupervisar()
@@ -741,8 +741,8 @@ Public Class FrmPpal
         End If
       Case Keys.V
         If Me.btContinuar.Text = "Iniciar Spooler" And Not FiscalGlobals.IsTestMode Then
-          MyServices.Forms.FrmVerificarID.oAConf = oConfig
-          Dim dr As DialogResult = MyServices.Forms.FrmVerificarID.ShowDialog()
+          My.Forms.FrmVerificarID.oAConf = oConfig
+          Dim dr As DialogResult = My.Forms.FrmVerificarID.ShowDialog()
           Me.Cursor = Cursors.Default
         End If
     End Select
@@ -757,7 +757,7 @@ Public Class FrmPpal
       Dim sCerrar As String = PrinterDispatcher.ClosePrinter(oConfig)
       Timer.Enabled = False
       Me.btContinuar.Enabled = False
-      Dim dr As DialogResult = MyServices.Forms.FrmSupervisor.ShowDialog()
+      Dim dr As DialogResult = My.Forms.FrmLogin.ShowDialog()
       CambiarModo()
       oConfig = ConfigStore.LoadConfig()
       EstadoSpooler()
@@ -779,7 +779,7 @@ Public Class FrmPpal
       If Not oConfig.Save Then
         Me.lbEstado.Text = "Su Spooler no está ""Configurado"""
       Else
-        If oConfig.EstaSuper Then MyServices.Forms.FrmLoader.Close()
+        If oConfig.EstaSuper Then My.Forms.frm_Splash.Close()
         Me.lbEstacion.Text = oConfig.CodEstaSQL.deleteQuotes()
         If oConfig.UsarOtraFuenteDatos Then
           ' When oOtraFuenteDatos is Nothing the comparison yields Nothing and this block is
@@ -843,16 +843,16 @@ Public Class FrmPpal
     ' The dialog opens only when idle and enabled with at least one pending document. The refresh
     ' afterwards updates the count.
     If CInt(Me.lbDocumentosPendientes.Text) > 0 And Me.btContinuar.Text = "Iniciar Spooler" And Me.btContinuar.Enabled Then
-      MyServices.Forms.FrmCnsPendientes.oaConfig = oConfig
-      Dim iResul As DialogResult = MyServices.Forms.FrmCnsPendientes.ShowDialog()
+      My.Forms.FrmTransPendientes.oaConfig = oConfig
+      Dim iResul As DialogResult = My.Forms.FrmTransPendientes.ShowDialog()
       EnviarLISTAIVA()
     End If
   End Sub
 
   Private Sub btReImprimir_Click(sender As Object, e As EventArgs) Handles btReImprimir.Click
     If oConfig.ReImpTransaccion Then
-      MyServices.Forms.FrmReImpresion.oaConfig = oConfig
-      MyServices.Forms.FrmReImpresion.ShowDialog()
+      My.Forms.FrmReImprimir.oaConfig = oConfig
+      My.Forms.FrmReImprimir.ShowDialog()
     Else
       Dim msg = "Debe habilitar la opción en configuración ""Reimpresión de comprobantes activa""."
       Dim nt As IntPtr = ToastNotification.Show(Me, msg, 4000, eToastPosition.BottomCenter)
@@ -885,13 +885,13 @@ Public Class FrmPpal
   End Sub
 
   Private Sub btBuscarTransaccion_Click(sender As Object, e As EventArgs) Handles btBuscarTransaccion.Click
-    MyServices.Forms.FrmBuscarTransaccion.oConfig = oConfig
-    Dim dr As DialogResult = MyServices.Forms.FrmBuscarTransaccion.ShowDialog()
+    My.Forms.FrmBuscarTransaccion.oConfig = oConfig
+    Dim dr As DialogResult = My.Forms.FrmBuscarTransaccion.ShowDialog()
   End Sub
 
   Private Sub btVerificarID_Click(sender As Object, e As EventArgs) Handles btVerificarID.Click
-    MyServices.Forms.FrmVerificarID.oAConf = oConfig
-    Dim dr As DialogResult = MyServices.Forms.FrmVerificarID.ShowDialog()
+    My.Forms.FrmVerificarID.oAConf = oConfig
+    Dim dr As DialogResult = My.Forms.FrmVerificarID.ShowDialog()
   End Sub
 
   Private Sub btConectarQBO_Click(sender As Object, e As EventArgs) Handles btConectarQBO.Click

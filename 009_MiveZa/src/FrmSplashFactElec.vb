@@ -2,7 +2,7 @@ Imports App
 
 Public Class FrmSplashFactElec
     Private Sub Close_Form(sender As Object, e As EventArgs) Handles Tiempo.Tick
-        Dim oForm As Form = My.Forms.Window
+        Dim oForm As Form = My.Forms.FrmPpal
         oForm.Show()
         Me.Close()
     End Sub

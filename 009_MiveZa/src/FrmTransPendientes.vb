@@ -21,7 +21,7 @@ Public Class FrmTransPendientes
             fi.Delete()
         Next
 
-        lbStatus.Text = SharedServices.LicenseInfo.DatosCompletos
+        lbStatus.Text = SharedServices.LicenseResponse.DatosCompletos
         lbRespuestaError.Text = ""
         cargarGrid()
 
@@ -136,7 +136,7 @@ Public Class FrmTransPendientes
             Next
 
         Catch ex As Exception
-            SharedServices.Logger.TXTLogJson(String.Format("Metodo: bgw_DoWork Exception: '{0}' StackTrace: '{1}'", ex.Message, ex.StackTrace))
+            SharedServices.TextLogger.TXTLogJson(String.Format("Metodo: bgw_DoWork Exception: '{0}' StackTrace: '{1}'", ex.Message, ex.StackTrace))
             MsgBox(ex.Message, , String.Format("{0}", FiscalGlobals.LastResponse))
         End Try
     End Sub
@@ -275,7 +275,7 @@ Public Class FrmTransPendientes
         Dim sMensaje As String = String.Format("Desea realmente anular la Transaccion {0} {1}" & vbNewLine & "Intentos: {2}", loSD.Tipo, loSD.Numero, loSD.Intentos)
 
         ' DefaultButton2 makes No the default, so pressing Enter does not void.
-        Dim res As MsgBoxResult = MsgBox(sMensaje, MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, ProgramSettings.Session.sNombre)
+        Dim res As MsgBoxResult = MsgBox(sMensaje, MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, ProgramSettings.ProgramInfo.sNombre)
         If res = MsgBoxResult.Yes Then
 
 
@@ -333,7 +333,7 @@ Public Class FrmTransPendientes
     End Sub
 
     Private Sub FrmTransPendientes_Closed(sender As Object, e As EventArgs) Handles Me.Closed
-        My.Settings.sizeBuscar = Me.Size
+        App.SettingsAccessor.Settings.sizeBuscar = Me.Size
     End Sub
 
     Private Sub btnSalir_Click(sender As Object, e As EventArgs) Handles btnSalir.Click
@@ -347,12 +347,12 @@ Public Class FrmTransPendientes
 
             ' With no selected row the exception is swallowed and the dialog still opens, keeping
             ' whatever sCodClie already held.
-            FrmCliente.sCodClie = loSD.CodCliente
+            My.Forms.FrmClientes.sCodClie = loSD.CodCliente
 
         Catch ex As Exception
 
         End Try
-        FrmCliente.ShowDialog()
+        My.Forms.FrmClientes.ShowDialog()
     End Sub
 
     Private Sub lbRespuestaError_DoubleClick(sender As Object, e As EventArgs) Handles lbRespuestaError.DoubleClick
@@ -364,7 +364,7 @@ Public Class FrmTransPendientes
                 ' Example: Tipo "FACT" and Numero "A-0012" give
                 ' "{IniApp}documentoserp\A0012\FACT.pdf", so the folder is the number without
                 ' dashes and the file name is the type.
-                Dim sRuta As String = String.Format("{0}documentoserp\{2}\{1}.pdf", ProgramSettings.Session.IniApp, loSD.Tipo, loSD.Numero.Replace("-", ""))
+                Dim sRuta As String = String.Format("{0}documentoserp\{2}\{1}.pdf", ProgramSettings.ProgramInfo.IniApp, loSD.Tipo, loSD.Numero.Replace("-", ""))
 
                 Dim bExiste As Boolean = IO.File.Exists($"{FiscalGlobals.ErrorLogPath}{sRuta}")
                 Debug.Print(CStr(loSD.Numero))
@@ -375,7 +375,7 @@ Public Class FrmTransPendientes
                     Dim ADFTP As New TalteRex.Funciones.FTP()
                     ADFTP.upFTP(sRuta, FiscalGlobals.ErrorLogPath)
                 ElseIf Not bExiste And loSD.mensaje.ToString.Length > 0 Then
-                    MsgBox("Documento no encontrado errores de configuracion del documento a cargar en el servidor", , ProgramSettings.Session.sNombre)
+                    MsgBox("Documento no encontrado errores de configuracion del documento a cargar en el servidor", , ProgramSettings.ProgramInfo.sNombre)
                 End If
             End If
         Catch ex As Exception

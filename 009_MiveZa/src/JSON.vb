@@ -18,7 +18,7 @@ Public Class JSON
 
             Dim Archivo As String = (String.Format("{0}\AudFac\{1}_{2}_{3}.json", ErrorLogPath, ProgramInfo.IniApp, otrans.TipoFac, Serie))
 
-            TextLogger.txt(Archivo, JsonConvert.SerializeObject(oTF, Newtonsoft.Json.Formatting.Indented, New JsonSerializerSettings With {.NullValueHandling = Newtonsoft.Json.NullValueHandling.Ignore}))
+            TextLogger.WriteTextFile(Archivo, JsonConvert.SerializeObject(oTF, Newtonsoft.Json.Formatting.Indented, New JsonSerializerSettings With {.NullValueHandling = Newtonsoft.Json.NullValueHandling.Ignore}))
 
             If Left(My.Computer.Name, 6) = "Nornenia" Or AuditEnabled Then
 
@@ -28,7 +28,7 @@ Public Class JSON
                     ' Only dashes are removed here; when NumeroD holds just digits and dashes,
                     ' this name matches the transaction copy's name.
                     Archivo = (String.Format("{0}\AudFac\{1}_{2}_{3}.json", ErrorLogPath, ProgramInfo.IniApp, otrans.TipoFac, otrans.NumeroD.Replace("-", "")))
-                    TextLogger.txt(Archivo, JsonConvert.SerializeObject(obj, Newtonsoft.Json.Formatting.Indented, New JsonSerializerSettings With {.NullValueHandling = Newtonsoft.Json.NullValueHandling.Ignore}))
+                    TextLogger.WriteTextFile(Archivo, JsonConvert.SerializeObject(obj, Newtonsoft.Json.Formatting.Indented, New JsonSerializerSettings With {.NullValueHandling = Newtonsoft.Json.NullValueHandling.Ignore}))
                 End If
             End If
 

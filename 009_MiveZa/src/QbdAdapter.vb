@@ -445,7 +445,7 @@ Public Class QbdAdapter
                 Return lResNumerosIguales
             End If
         Else
-            SharedServices.Logger.TXTLogJson("No se encontro transacciones en QBD")
+            SharedServices.TextLogger.TXTLogJson("No se encontro transacciones en QBD")
         End If
 
 
@@ -554,7 +554,7 @@ Public Class QbdAdapter
             ' With auditing on, the combined response is written as JSON before conversion.
             If FiscalGlobals.AuditEnabled Then
                 Dim sQBDRes = oQuickbooksRS.toJson
-                SharedServices.Logger.WriteText($"QBD_{FiscalGlobals.ErrorLogPath}_Response.txt", sQBDRes)
+                SharedServices.TextLogger.WriteTextFile($"QBD_{FiscalGlobals.ErrorLogPath}_Response.txt", sQBDRes)
             End If
 
             oTrans = QBDToTrans(oQuickbooksRS, oAConfig)
@@ -593,7 +593,7 @@ Public Class QbdAdapter
                 sjson = sjson.Replace("@Count", "Count").Replace("@xmlns", "xmlns").Replace("@timeCreated", "TimeCreated").Replace("@timeModified", "TimeModified")
 
 
-                If FiscalGlobals.AuditEnabled Then SharedServices.Logger.WriteText($"QBDR_{FiscalGlobals.ErrorLogPath}_{sTabla}.txt", sjson)
+                If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.WriteTextFile($"QBDR_{FiscalGlobals.ErrorLogPath}_{sTabla}.txt", sjson)
                 Return sjson
 
             Else
@@ -605,7 +605,7 @@ Public Class QbdAdapter
             Dim sMensError = $"Error al obtener datos para la tabla {sTabla} de QBD: {ex.Message}"
             ' A failed host query (empty sTabla) is only logged and shows no message box.
             If sTabla <> "" Then MsgBox(sMensError, MsgBoxStyle.OkOnly, _ERROR)
-            SharedServices.Logger.TXTLogJson(sMensError)
+            SharedServices.TextLogger.TXTLogJson(sMensError)
             FiscalGlobals.IsTestMode = False
             Return ""
         Finally
@@ -619,7 +619,7 @@ Public Class QbdAdapter
                 End If
                 sessionManager.CloseConnection()
             Catch ex As Exception
-                SharedServices.Logger.TXTLogJson("Error al liberar recursos de Web Service: " & ex.Message)
+                SharedServices.TextLogger.TXTLogJson("Error al liberar recursos de Web Service: " & ex.Message)
             End Try
 
         End Try
@@ -630,7 +630,7 @@ Public Class QbdAdapter
     ''' trailing space. Other countries use the percentage: 10 gives 2, 15 gives 3, anything else
     ''' gives 1. Monto is percentage/100 × amount, so 7% of 200 is 14.
     ''' </summary>
-    Public Shared Function getItemTax(dAmount As Decimal, sCodtax As String, dTaxPercentage As Decimal, oAConf As cConfig) As TaxLine
+    Public Shared Function getItemTax(dAmount As Decimal, sCodtax As String, dTaxPercentage As Decimal, oAConf As cConfig) As cTax
         Dim sCodTaxs = ""
         Dim iTipoIVA = 1
 
@@ -660,7 +660,7 @@ Public Class QbdAdapter
 
         End Select
 
-        Dim oRes As New TaxLine With {.CodTaxs = sCodTaxs, .Monto = (dTaxPercentage / 100) * dAmount, .TipoIVA = iTipoIVA}
+        Dim oRes As New cTax With {.CodTaxs = sCodTaxs, .Monto = (dTaxPercentage / 100) * dAmount, .TipoIVA = iTipoIVA}
         Return oRes
 
     End Function
@@ -827,7 +827,7 @@ Public Class QbdAdapter
         End With
 
         Dim lItemsTrans As New List(Of cItemTrans)
-        Dim lTranTaxi As New List(Of TaxLine)
+        Dim lTranTaxi As New List(Of cTax)
         Dim iFila As Integer = 0
         For Each oQBDTranDtl1 As cInvoicelineret In oInvoiceret.lInvoiceLineRet
             iFila += 1
@@ -873,8 +873,8 @@ Public Class QbdAdapter
             If esExento Then
                 ' The rate and tax item name come from the invoice header, not from the line, so
                 ' every taxed line uses the same percentage.
-                Dim oTaxTran As TaxLine = getItemTax(oQBDTranDtl1.Amount, oInvoiceret.ItemSalesTaxRef.FullName, oInvoiceret.SalesTaxPercentage, oAConf)
-                Dim oTaxLinea As New TaxLine With {
+                Dim oTaxTran As cTax = getItemTax(oQBDTranDtl1.Amount, oInvoiceret.ItemSalesTaxRef.FullName, oInvoiceret.SalesTaxPercentage, oAConf)
+                Dim oTaxLinea As New cTax With {
                                            .CodSucu = tCO002,
                                            .TipoFac = sTipoTran,
                                            .NumeroD = sNumeroD,

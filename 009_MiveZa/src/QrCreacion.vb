@@ -10,7 +10,7 @@ Public Class QrCreacion
         Dim img As Bitmap = Qr.GetGraphic(6)
         Dim mst As IO.MemoryStream = New IO.MemoryStream()
         img.Save(mst, System.Drawing.Imaging.ImageFormat.Jpeg)
-        Return SpoolerQueries.putGarnoVio_SAFACT_Imagen(oV, mst)
+        Return SpoolerQueries.putTotalApp_SAFACT_Imagen(oV, mst)
     End Function
 
 End Class

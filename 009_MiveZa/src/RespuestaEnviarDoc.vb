@@ -32,12 +32,12 @@ Public Class NDBAuditError
         ' all earlier errors plus this one.
         Dim l As List(Of cAuditError) = getAuditError()
         l.Add(AE)
-        Dim rGM As Boolean = StringResources.Loggers.TextLogger.Objetos2jsonFiles(String.Format(StringResources.StringTable.ReadString(68478), StringResources.LogSettings.BaseDirectory), l)
+        Dim rGM As Boolean = App.SharedServices.TextLogger.Objetos2jsonFiles(String.Format(StringResources.StringTable.ReadString(68478), App.FiscalGlobals.BaseDirectory), l)
     End Sub
     Public Shared Function getAuditError() As List(Of cAuditError)
         Dim l As New List(Of cAuditError)
         ' This path must match the one putAuditError writes.
-        Dim file As String = String.Format(StringResources.StringTable.ReadString(68478), StringResources.LogSettings.BaseDirectory)
+        Dim file As String = String.Format(StringResources.StringTable.ReadString(68478), App.FiscalGlobals.BaseDirectory)
 
 
         ' A missing file yields an empty list.

@@ -2,6 +2,22 @@ Imports Newtonsoft.Json
 Imports TalteRex
 
 Public Class SELBERIX
+    ' The data-source values, as ADHibrid.getHDoc compares them. ADAPIEXPAN's and TransactionLoader's values are not
+    ' visible anywhere in the code (FiscalCatalog.getFuentesDatos reads them through hidden strings): each stands
+    ' under its adapter's name until they are.
+    Private Const cnASAlegra As String = "API_ALEGRA"
+    Private Const cnASAQBO As String = "API_QBO"
+    Private Const cnASIQBD As String = "API_QBD"
+    Private Const cnASADSAGESQL As String = "SAGE_ODBC"
+    Private Const cnASADSAPSQL As String = "SAPSQL"
+    Private Const cnASADHANAODBC As String = "HANAODBC"
+    Private Const cnASADOdoo As String = "API_ODOO"
+    Private Const cnASAExpan As String = "ADAPIEXPAN"
+    Private Const cnApiAppan As String = "APPAN"
+    Private Const cnApiCredPA As String = "PA_CREDIT"
+    Private Const cnASAMasterCont As String = "MASTERCONT"
+    Private Const cnIntegAMemas As String = "TransactionLoader"
+    Private Const cnASAZoho As String = "API_ZOHO"
 
     Public Shared Function getObtenerDatos(oTF As CydeTra.cCydeTra) As CydeTra.cCydeTra
         ' APICredPA is handed this incoming transaction, while every other source receives oTF.
@@ -71,7 +87,7 @@ Public Class SELBERIX
         ' When oFactElec is Nothing, the comparison is Nothing and this block is skipped.
         If oTF.oConfig.oFactElec?.Testeo = False Then
             ' A demo license that pulls from another data source is forced into test mode.
-            If App.SharedServices.LicenseInfo.IsDemo And oTF.oConfig.UsarOtraFuenteDatos Then
+            If App.SharedServices.LicenseResponse.IsDemo And oTF.oConfig.UsarOtraFuenteDatos Then
                 oTF.oConfig.oFactElec.Testeo = True
             End If
         End If

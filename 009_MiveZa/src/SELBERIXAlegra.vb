@@ -50,7 +50,7 @@ Public Class SELBERIXAlegra
             Dim l As cClient = JsonConvert.DeserializeObject(Of cClient)(response.Content)
             Return l
         Else
-            TextLogger.TXTLogJson(String.Format(StringTable.ReadString(110054), response.StatusCode, response.StatusDescription))
+            App.SharedServices.TextLogger.TXTLogJson(String.Format(StringTable.ReadString(110054), response.StatusCode, response.StatusDescription))
             Return New cClient
         End If
 
@@ -80,7 +80,7 @@ Public Class SELBERIXAlegra
                 lAlegra.AddRange(getTransacciones(oTran.Tipo, oTran.Numero, oConfig))
             End If
         Catch ex As Exception
-            TextLogger.TXTLogJson(String.Format(StringTable.ReadString(110123), ex.Message, ex.StackTrace))
+            App.SharedServices.TextLogger.TXTLogJson(String.Format(StringTable.ReadString(110123), ex.Message, ex.StackTrace))
         End Try
         Return AlegraToLTrans(lAlegra)
 
@@ -116,7 +116,7 @@ Public Class SELBERIXAlegra
             Dim l As List(Of cAlegraTrans) = JsonConvert.DeserializeObject(Of List(Of cAlegraTrans))(response.Content.Replace(StringTable.ReadString(110296), StringTable.ReadString(110311)))
             Return l
         Else
-            TextLogger.TXTLogJson(String.Format(StringTable.ReadString(110330), response.StatusCode, response.StatusDescription))
+            App.SharedServices.TextLogger.TXTLogJson(String.Format(StringTable.ReadString(110330), response.StatusCode, response.StatusDescription))
             Return New List(Of cAlegraTrans)
         End If
     End Function
@@ -247,8 +247,8 @@ Public Class SELBERIXAlegra
         End With
 
         Dim lItems As New List(Of cItemTrans)
-        Dim lImpuestos As New List(Of TaxLine)
-        Dim lImpuestosReten As New List(Of TaxLine)
+        Dim lImpuestos As New List(Of cTax)
+        Dim lImpuestosReten As New List(Of cTax)
 
         Dim iItem As Integer = 0
         ' items, and each item's tax list, must be non-null. An empty tax list marks the item
@@ -276,7 +276,7 @@ Public Class SELBERIXAlegra
             lItems.Add(oItemTrans)
             ' An item with several taxes produces one TaxLine per tax, all with the same NroLinea.
             For Each oTaxIt As AlegraTax In oItem.tax
-                Dim oTax As New TaxLine
+                Dim oTax As New cTax
                 With oTax
                     .CodSucu = StringTable.ReadString(110445)
                     .TipoFac = sTipo

@@ -636,8 +636,8 @@ Public Class SELBERIXOdoo
         End With
         Dim iConItem As Integer = 0
         Dim lItTran As New List(Of cItemTrans)
-        Dim lTaxTrans As New List(Of TaxLine)
-        Dim lTax As New List(Of TaxLine)
+        Dim lTaxTrans As New List(Of cTax)
+        Dim lTax As New List(Of cTax)
         ' Lines with this product name are not printed as items. They are summed as the IGTF
         ' amount below, using the same literal.
         For Each oIt In (From oM In lIt Where oM.product_id(1) <> "333430")
@@ -717,7 +717,7 @@ Public Class SELBERIXOdoo
                     End Select
 
                     If iOpcTax > 0 Then
-                        Dim oTax As New TaxLine
+                        Dim oTax As New cTax
                         With oTax
                             .CodSucu = "MAT"
                             .TipoFac = sTipFac

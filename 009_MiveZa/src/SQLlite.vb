@@ -11,45 +11,45 @@ Public Class SQLlite
     ''' Returns the first row with these ticks, or Nothing when none matches or when the query
     ''' failed.
     ''' </summary>
-    Public Shared Function getGarnoVio_IFTrans(ByRef iTicks As Long) As cGarnoVio_IFTrans
+    Public Shared Function getTotalApp_IFTrans(ByRef iTicks As Long) As cTotalApp_IFTrans
 
         Dim sQry As String = String.Format("SELECT * FROM GarnoVio_IFTrans WHERE FechaTicks = {0}", iTicks)
         Dim dt As DataTable = SQLlite.getTable(sQry)
-        Dim lista As List(Of cGarnoVio_IFTrans) = dt.toLista(Of cGarnoVio_IFTrans)
+        Dim lista As List(Of cTotalApp_IFTrans) = dt.toLista(Of cTotalApp_IFTrans)
 
-        Dim oresultado As cGarnoVio_IFTrans = lista.FirstOrDefault
+        Dim oresultado As cTotalApp_IFTrans = lista.FirstOrDefault
 
         Return oresultado
     End Function
     ''' <summary>
     ''' Newest first, because rows are sorted by FechaTicks in descending order.
     ''' </summary>
-    Public Shared Function getGarnoVio_IFTrans() As List(Of cGarnoVio_IFTrans)
+    Public Shared Function getTotalApp_IFTrans() As List(Of cTotalApp_IFTrans)
         Dim sQry As String = "SELECT * FROM GarnoVio_IFTrans order by FechaTicks DESC"
         Dim dt As DataTable = SQLlite.getTable(sQry)
-        Dim lista As List(Of cGarnoVio_IFTrans) = dt.toLista(Of cGarnoVio_IFTrans)
+        Dim lista As List(Of cTotalApp_IFTrans) = dt.toLista(Of cTotalApp_IFTrans)
 
         Return lista
     End Function
-    Public Shared Function getGarnoVio_IFTrans(ByRef lTicks As List(Of Long)) As List(Of cGarnoVio_IFTrans)
+    Public Shared Function getTotalApp_IFTrans(ByRef lTicks As List(Of Long)) As List(Of cTotalApp_IFTrans)
         ' Ticks are written into the query as plain integers, so {5, 7} becomes "in ( 5, 7 )".
         Dim sTicks As String = String.Join(", ", lTicks)
         Dim sQry As String = String.Format("SELECT * FROM GarnoVio_IFTrans WHERE FechaTicks in ( {0} )", sTicks)
         Dim dt As DataTable = SQLlite.getTable(sQry)
-        Dim lista As List(Of cGarnoVio_IFTrans) = dt.toLista(Of cGarnoVio_IFTrans)
+        Dim lista As List(Of cTotalApp_IFTrans) = dt.toLista(Of cTotalApp_IFTrans)
 
         Return lista
     End Function
 
 
-    Public Shared Function putGarnoVio_IFTrans(ByRef iTicks As Long, ByRef sEstacion As String, ByRef b64Json As String)
+    Public Shared Function putTotalApp_IFTrans(ByRef iTicks As Long, ByRef sEstacion As String, ByRef b64Json As String)
         Dim sQry As String = "INSERT INTO GarnoVio_IFTrans (FechaTicks, Estacion, Datos) VALUES (@FechaTicks, @Estacion, @Datos)"
         ' A null station or data value is stored as an empty string, not NULL. The result is the
         ' affected row count, or 0 on failure.
         Dim resultado As Object = SQLlite.Ejecutar(sQry, New SQLiteParameter("@FechaTicks", iTicks), New SQLiteParameter("@Estacion", If(sEstacion, "")), New SQLiteParameter("@Datos", If(b64Json, "")))
         Return resultado
     End Function
-    Public Shared Function putGarnoVio_IFTrans(ByRef oIFTrans As cGarnoVio_IFTrans)
+    Public Shared Function putTotalApp_IFTrans(ByRef oIFTrans As cTotalApp_IFTrans)
         Dim sQry As String = "INSERT INTO GarnoVio_IFTrans (FechaTicks, Estacion, Datos) VALUES (@FechaTicks, @Estacion, @Datos)"
         ' Stores the same null-to-empty values as the overload above.
         Dim resultado As Object = SQLlite.Ejecutar(sQry, New SQLiteParameter("@FechaTicks", oIFTrans.FechaTicks), New SQLiteParameter("@Estacion", If(oIFTrans.Estacion, "")), New SQLiteParameter("@Datos", If(oIFTrans.Datos, "")))

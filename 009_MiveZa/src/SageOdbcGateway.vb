@@ -52,7 +52,7 @@ Public Class SageOdbcGateway
     Public Shared Function getJobs(lSGDetalle As List(Of cSGDetalle), oConfig As CydeTra.cConfig)
         Dim iNumero As Integer = lSGDetalle.Max(Function(e) e.JobRecordNumber)
         SharedServices.ConnectionString = String.Format(My.Resources.getJobs(), iNumero)
-        Return getODBCtoTable(SharedServices.ConnectionString, My.Resources.ConexODBC_SAGE50, oConfig)(0)(0)
+        Return getODBCtoTable(SharedServices.ConnectionString, My.Resources.ConexODBC_SAGE50, oConfig).Rows(0)(0)
 
     End Function
 
@@ -188,7 +188,7 @@ Public Class SageOdbcGateway
         If FiscalGlobals.AuditEnabled Then
             ' This logs SharedServices.ConnectionString, so every caller assigns its query there
             ' before calling.
-            SharedServices.TextLogger.WriteText(String.Format(My.Resources.LogEncabezadoDebug, FiscalGlobals.ErrorLogPath, sODBC), SharedServices.ConnectionString)
+            SharedServices.TextLogger.WriteTextFile(String.Format(My.Resources.LogEncabezadoDebug, FiscalGlobals.ErrorLogPath, sODBC), SharedServices.ConnectionString)
         End If
 
         Try
@@ -204,7 +204,7 @@ Public Class SageOdbcGateway
 
         Catch ex As Exception
 
-            SharedServices.TextLogger.WriteText(String.Format(My.Resources.LogEncabezado, FiscalGlobals.ErrorLogPath, Now), sSQL)
+            SharedServices.TextLogger.WriteTextFile(String.Format(My.Resources.LogEncabezado, FiscalGlobals.ErrorLogPath, Now), sSQL)
             Dim dlgResu As DialogResult = MessageBox.Show(My.Resources.LogEncabezadoConsultaODBC & ex.Message)
             Return New DataTable
 
@@ -729,8 +729,8 @@ Public Class SageOdbcGateway
         ' from. Otherwise the code stays the item ID.
         Dim iDigito As String = If(sFacturaTax.Length > 6, Mid(sPrefix, 7, 1), 0)
         Dim lTransItem As New List(Of CydeTra.cItemTrans)
-        Dim lTaxes As New List(Of CydeTra.TaxLine)
-        Dim lTaxesIVA As New List(Of CydeTra.TaxLine)
+        Dim lTaxes As New List(Of CydeTra.cTax)
+        Dim lTaxesIVA As New List(Of CydeTra.cTax)
 
         Dim contadorIte As Integer = 0
 
@@ -864,7 +864,7 @@ Public Class SageOdbcGateway
 
                 End Select
 
-                Dim oTax As New CydeTra.TaxLine
+                Dim oTax As New CydeTra.cTax
                 With oTax
                     .CodSucu = My.Resources.CodSucursal
                     .TipoFac = sTD
@@ -963,7 +963,7 @@ Public Class SageOdbcGateway
 
             If IsNumeric(oCliente.Fax) AndAlso CInt(oCliente.Fax) > 0 Then
 
-                Dim sumTax As Decimal = lTaxesIVA.Sum(Function(e As CydeTra.TaxLine) e.Monto)
+                Dim sumTax As Decimal = lTaxesIVA.Sum(Function(e As CydeTra.cTax) e.Monto)
                 oPayment = cPagoSAGE(oCliente.Fax, sumTax)
             End If
 

@@ -155,21 +155,21 @@ Public Class SpoolerQueries
     End Function
 
     ''' <summary>Devuelve una lista de Taxes asociada al renglon de una factura</summary>
-    Public Shared Function getSATAXITF(oTrERP As cTransERP) As List(Of TaxLine)
-        If oTrERP.MontoImp = 0 Then Return New List(Of TaxLine)
+    Public Shared Function getSATAXITF(oTrERP As cTransERP) As List(Of cTax)
+        If oTrERP.MontoImp = 0 Then Return New List(Of cTax)
         ConnectionString = $"SELECT TAX_CODI as CodTaxs, TAX_DESC as Descrip , TAX_PORC as Porcentaje, TAX_BASE as BaseImpo, TAX_MONT as Monto, TAX_NUME as Renglon 
                 FROM  SATAXITF 
                 WHERE CodSucu = '{oTrERP.CodSucu}' and TipoFac = '{oTrERP.TipoFac}' and numerod = '{oTrERP.NumeroD}' "
-        Return ConnectorPrimary.Listas(Of TaxLine)(ConnectionString)
+        Return ConnectorPrimary.Listas(Of cTax)(ConnectionString)
     End Function
 
     ''' <summary>Devuelve una lista de Taxes asociada a la transaccion de Venta</summary>
-    Public Shared Function getSATAXVTA(oTrERP As cTransERP) As List(Of TaxLine)
-        If oTrERP.MontoImp = 0 Then Return New List(Of TaxLine)
+    Public Shared Function getSATAXVTA(oTrERP As cTransERP) As List(Of cTax)
+        If oTrERP.MontoImp = 0 Then Return New List(Of cTax)
         ConnectionString = $"SELECT TAXVTA_CODI as CodTaxs, TAXVTA_DESC as Descrip,TAXVTA_PORC as Porcentaje, TAXVTA_BASE as BaseImpo, TAXVTA_MONT as Monto, TAXVTA_NUME as Renglon 
                 FROM  SATAXVTA 
                 WHERE CodSucu = '{oTrERP.CodSucu}' and TipoFac = '{oTrERP.TipoFac}' and numerod = '{oTrERP.NumeroD}' "
-        Return ConnectorPrimary.Listas(Of TaxLine)(ConnectionString)
+        Return ConnectorPrimary.Listas(Of cTax)(ConnectionString)
     End Function
 
     ''' <summary>Devuelve una lista de Items asociada a una factura</summary>
@@ -496,7 +496,7 @@ Public Class SpoolerQueries
                 AND {sSIFW} {sDocsHoy} {sFEIniciada}
                 ORDER BY SAFACT.CodTUsua {sPagosT}, SAFACT.NumeroD "
         If FiscalGlobals.AuditEnabled And oTrERP.Numero.Length = 0 Then
-            TextLogger.WriteText($"{FiscalGlobals.ErrorLogPath}{DB.LEER_TRANSACCIONES}", ConnectionString)
+            TextLogger.WriteTextFile($"{FiscalGlobals.ErrorLogPath}{DB.LEER_TRANSACCIONES}", ConnectionString)
         End If
         Dim liTRans = ConnectorPrimary.Listas(Of cTransERP)(ConnectionString)
         Return (From o As cTransERP In liTRans Order By o.NroUnico).ToList
@@ -832,7 +832,7 @@ Public Class SpoolerQueries
         TextLogger.TXTLogJson($"putTotalApp_SAFACT_Imagen: El Valor de Apps Numero{oVn.NroUnico} SE GRABARA EN Apps ")
         ConnectionString = $"Update Apps set Image04 = null where nrounico = {oVn.NroUnico} "
         ConnectorPrimary.Ejecutar(ConnectionString)
-        Using oSQLCon As New SqlClient.SqlConnection(String.Format(DB.ConexionNW, ConnectionParameters.server, ConnectionParameters.DefaultDatabase, ConnectionParameters.pass, ConnectionParameters.user))
+        Using oSQLCon As New SqlClient.SqlConnection(String.Format(DB.ConexionNW, ConnectionParameters.server, ConnectionParameters.db, ConnectionParameters.pass, ConnectionParameters.user))
             Dim oSQLCmd As SqlClient.SqlCommand
             If oVn.NroUnico = 0 Then
                 ConnectionString = $"select * from safact where codsucu = '{oVn.CodSucu}' and tipoFac = '{oVn.TipoFac}' and numerod = '{oVn.NumeroD}' "
@@ -925,7 +925,7 @@ Public Class SpoolerQueries
             Dim Codigo As String
             ConnectionString = "SELECT * FROM CORREL"
             Dim Corre As DataTable = ConnectorPrimary.Tabla(ConnectionString)
-            Dim liCorrel = (From Co As DataRow In Corre.Rows Select Co(0).ToString).ToList
+            Dim liCorrel = (From Co As DataRow In Corre.Rows Select Correl = Co(0).ToString).ToList
             Dim sInsertUPaPais As String = "", sInsertUPdept As String = ""
             ConnectionString = $"UPDATE CLIENMUNIC SET DESCRIP='N/D', DESCRIP1='N/D', zipcode = '00000' WHERE CODMUNIC = '{ID3Adic}' and codpais = '{sCodPais}'"
             If liCorrel.Count = 0 Then ConnectionString = $"INSERT INTO CLIENMUNIC (CODMUNIC, DESCRIP, DESCRIP1, ZIPCODE, CODPAIS) VALUES ('{ID3Adic}', 'N/D', 'N/D', '00000', '{sCodPais}')"
@@ -1049,7 +1049,7 @@ Public Class SpoolerQueries
     Public Shared Function getPrefijos(C As cConfig) As List(Of String)
         ConnectionString = $"select Correl_Prefij as Prefijo from CORRELSIS where CODSUCU = '{C.CodSucu}' "
         Dim oT As DataTable = ConnectorPrimary.Tabla(ConnectionString)
-        Dim liP As List(Of String) = (From pr As DataRow In oT.AsEnumerable Select pr.Item("Prefijo").ToString()).ToList
+        Dim liP As List(Of String) = (From pr As DataRow In oT.AsEnumerable Select Prefijo = pr.Item("Prefijo").ToString()).ToList
         Return liP
     End Function
 

@@ -52,7 +52,7 @@ Public Class TransactionAdjuster
         Next
         oVn.lItemsTrans = lItemsTrans
         'Actualizar valores de Impuestos
-        Dim lItemsTax = New List(Of TaxLine)
+        Dim lItemsTax = New List(Of cTax)
         For Each oLn In oVn.lTAXES
             With oLn
                 .Monto /= oVn.Factor
@@ -63,7 +63,7 @@ Public Class TransactionAdjuster
         oVn.lTAXES = lItemsTax
 
         'Actualizar valores de Impuestos por linea
-        lItemsTax = New List(Of TaxLine)
+        lItemsTax = New List(Of cTax)
         For Each oLn In oVn.lItemsTax
             With oLn
                 .Monto /= oVn.Factor
@@ -118,10 +118,10 @@ Public Class TransactionAdjuster
         oTrERP.lPays = lPays
 
         '...Actualizar valores de IMPUESTOS
-        Dim lItemsTax = New List(Of TaxLine)
+        Dim lItemsTax = New List(Of cTax)
         ' A missing tax list is replaced by an empty one so the loop below can run.
         If oTrERP.lTAXES Is Nothing Then
-            oTrERP.lTAXES = New List(Of TaxLine)
+            oTrERP.lTAXES = New List(Of cTax)
         End If
         For Each oLn In oTrERP.lTAXES
             With oLn
@@ -164,7 +164,7 @@ Public Class TransactionAdjuster
             PorctDescuento = If(.Descuentos > 0, (.Descuentos * 100) / (MtoOItems), 0D)
             ' For TipoCli 99 the per-line taxes are kept as received and only grouped below.
             If .oClient.TipoCli <> 99 Then
-                Dim lItemsTaxs As New List(Of TaxLine)
+                Dim lItemsTaxs As New List(Of cTax)
                 For Each oTax In .lItemsTax
                     Dim oItemsTax = .lItemsTrans.Where(Function(a) a.NroLinea = oTax.NroLinea).ToList
                     ' A tax entry whose NroLinea matches no item is left out of the rebuilt list.
@@ -205,13 +205,13 @@ Public Class TransactionAdjuster
             Dim lTaxes = (From oTax In .lItemsTax Where oTax.EsPorct = 1
                            Group By oTax.CodSucu, oTax.TipoFac, oTax.NumeroD, oTax.CodTaxs, oTax.TipoIVA, oTax.EsPorct, oTax.MtoTax, oTax.MtoTasa
                            Into Group
-                               Select New TaxLine With {.CodSucu = CodSucu, .TipoFac = TipoFac, .NumeroD = NumeroD, .CodTaxs = CodTaxs, .TipoIVA = TipoIVA,
+                               Select New cTax With {.CodSucu = CodSucu, .TipoFac = TipoFac, .NumeroD = NumeroD, .CodTaxs = CodTaxs, .TipoIVA = TipoIVA,
                                .EsPorct = EsPorct, .MtoTax = MtoTax, .MtoTasa = MtoTasa,
                                .TGravable = Group.Sum(Function(s) s.TGravable), .Monto = Group.Sum(Function(s) s.Monto)}).ToList
             Dim lTaxes2 = (From oTax In .lItemsTax Where oTax.EsPorct = 0
                            Group By oTax.CodSucu, oTax.TipoFac, oTax.NumeroD, oTax.CodTaxs, oTax.TipoIVA, oTax.EsPorct, oTax.MtoTax, oTax.MtoTasa
                            Into Group
-                               Select New TaxLine With {.CodSucu = CodSucu, .TipoFac = TipoFac, .NumeroD = NumeroD, .CodTaxs = CodTaxs, .TipoIVA = TipoIVA,
+                               Select New cTax With {.CodSucu = CodSucu, .TipoFac = TipoFac, .NumeroD = NumeroD, .CodTaxs = CodTaxs, .TipoIVA = TipoIVA,
                                .EsPorct = EsPorct, .MtoTax = MtoTax, .MtoTasa = MtoTasa,
                                .TGravable = Group.Sum(Function(s) s.TGravable), .Monto = Group.Sum(Function(s) s.Monto)}).ToList
             lTaxes.AddRange(lTaxes2)

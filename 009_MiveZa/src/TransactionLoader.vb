@@ -128,7 +128,7 @@ Public Class TransactionLoader
             Dim lDItems = lData.Where(Function(j) j.OrdenC = sOC).ToList
 
             Dim lItems As New List(Of cItemTrans)
-            Dim lTax As New List(Of TaxLine)
+            Dim lTax As New List(Of cTax)
 
             ' Line numbers restart at 1 for each order and tie each TaxLine to its item.
             Dim iNroLinea As Integer = 0
@@ -191,7 +191,7 @@ Public Class TransactionLoader
                 lItems.Add(oItem)
 
                 If bEsIVA Then
-                    Dim oTAX As New TaxLine With
+                    Dim oTAX As New cTax With
                     {
                         .CodSucu = "00001",
                         .NroLinea = iNroLinea,

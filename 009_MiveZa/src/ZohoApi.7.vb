@@ -119,7 +119,7 @@ Partial Public Class ZohoApi
         Public Property contact_category As String
         Public Property tax_treatment As String
         Public Property tax_rounding As String
-        Public Property taxes As List(Of TaxInfo)
+        Public Property taxes As List(Of cTaxZoho)
         Public Property tds_calculation_type As String
         Public Property can_send_invoice_sms As Boolean
         Public Property payment_expected_date As String

@@ -50,7 +50,7 @@ Partial Public Class ZohoApi
             Dim oResponse = rc.Execute(request)
             ' The token response body is left out of the log, so the access token never reaches
             ' the audit file.
-            If App.FiscalGlobals.AuditEnabled Then App.SharedServices.TextLogger.WriteText($"Retorno {App.FiscalGlobals.ErrorLogPath} Request: {sMethod}  => {oResponse.StatusCode}", If(sMethod = "getToken", "", oResponse.Content))
+            If App.FiscalGlobals.AuditEnabled Then App.SharedServices.TextLogger.WriteTextFile($"Retorno {App.FiscalGlobals.ErrorLogPath} Request: {sMethod}  => {oResponse.StatusCode}", If(sMethod = "getToken", "", oResponse.Content))
             ' Content is rewritten here before any caller parses it, so every caller sees the
             ' replaced text.
             Return New cRestResponse With {.StatusCode = oResponse.StatusCode, .Content = oResponse.Content.Replace("creditnotes?", "invoices?").Replace(zDecrypt("LQNmaxpz"), zDecrypt("IiQ=")), .StatusDescription = oResponse.StatusDescription}
@@ -224,9 +224,9 @@ Partial Public Class ZohoApi
             .Notas10 = lNotas.lGetValue(9)
         End With
         Dim lItemT As New List(Of CydeTra.cItemTrans)
-        Dim lTaxes As New List(Of CydeTra.TaxLine)
+        Dim lTaxes As New List(Of CydeTra.cTax)
         Dim n As Integer = 0
-        Dim lTaxItems As New List(Of CydeTra.TaxLine)
+        Dim lTaxItems As New List(Of CydeTra.cTax)
         For Each item In oDato.line_items
             n += 1
             Dim oIT As New CydeTra.cItemTrans
@@ -276,7 +276,7 @@ Partial Public Class ZohoApi
                     Dim sCodImp = zDecrypt("Kz4=")
 
                     If iTipoIVA >= 0 Then
-                        Dim oTax As New CydeTra.TaxLine
+                        Dim oTax As New CydeTra.cTax
                         With oTax
                             .CodSucu = zDecrypt("LTJn")
                             .TipoFac = sTipo

@@ -101,7 +101,7 @@ Partial Public Class ZohoApi
         Private _customerName As String
         Private _companyName As String
         Private _companyId As String
-        Private _taxes3 As List(Of TaxInfo)
+        Private _taxes3 As List(Of cTaxZoho)
         Private _deliveryNote As String
         Private _isEmailEnabled As Boolean
         Private _ownerName As String

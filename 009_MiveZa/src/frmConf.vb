@@ -14,9 +14,9 @@ Public Class FrmConf
         ' The withholding clients entry stays hidden unless the stored configuration enables it.
         SideNavClientesRet.Visible = ConfigStore.LoadConfig().ClietesReten
 
-        CType(MyServices.Forms.FormSeguridad, Form).Close()
+        CType(My.Forms.FrmLogin, Form).Close()
 
-        CargaForm(SideNavPanelConfiguracion, MyServices.Forms.FormConfiguracion)
+        CargaForm(SideNavPanelConfiguracion, My.Forms.FrmPanelConfiguracion)
 
     End Sub
 
@@ -25,14 +25,14 @@ Public Class FrmConf
         ' Matches designer item names; the Configuracion panel is filled once in Load, not here.
         Select Case SideNav1.SelectedItem.Name
             Case "SideNavActualizacion"
-                CType(MyServices.Forms.FormActualizacion, Form).Close()
-                CargaForm(SideNavPanelActualizacion, MyServices.Forms.FormActualizacion)
+                CType(My.Forms.FrmPanelActualizacion, Form).Close()
+                CargaForm(SideNavPanelActualizacion, My.Forms.FrmPanelActualizacion)
             Case "SideNavMetodosPagos"
-                CType(MyServices.Forms.FormMetodosPago, Form).Close()
-                CargaForm(SideNavPanelMetodosPago, MyServices.Forms.FormMetodosPago)
+                CType(My.Forms.FrmPanelMetodosPagos, Form).Close()
+                CargaForm(SideNavPanelMetodosPago, My.Forms.FrmPanelMetodosPagos)
             Case "SideNavClientesRet"
-                CType(MyServices.Forms.FormClientesRet, Form).Close()
-                CargaForm(SideNavPanelClientesRet, MyServices.Forms.FormClientesRet)
+                CType(My.Forms.FrmPanelClientesTipoReten, Form).Close()
+                CargaForm(SideNavPanelClientesRet, My.Forms.FrmPanelClientesTipoReten)
         End Select
 
 
@@ -56,7 +56,7 @@ Public Class FrmConf
             Formulario.Show()         'Arrancamos
         Catch ex As Exception
             ' Errors are only logged; the panel was already cleared, so it stays empty.
-            SharedServices.Logger.TXTLogJson(String.Format("Error : {0} {1}", ex.Message, ex.StackTrace))
+            SharedServices.TextLogger.TXTLogJson(String.Format("Error : {0} {1}", ex.Message, ex.StackTrace))
         End Try
 
     End Sub

@@ -236,7 +236,7 @@ Public Class misFact
                             Dim sNota = String.Format("VERIFICAR STATUS {0} EN LA BASE DE CONOCIMIENTO.", oStatus.DocumentStatus)
                             sRes = sRes & String.Format("{0}/{1}", sNota, vbCrLf)
                             ' Unlisted status codes are logged so they can be looked up later.
-                            StringResources.Loggers.TextLogger.TXTLogJson(sNota)
+                            App.SharedServices.TextLogger.TXTLogJson(sNota)
                             oResp.EnEspera = True
                             oResp.EsError = False
                     End Select
@@ -572,7 +572,7 @@ Public Class misFact
                 'Impuestos
                 Dim oTaxes As New List(Of cTaxesinformation)
                 ' Tax lines are matched to the item by both line number and item code.
-                For Each oT As TaxLine In oTran.lItemsTax.Where(Function(oX) oX.NroLinea = oTItem.NroLinea And oX.CodItem = oTItem.CodItem)
+                For Each oT As cTax In oTran.lItemsTax.Where(Function(oX) oX.NroLinea = oTItem.NroLinea And oX.CodItem = oTItem.CodItem)
                     Dim sTAX = "01"
                     Dim nBase As Decimal = oT.TGravable
                     Dim nIVA = oT.MtoTax 'iva seleccionado {12, 19, 5)
@@ -664,7 +664,7 @@ Public Class misFact
     End Function
     Private Shared Function getInvoicetaxtotal(ByVal oTran As cTransERP) As List(Of cInvoicetaxtotal)
         Dim oTotalTaxes As New List(Of cInvoicetaxtotal)
-        For Each oT As TaxLine In oTran.lTAXES
+        For Each oT As cTax In oTran.lTAXES
             Dim sTAX = "01"
             Dim nBase = oT.TGravable
             Dim nIVA = oT.MtoTax 'iva seleccionado {12, 19, 5)

@@ -1,10 +1,12 @@
 Imports Licensing
 
 Namespace CYRILIO
+#If False Then ' LicenseType stands twice, identically: the build uses the copy in cClases.vb.
 Public Class LicenseType
     Public Property Id As String
     Public Property Descrip As String
 End Class
+#End If
 
 Public Class cRespLicencia
     Public Property Country As String
@@ -128,6 +130,40 @@ Public Class DataAccess
         Dim dt As DataTable = Database.QueryTable(Database.Sql, False)
         Database.DeleteTableData(StringTable.GetString(38677))
         Return Database.BulkInsertRows(StringTable.GetString(40730), dt, True)
+    End Function
+
+    ''' <summary>
+    ''' Writes the SAZDATA fields the settings form edits; inserts the row when there is none yet.
+    ''' </summary>
+    Public Shared Function putSAZDATA(d As SAZDATA) As Integer
+        Dim p As New Dictionary(Of String, Object) From {{"@Name", d.Name}, {"@Direc", d.Direc}, {"@TaxId", d.TaxId}, {"@Remoto", d.Remoto},
+            {"@Sucu", d.Sucu}, {"@URL", d.URL}, {"@UserR", d.UserR}, {"@Pass", d.Pass}}
+        Dim n As Integer = ExecuteWithParameters("UPDATE SAZDATA SET Name = @Name, Direc = @Direc, TaxId = @TaxId, Remoto = @Remoto, Sucu = @Sucu, URL = @URL, UserR = @UserR, Pass = @Pass", p)
+        If n = 0 Then n = ExecuteWithParameters("INSERT INTO SAZDATA (Name, Direc, TaxId, Remoto, Sucu, URL, UserR, Pass) VALUES (@Name, @Direc, @TaxId, @Remoto, @Sucu, @URL, @UserR, @Pass)", p)
+        Return n
+    End Function
+
+    ''' <summary>
+    ''' Stores one Z report of the printer with this serial (the Z store the sales book reads).
+    ''' </summary>
+    Public Shared Function putZReport(serial As String, z As TfhkaNet.IF.VE.ReportData) As Integer
+        Dim p As New Dictionary(Of String, Object) From {{"@Serial", serial}, {"@NroZ", z.NumberOfLastZReport}, {"@FechaZ", z.ZReportDate},
+            {"@FreeSalesTax", z.FreeSalesTax}, {"@GeneralRate1Sale", z.GeneralRate1Sale}, {"@GeneralRate1Tax", z.GeneralRate1Tax},
+            {"@ReducedRate2Sale", z.ReducedRate2Sale}, {"@ReducedRate2Tax", z.ReducedRate2Tax}, {"@AdditionalRate3Sale", z.AdditionalRate3Sale},
+            {"@AdditionalRate3Tax", z.AdditionalRate3Tax}, {"@FreeTaxDevolution", z.FreeTaxDevolution}, {"@GeneralRateDevolution", z.GeneralRateDevolution},
+            {"@GeneralRateTaxDevolution", z.GeneralRateTaxDevolution}, {"@ReducedRateDevolution", z.ReducedRateDevolution},
+            {"@ReducedRateTaxDevolution", z.ReducedRateTaxDevolution}, {"@AdditionalRateDevolution", z.AdditionalRateDevolution},
+            {"@AdditionalRateTaxDevolution", z.AdditionalRateTaxDevolution}}
+        Return ExecuteWithParameters("INSERT INTO FPZRP (Serial, NroZ, FechaZ, FreeSalesTax, GeneralRate1Sale, GeneralRate1Tax, ReducedRate2Sale, ReducedRate2Tax, AdditionalRate3Sale, AdditionalRate3Tax, FreeTaxDevolution, GeneralRateDevolution, GeneralRateTaxDevolution, ReducedRateDevolution, ReducedRateTaxDevolution, AdditionalRateDevolution, AdditionalRateTaxDevolution) " &
+                                     "VALUES (@Serial, @NroZ, @FechaZ, @FreeSalesTax, @GeneralRate1Sale, @GeneralRate1Tax, @ReducedRate2Sale, @ReducedRate2Tax, @AdditionalRate3Sale, @AdditionalRate3Tax, @FreeTaxDevolution, @GeneralRateDevolution, @GeneralRateTaxDevolution, @ReducedRateDevolution, @ReducedRateTaxDevolution, @AdditionalRateDevolution, @AdditionalRateTaxDevolution)", p)
+    End Function
+
+    ''' <summary>
+    ''' Runs new SQL with its values as parameters on the connector the program already hands its work to
+    ''' (Conectar, which the connection settings point at the database).
+    ''' </summary>
+    Private Shared Function ExecuteWithParameters(sql As String, values As Dictionary(Of String, Object)) As Integer
+        Return CObj(SharedResources.Connection).Ejecutar(sql, values)
     End Function
 End Class
 Public Class cTransacionesLibrosAgrupadas

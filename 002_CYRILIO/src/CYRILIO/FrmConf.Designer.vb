@@ -335,6 +335,7 @@ Partial Class FrmConf
         Me.ReportTypeBox.ForeColor = System.Drawing.Color.Black
         Me.ReportTypeBox.FormattingEnabled = True
         Me.ReportTypeBox.ItemHeight = 17
+        Me.ReportTypeBox.Items.AddRange(New Object() {Me.ComboItem11, Me.ComboItem10})
         Me.ReportTypeBox.Location = New System.Drawing.Point(513, 2)
         Me.ReportTypeBox.Name = "ReportTypeBox"
         Me.ReportTypeBox.Size = New System.Drawing.Size(110, 23)

@@ -37,6 +37,10 @@ Public Class FrmConf
         txDirec.Text = AppState.SazDirectory
         txid3.Text = AppState.TaxId
         txSucu.Text = AppState.BranchCode
+        ReportTypeBox.SelectedIndex = If(AppState.RemoteMode < ReportTypeBox.Items.Count, AppState.RemoteMode, -1)
+        TXUrl.Text = AppState.ServerUrl
+        TxUsua.Text = AppState.ServerUser
+        TXPass.Text = AppState.ServerPassword
 
 
         cbPost.Items.Clear()
@@ -104,11 +108,9 @@ Public Class FrmConf
     Private Sub BtAcep_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAcep.Click
         If cbCasa.SelectedIndex <> -1 Or cbCasa.SelectedIndex = 2 Then
 
-            ' Eight fields joined by '|' in fixed order. A '|' typed into any text box would add a
-            ' field and shift the rest. The report type falls back to 0 when nothing is chosen.
-            Database.Sql = String.Format("{0}|{1}|{2}|{3}|{4}|{5}|{6}|{7}",
-                                       txDescrip.Text, Strings.Left(txDirec.Text, 120), txid3.Text.ToUpper, If(ReportTypeBox.SelectedIndex = -1, 0, ReportTypeBox.SelectedIndex), txSucu.Text, TXUrl.Text, TxUsua.Text, TXPass.Text)
-            Database.ExecuteCommand("", False)
+            ' The SAZDATA fields this form edits. The report type falls back to 0 when nothing is chosen.
+            DataAccess.putSAZDATA(New SAZDATA With {.Name = txDescrip.Text, .Direc = Strings.Left(txDirec.Text, 120), .TaxId = txid3.Text.ToUpper,
+                                  .Remoto = If(ReportTypeBox.SelectedIndex = -1, 0, ReportTypeBox.SelectedIndex), .Sucu = txSucu.Text, .URL = TXUrl.Text, .UserR = TxUsua.Text, .Pass = TXPass.Text})
             Dim miCfg As New cConfiguracion With {
                 .Fabricante = cbCasa.SelectedIndex,
                 .Puerto = cbPost.Text.ToString,
@@ -116,7 +118,7 @@ Public Class FrmConf
                 }
 
             ' The license flag is copied from current state so a Ctrl toggle survives the save.
-            UtilityModule.WriteLogFile(JsonConvert.SerializeObject(miCfg), "", True)
+            IO.File.WriteAllText(AppState.ConfigPath, JsonConvert.SerializeObject(miCfg))
 
             Me.Close()
 
@@ -163,8 +165,8 @@ Public Class FrmConf
                     Dim avisa = MsgBox(String.Format("Lo sentimos, intentelo más tarde: Error {0} {1}", resp.Error, resp.Mensaje), MsgBoxStyle.OkOnly, AppGlobals._logFolder)
                 Case 1
 
-                    My.Forms.FLicen.dat = licenDTO
-                    Dim con = My.Forms.FLicen.ShowDialog()
+                    My.Forms.FrmLic.License = licenDTO
+                    Dim con = My.Forms.FrmLic.ShowDialog()
 
             End Select
         Else

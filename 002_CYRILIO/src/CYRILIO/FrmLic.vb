@@ -57,7 +57,7 @@ Public Class FrmLic
             Case 1, 2
                 If LicenseService.Companies.Count = 1 Then
                     If Valores(0) <> 104 Then
-                        AppHost.MainFormHost.MainForm.Close()
+                        My.Forms.FrmPpal.Close()
                     End If
                 Else
                     Me.Close()
@@ -65,7 +65,7 @@ Public Class FrmLic
 
             Case 3
                 If Valores(0) <> 104 Then
-                    AppHost.MainFormHost.MainForm.Close()
+                    My.Forms.FrmPpal.Close()
                 End If
         End Select
     End Sub

@@ -75,7 +75,7 @@ Partial Public Class FrmPpal
         ' Refresh first, so the ReservedText check uses the state just read.
         Call RefreshMainScreen()
         If AppState.ReservedText <> "" Then
-            Dim oResult As DialogResult = AppHost.MainFormHost.ZReportForm.ShowDialog()
+            Dim oResult As DialogResult = My.Forms.ZReportForm.ShowDialog()
         End If
     End Sub
 
@@ -91,15 +91,21 @@ Partial Public Class FrmPpal
         End If
     End Sub
 
-    Private Sub OnRunActionClick(ByVal sender As Object, ByVal e As EventArgs) Handles MTRptX.Click
+    Private Sub OnRunActionClick(ByVal sender As Object, ByVal e As EventArgs) Handles XReportTile.Click
         If AppState.ReservedText <> "" Then
             Call FiscalPrinterCommands.RunXReport()
         End If
     End Sub
 
-    Private Sub OnPrintAllClick(ByVal sender As Object, ByVal e As EventArgs) Handles MTRptZ.Click
+    Private Sub OnPrintAllClick(ByVal sender As Object, ByVal e As EventArgs) Handles ZReportTile.Click
         If AppState.ReservedText <> "" Then
             Call FiscalPrinterCommands.RunZReport()
+        End If
+    End Sub
+
+    Private Sub OnNonFiscalClick(ByVal sender As Object, ByVal e As EventArgs) Handles MTNoFiscal.Click
+        If AppState.ReservedText <> "" Then
+            Call FiscalPrinterCommands.RunFiscalClosure()
         End If
     End Sub
 

@@ -18,14 +18,14 @@ Partial Public Class FrmPpal
     Private WithEvents btnUPTax As DevComponents.DotNetBar.ButtonX
     Private WithEvents TaxMessageLabel As DevComponents.DotNetBar.LabelX
 
-    Private Sub LoadZReportForDate(sender As Object, e As EventArgs) Handles btZDia.Click
+    Private Sub LoadZReportForDate(sender As Object, e As EventArgs) Handles ZDayButton.Click
         Dim ZDate As cRptZDate = Licensing.FiscalPrinterCommands.GetZReportTotals(Me.FechaA.Value)
         lbNroZ.Text = ZDate.ZNumber
-        ' All four amounts share the DefaultText2 format so they display alike.
-        lbExento.Text = ZDate.Exento.ToString(Licensing.UtilityModule.DefaultText2)
-        lbBase.Text = ZDate.Base.ToString(Licensing.UtilityModule.DefaultText2)
-        lbTAX.Text = ZDate.TaxAmount.ToString(Licensing.UtilityModule.DefaultText2)
-        lbTotal.Text = ZDate.Total.ToString(Licensing.UtilityModule.DefaultText2)
+        ' All four amounts share one number format so they display alike.
+        lbExento.Text = ZDate.Exento.ToString("N2")
+        lbBase.Text = ZDate.Base.ToString("N2")
+        lbTAX.Text = ZDate.TaxAmount.ToString("N2")
+        lbTotal.Text = ZDate.Total.ToString("N2")
     End Sub
 
     Private Sub UpdateCtrlModifier(sender As Object, e As EventArgs) Handles LbEmpre.Click
@@ -73,12 +73,11 @@ Partial Public Class FrmPpal
     Private Sub SaveTaxes(sender As Object, e As EventArgs) Handles btnUPTax.Click
         Dim resp As RespSQL = DataAccess.putTAXES()
         Dim TaxesFiscal As TAXES = New TAXES
-        TaxesFiscal.GeneralTaxCode = "22.00"
-        TaxesFiscal.ReducedTaxCode = "12.00"
-        TaxesFiscal.AdditionalTaxCode = "18.00"
+        TaxesFiscal.GeneralTaxCode = TaxGLabel.Text.TrimEnd("%"c)
+        TaxesFiscal.ReducedTaxCode = TaxRLabel.Text.TrimEnd("%"c)
+        TaxesFiscal.AdditionalTaxCode = TaxALabel.Text.TrimEnd("%"c)
 
-        ' The printer always receives these fixed rates, whatever the system rates saved just
-        ' before are.
+        ' The printer receives the system rates shown in the labels.
         Licensing.FiscalPrinterCommands.ProgramTaxRates(TaxesFiscal)
         ' Reread afterwards so the printer column shows what the device now reports, not the
         ' values just sent.

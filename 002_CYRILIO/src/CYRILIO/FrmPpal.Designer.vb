@@ -1,6 +1,12 @@
 Namespace CYRILIO
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class FrmPpal
     Inherits DevComponents.DotNetBar.Metro.MetroForm
+
+    'Requerido por el Diseñador de Windows Forms
+    Private _components As System.ComponentModel.IContainer
+
+    Private _stateFlag As Boolean
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  

@@ -44,16 +44,16 @@ Partial Public Class FrmPpal
 
     Private Sub HandleFormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' Closing the main form also closes the auxiliary form.
-        AppHost.MainFormHost.AuxiliaryForm.Close()
+        My.Forms.frm_Splash.Close()
     End Sub
 
     Private Sub HandleSettingsClick(sender As Object, e As EventArgs) Handles Me.SettingsButtonClick
-        AppHost.MainFormHost.SettingsForm.stSerialC = AppState.ReservedText
+        My.Forms.FrmConf.stSerialC = AppState.ReservedText
 
         TabPpal.SelectedIndex = 0
         ' ShowDialog blocks until the settings dialog closes, so the refresh below uses the saved
         ' settings.
-        Dim fmg As DialogResult = AppHost.MainFormHost.SettingsForm.ShowDialog()
+        Dim fmg As DialogResult = My.Forms.FrmConf.ShowDialog()
         ' The form stays disabled while the screen refreshes, so user input cannot act on
         ' half-updated values.
         Me.Enabled = False
@@ -66,7 +66,7 @@ Partial Public Class FrmPpal
 
     Private Sub HandleFormLoad(sender As Object, e As System.EventArgs) Handles MyBase.Load
 
-        Me.Icon = AccountingStartup.Icon
+        Me.Icon = AppResources.Icon
 
         ' Utilizamos la cultura espaniol de SPAIN para que el formato de fechas y numero muestre (/ y ,) 
         Thread.CurrentThread.CurrentCulture = New CultureInfo("es-ES")

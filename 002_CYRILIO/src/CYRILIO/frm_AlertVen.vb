@@ -3,7 +3,7 @@ Imports Licensing
 Namespace CYRILIO
 Public Class frm_AlertVen
     Dim timeSec As Integer = 0
-    Dim timeAlert As Integer = 0
+    Dim timeAlert As Integer = 5
 
     Sub New()
 

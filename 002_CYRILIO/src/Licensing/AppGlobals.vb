@@ -24,7 +24,7 @@ Friend Module AppGlobals
     ''' <summary>
     ''' Read at first use of the module, so frmPadre must already exist by then.
     ''' </summary>
-    Public _mainForm As System.Windows.Forms.Form = AppHost.MainFormHost.frmPadre
+    Public _mainForm As System.Windows.Forms.Form = My.Forms.FrmPpal
     Public _isOffline As Boolean = False
     Public _releaseDate As Date = New Date(2018, 12, 30)
     Public _isTrial As Boolean = False

@@ -79,7 +79,7 @@ Module AppState
         Else
             Config = New CYRILIO.cConfiguracion
             ' The setup form is shown modally, so LoadSettings returns only after it closes.
-            Dim xRes As DialogResult = CType(frm_BDEmpresa000, Form).ShowDialog()
+            Dim xRes As DialogResult = CType(My.Forms.FrmConf, Form).ShowDialog()
         End If
 
     End Sub
@@ -98,7 +98,15 @@ Module AppState
             If Config.LicPelvavexPOS Then
                 AppGlobals._retryCount = 1
                 AppGlobals._dataFolder = StringTable.GetString(84047)
-                RetCDO = LicenseService.CheckLicense(New CYRILIO.LicenseData)
+                ' The companies' licences (and their expiry alert) and the type-3 licence data go with
+                ' this check; the type-3 form asks for the data when none is stored yet.
+                LicenseService.Companies = Database.GetCompanies()
+                Dim oLicT3 As New CYRILIO.LicenseData With {.Tier3Data = LicenseService.LoadT3()}
+                If String.IsNullOrEmpty(oLicT3.Tier3Data.Id) Then
+                    My.Forms.FrmLicT3.dat = oLicT3
+                    My.Forms.FrmLicT3.ShowDialog()
+                End If
+                RetCDO = LicenseService.CheckLicense(oLicT3)
             Else
                 AppGlobals._retryCount = 2
                 AppGlobals._dataFolder = StringTable.GetString(61197)

@@ -742,7 +742,7 @@ Module Database
                     WriteLog(String.Format(StringTable.GetString(19484), Trim(company(0)), Trim(company(1))), 1, True) : WriteLog(String.Format(StringTable.GetString(1728), ex.Message, ex.StackTrace), 1, True)
                 End Try
             End If
-        Next : If ExpiryWarnings.Length > 0 Then Dim answer As DialogResult = My.Forms.LicenseWarningForm.ShowDialog()
+        Next : If ExpiryWarnings.Length > 0 Then Dim answer As DialogResult = My.Forms.frm_AlertVen.ShowDialog()
         Dim reloaded = VerifyDatabase()
         SaveCompanyTable(report) : Return report
     End Function

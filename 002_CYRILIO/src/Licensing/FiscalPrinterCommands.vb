@@ -579,7 +579,7 @@ Module FiscalPrinterCommands
     Sub AddListEntry(ByVal message As String)
         ' Writes to a control on the main form, so callers must run on the UI thread. Each entry
         ' starts with the current time.
-        Dim Resp = AppHost.MainFormHost.CommandLog.List.Items.Add(Now & StringTable.GetString(69269) & message)
+        Dim Resp = My.Forms.FrmPpal.List.Items.Add(Now & StringTable.GetString(69269) & message)
     End Sub
     ''' <summary>
     ''' Sums all Z reports of one day. Only make 0 is read; other makes get an empty cRptZDate.
@@ -629,6 +629,23 @@ Module FiscalPrinterCommands
 
         Return crptz
 
+    End Function
+    ''' <summary>
+    ''' The stored Z reports numbered fromNumber..toNumber, as the printer gives them. Only make 0 is read;
+    ''' other makes, or a failed read, give none.
+    ''' </summary>
+    Public Function ReadZReports(fromNumber As Integer, toNumber As Integer) As TfhkaNet.IF.VE.ReportData()
+        Dim reports As TfhkaNet.IF.VE.ReportData() = {}
+        Select Case AppState.Manufacturer
+            Case 0
+                Try
+                    If fiscalPrinter.OpenFpCtrl(AppState.Port) Then reports = fiscalPrinter.GetZReport(fromNumber, toNumber)
+                Catch ex As Exception
+                    Database.WriteLog(ex.Message, 1, True)
+                End Try
+                fiscalPrinter.CloseFpCtrl()
+        End Select
+        Return reports
     End Function
     Private Sub LogStatusCode(statusCode As String)
         Dim code = statusCode
@@ -750,7 +767,7 @@ Module FiscalPrinterCommands
                     hilera = hilera - 1
                 End If
                 If SError >= 128 Then
-                    lsTitle = StringTable.GetString(70872)
+                    lsTitle = lsTitle + StringTable.GetString(70872)
                     SError = SError - 128
                 End If
                 If SError >= 64 Then

@@ -77,13 +77,13 @@ Module LicenseService
             Case 0
                 ' One extra day is added only when the expiry is later than the fixed cutoff date.
                 ApplyLicense.DiasLicencia = CurrentLicense.DiasLicencia + If(CurrentLicense.FechaVenc > #1/1/2005#, 1, 0)
-                ApplyLicense.FechaVenc = Now.AddDays(AppGlobals._sessionId)
+                ApplyLicense.FechaVenc = Now.AddDays(ApplyLicense.DiasLicencia)
                 AppGlobals._sessionStart = ApplyLicense.FechaVenc
             Case 1
 
                 ' The activation dialog opens only for mode 1 and when the caller allows it.
                 If AppGlobals._retryCount = 1 And oLicDat.ActivarLicencia = True Then
-                    Dim oAct = My.Forms.crmLicActivationMet.ShowDialog
+                    Dim oAct = My.Forms.FrmLic.ShowDialog
                 End If
             Case 2
 

@@ -4,7 +4,7 @@ Namespace Licensing
 Module UtilityModule
 
     Public InvariantNumberFormat As Globalization.NumberFormatInfo = New Globalization.CultureInfo(&H40A, False).NumberFormat
-    Public InvariantDateFormat As Globalization.DateTimeFormatInfo = New System.Globalization.CultureInfo(&H10BC, False).DateTimeFormat
+    Public InvariantDateFormat As Globalization.DateTimeFormatInfo = New System.Globalization.CultureInfo(&H40A, False).DateTimeFormat
     Public DefaultText1 As String = "dd/MM/yyyy"
     Public DefaultText2 As String = "dd/MM/yyyy  hh:mm"
     Public DefaultText3 As String = "CRC"

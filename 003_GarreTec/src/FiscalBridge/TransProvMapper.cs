@@ -104,7 +104,7 @@ namespace FiscalBridge
                 TaxBaseReduced = Totals.TGravableBUSD,
                 TaxAmountReduced = Totals.ImpuestoBUSD,
                 Total = Totals.MtoTotalUSD - Totals.ImpuestoIGTFUSD,
-                IGTFBaseAmount = Totals.TGravableIGTF,
+                IGTFBaseAmount = Totals.TGravableIGTFUSD,
                 IGTFAmount = Totals.ImpuestoIGTFUSD,
                 IGTFPercentage = 3.00M,
                 GrandTotal = Totals.MtoTotalUSD,

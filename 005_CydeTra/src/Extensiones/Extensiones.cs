@@ -229,9 +229,10 @@ namespace CydeTra.Extensiones
 
             string words = "";
 
+            // Rounded to cents first, so 1.239 yields 24 centavos and 0.999 becomes one whole unit.
+            number = Math.Round(number, 2);
             // Cast throws OverflowException above int.MaxValue.
             int intPortion = (int)number;
-            // Fraction is truncated to cents, not rounded: 1.239 yields 23 centavos.
             decimal fraction = (number - intPortion);
 
             words = cNumberToWords(intPortion);
@@ -252,45 +253,46 @@ namespace CydeTra.Extensiones
 
             string words = "";
 
-            // Each group recurses on its quotient, so 2,500 gives "dos mil cinco cientos ".
+            // Before "millones" and "mil" a final "uno" is shortened: "un millón", "veintiún mil",
+            // and one thousand is just "mil".
             if ((number / 1000000) > 0)
             {
-                words += cNumberToWords(number / 1000000) + " millones ";
+                words += number / 1000000 == 1 ? "un millón " : cApocope(cNumberToWords(number / 1000000)) + " millones ";
                 number %= 1000000;
             }
             if ((number / 1000) > 0)
             {
-                words += cNumberToWords(number / 1000) + " mil ";
+                words += number / 1000 == 1 ? "mil " : cApocope(cNumberToWords(number / 1000)) + " mil ";
                 number %= 1000;
             }
             if ((number / 100) > 0)
             {
-                // Hundreds are built as "<unit> cientos", giving "uno cientos" for 100.
-                words += cNumberToWords(number / 100) + " cientos ";
+                var hundredsMap = new[] { "", "ciento", "doscientos", "trescientos", "cuatrocientos", "quinientos", "seiscientos", "setecientos", "ochocientos", "novecientos" };
+                // Exactly one hundred is "cien"; 101-199 are "ciento ...".
+                words += (number == 100 ? "cien" : hundredsMap[number / 100]) + " ";
                 number %= 100;
             }
             if (number > 0)
             {
-                if (words != "")
-                    words += "";
-
                 var unitsMap = new[] { "cero", "uno", "dos", "tres", "cuatro", "cinco", "seis", "siete", "ocho", "nueve", "diez",
-                "once", "doce", "trece", "catorce", "quince", "dieciséis", "diecisiete", "dieciocho", "diecinueve" };
+                "once", "doce", "trece", "catorce", "quince", "dieciséis", "diecisiete", "dieciocho", "diecinueve",
+                "veinte", "veintiuno", "veintidós", "veintitrés", "veinticuatro", "veinticinco", "veintiséis", "veintisiete", "veintiocho", "veintinueve" };
                 var tensMap = new[] { "cero", "diez", "veinte", "treinta", "cuarenta", "cincuenta", "sesenta", "setenta", "ochenta", "noventa" };
 
-                // Values under 20 come straight from unitsMap; above, tens and units are joined
-                // with no space or "y".
-                if (number < 20)
+                // Values under 30 come straight from unitsMap; above, tens and units are joined
+                // with "y": 35 gives "treinta y cinco".
+                if (number < 30)
                     words += unitsMap[number];
                 else
                 {
                     words += tensMap[number / 10];
                     if ((number % 10) > 0)
-                        words += "" + unitsMap[number % 10];
+                        words += " y " + unitsMap[number % 10];
                 }
             }
-            return words;
+            return words.Trim();
         }
+        static string cApocope(string words) => words.EndsWith("veintiuno") ? words.Substring(0, words.Length - 3) + "ún" : words.EndsWith("uno") ? words.Substring(0, words.Length - 1) : words;
 
     }
 

@@ -12,7 +12,7 @@ namespace CydeTra.Func
         /// Returns null on any failure or non-200 status, never throws; callers must check for
         /// null.
         /// </summary>
-        public static String DescargarYConvertirABase64(String url)
+        public static String DescargarYConvertirABase64(this String url)
         {
             try
             {

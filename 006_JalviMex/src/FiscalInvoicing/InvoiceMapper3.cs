@@ -7,7 +7,7 @@ using CydeTra.Service;
 using RestSharp;
 using Newtonsoft.Json;
 
-using JalviMex.TFHKAColVPEmision;
+using JalviMex.BRANEVIOColVPEmision;
 
 namespace FiscalInvoicing
 {
@@ -251,10 +251,6 @@ namespace FiscalInvoicing
                     unidadMedida = "94";
                     unidadMedidaTributo = vTax.MtoTax;
                     valorTributoUnidad = vTax.MtoTax;
-                    // This writes zero back into the shared tax object, so any later read of
-                    // MtoTax on this line in the same document sees zero instead of the original
-                    // value.
-                    vTax.MtoTax = 0;
                 }
 
                 FacturaImpuestos vFacturaImpuestos = new FacturaImpuestos
@@ -639,9 +635,6 @@ namespace FiscalInvoicing
                             valorTotalTrib = vItem.Cantidad * vTax.MtoTax;
                             unidadMedidaTributo = vTax.MtoTax;
                             valorTributoUnidad = vTax.MtoTax;
-                            // Zeroing the shared tax object here means the document-level pass
-                            // would see zero if the same objects are shared.
-                            vTax.MtoTax = 0;
                         }
 
                         // The line total adds up the tax values as sent, so recomputed per-unit

@@ -485,8 +485,8 @@ namespace JalviMex
             // software identifier.
             CydeTra.cConfig cConf = oTF.oConfig;
 
-            // The software identifier is non-empty only when Testeo is set. Otherwise it is the
-            // empty string, and nothing follows the "documentkey=" text on the QR line.
+            // The software identifier is non-empty only when Testeo is set. The "documentkey=" of
+            // the QR line carries the CUFE, not this identifier.
             string sSoftwareID = cConf.oFactElec.Testeo ? "YOUR-SOFTWARE-ID" : "";
 
             // Labels and their order are written out literally, so a reader of the QR text finds
@@ -506,7 +506,7 @@ namespace JalviMex
             @"ValOtroIm:" + "0.00" + Environment.NewLine +
             @"ValTot: " + oTr.MtoTotal.stDO() + Environment.NewLine +
             @"CUFE:" + sCUFE + Environment.NewLine +
-            @"QR:" + "https://catalogo-vpfe-hab.dian.gov.co/document/searchqr?documentkey=" + sSoftwareID + Environment.NewLine +
+            @"QR:" + "https://catalogo-vpfe-hab.dian.gov.co/document/searchqr?documentkey=" + sCUFE + Environment.NewLine +
             sCUFE;
 
             // The returned string has no trailing newline, because the final CUFE is appended

@@ -175,7 +175,7 @@ namespace TelteVan.CyneNex
             foreach (var item in oTF.lItemsTrans)
             {
 
-                string sIndicadorFacturacion = Datos.getIndicadorFacturacion(item.TipoIVA.ToString());
+                string sIndicadorFacturacion = Datos.getIndicadorFacturacion(item.CodTaxs);
 
                 // The first 80 characters of the description go to Nombre, and any remainder goes
                 // to Descripcion. Example: a 95-character description gives an 80-character Nombre

@@ -2,14 +2,6 @@ using RestSharp;
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using TelteVan.conexion;
-using TelteVan.connector;
-using TelteVan.dgii;
-using TelteVan.logica;
-using TelteVan.logica.global;
-using TelteVan.logica.global.negocio;
-using TelteVan.logica.tienda;
-using TelteVan.logica.usuario;
 
 namespace TelteVan.DGII
 {

@@ -12,8 +12,8 @@ namespace PellaRa.DigiFact
     public static partial class Envio
     {
         static Credencial credencialDigiFact;
-        private static readonly string CSP_DIGIFACT_BASE_URI_TEST = "https://test.api.example/";
-        private static readonly string CSP_DIGIFACT_BASE_URI_PRO = "https://api.example/";
+        private static readonly string CSP_DIGIFACT_BASE_URI_TEST = System.Configuration.ConfigurationManager.AppSettings["PellaRa.DigiFact.BASE_URI_TEST"] ?? "https://test.api.example/";
+        private static readonly string CSP_DIGIFACT_BASE_URI_PRO = System.Configuration.ConfigurationManager.AppSettings["PellaRa.DigiFact.BASE_URI_PRO"] ?? "https://api.example/";
         private static cToken oToken = new cToken();
 
         /// <summary>
@@ -22,7 +22,7 @@ namespace PellaRa.DigiFact
         /// <param name="sp">SP que se utiliza para llamar por Restfull</param>
         /// <param name="objetoEnvio">Objeto del cDocEnvio en este caso</param>
         /// <returns></returns>
-        private static StandardHttpResponse oResponseWS(string sp, object objetoEnvio, cCydeTra oTF, string sToken)
+        private static SYRERA.cRespREST oResponseWS(string sp, object objetoEnvio, cCydeTra oTF, string sToken)
         {
             // This sets the protocol for the whole process, not just this request, so it affects
             // every later HTTP call in the application.
@@ -80,7 +80,7 @@ namespace PellaRa.DigiFact
             { 
 
                 IRestResponse response = options.Execute(restRequest);
-                return new StandardHttpResponse
+                return new SYRERA.cRespREST
                 {
                     //Obtenemos el Codigo de la respuesta del WS, como una respuesta en string, prueba y contenido de la transaccion
                     StatusCode = response.StatusCode.ToString(),
@@ -93,7 +93,7 @@ namespace PellaRa.DigiFact
             {
                 // A transport exception becomes a response with status CSP_500 and the message as
                 // content, so callers always get a status to compare and never see the exception.
-                return new StandardHttpResponse { StatusCode = CSP_500, Content = ex.Message, StatusDescription = ex.Message };
+                return new SYRERA.cRespREST { StatusCode = CSP_500, Content = ex.Message, StatusDescription = ex.Message };
             }
         }
 
@@ -112,7 +112,7 @@ namespace PellaRa.DigiFact
             if (bValidar && sClave == CSP_CLAVE)
             {
                 //Hacer a cEnvioDoc -> cTransFel "Es un adaptador de transacciones"
-                cTransFEL oTransaccionEnviarFEL = putAdaptador.getTransaccion(oTF);
+                cTransFEL oTransaccionEnviarFEL = DigiFactTranslator.cCydeTraToInterfaceFEL(oTF);
                 //Enviar cEnvioDoc por Ws
                 return EnviarWS(oTF, oTransaccionEnviarFEL);
 
@@ -157,7 +157,7 @@ namespace PellaRa.DigiFact
                 // is held. A failed login leaves Token null, so the next call tries again.
                 if (oToken?.Token == null)
                     oToken = getToken(oTF);
-                StandardHttpResponse oResponse = oResponseWS(CSP_DIGIFACT_ENVIAR_DOCUMENTO, oDocEnvio, oTF, oToken?.Token);
+                SYRERA.cRespREST oResponse = oResponseWS(CSP_DIGIFACT_ENVIAR_DOCUMENTO, oDocEnvio, oTF, oToken?.Token);
                 oRespProv.WSRespuestaOri = oResponse.Content;
                 // The cleaned body is saved in sRespValida before parsing, so the catch block can
                 // still report it if deserialization throws.
@@ -192,7 +192,7 @@ namespace PellaRa.DigiFact
                             //Si en el WSRespuesta se encuentra la palabra "objeto duplicado" procederemos a consultar la auth de ese docuemnto para el obtr HaciendaRespuesta
                             if (oRespProv.WSRespuesta.Contains(WSHACIENDA_DUPLICADO))
                             {
-                                StandardHttpResponse bEnvioDuplicado = oResponseWS(CSP_DIGIFACT_SENDPDF, oDocEnvio, oTF, oToken?.Token);
+                                SYRERA.cRespREST bEnvioDuplicado = oResponseWS(CSP_DIGIFACT_SENDPDF, oDocEnvio, oTF, oToken?.Token);
 
                                 if (bEnvioDuplicado.StatusCode == CSP_200)
                                 {
@@ -206,7 +206,7 @@ namespace PellaRa.DigiFact
                                         cRESPONSE oRespResponseApIDuplicado = oRespApIDuplicado.RESPONSE[0];
 
                                         oRespProv.HaciendaRespuesta = oRespResponseApIDuplicado.CUFE;
-                                        StandardHttpResponse obtnerXMLD = oResponseWS(CSP_PANAMA_SEND_CORREO, oRespResponseApIDuplicado, oTF, oToken?.Token);
+                                        SYRERA.cRespREST obtnerXMLD = oResponseWS(CSP_PANAMA_SEND_CORREO, oRespResponseApIDuplicado, oTF, oToken?.Token);
                                         // If the XML fetch fails, HaciendaRespuesta keeps the
                                         // CUFE, but EsError and the XML fields are left unchanged.
                                         if (obtnerXMLD.StatusCode == CSP_200)

@@ -14,10 +14,10 @@ namespace PellaRa.FacturaFacil
     /// </summary>
     public static class Envio
     {
-        private static readonly string testUrl = "https://api.demo-panama-panama-v1.defacturacion.online";
-        private static readonly string prodUrl = "https://api.panama-panama-v1.defacturacion.online";
+        private static readonly string testUrl = System.Configuration.ConfigurationManager.AppSettings["PellaRa.FacturaFacil.testUrl"] ?? "https://api.demo-panama-panama-v1.defacturacion.online";
+        private static readonly string prodUrl = System.Configuration.ConfigurationManager.AppSettings["PellaRa.FacturaFacil.prodUrl"] ?? "https://api.panama-panama-v1.defacturacion.online";
 
-        private static Responses.RestSharp RestSharp(string rest, cConfig config, object datos)
+        private static SYRERA.cRespREST RestSharp(string rest, cConfig config, object datos)
         {
             // The second assignment replaces the first, leaving TLS 1.1 and 1.2 enabled for the
             // whole process, not only for this request.
@@ -53,7 +53,7 @@ namespace PellaRa.FacturaFacil
             try
             {
                 IRestResponse response = client.Execute(request);
-                var resp = new Responses.RestSharp
+                var resp = new SYRERA.cRespREST
                 {
                     StatusCode = response.StatusCode.ToString(),
                     Content = response.Content,
@@ -67,7 +67,7 @@ namespace PellaRa.FacturaFacil
             {
                 // A thrown exception is mapped to StatusCode "500", the same value EnviarWS cleans
                 // with stSinCaracteresEsp before showing it.
-                return new Responses.RestSharp { StatusCode = "500", Content = ex.Message,StatusDescription = ex.Message };
+                return new SYRERA.cRespREST { StatusCode = "500", Content = ex.Message,StatusDescription = ex.Message };
             }
         }
 
@@ -81,7 +81,7 @@ namespace PellaRa.FacturaFacil
 
             if(sClave == Secur.sClave())
             {
-                var docElect = GenerarDocDGI.cargarDocumento(oTF);
+                var docElect = Procesar.getTransaccion(oTF);
                 return EnviarWS(oTF, docElect);
             }
             else
@@ -106,7 +106,7 @@ namespace PellaRa.FacturaFacil
             string RestMensaje = "";
             try
             {
-                Responses.RestSharp response = RestSharp("send", oConfig, oDocEnvio);
+                SYRERA.cRespREST response = RestSharp("send", oConfig, oDocEnvio);
                 
                 // StatusCode holds the HttpStatusCode enum name, so success arrives as "OK" and
                 // not "200". Other HTTP codes fall to the default case.
@@ -140,7 +140,7 @@ namespace PellaRa.FacturaFacil
                             if (linkRespRando?.Length > 0 & oConfig.oFactElec.TipoRepresentacionGrafica != "XML")
                             {
                                 string base64;
-                                base64 = Util.WbTools.downPDFByte(linkRespRando);
+                                base64 = CydeTra.Func.Func.DescargarYConvertirABase64(linkRespRando);
                                 respProv.TransBase64Bytes = base64;
                             }
                             

@@ -64,7 +64,7 @@ namespace PellaRa.HKAFEL
 
             if (validGenerarTrans && sClave == Secur.sClave())
             {
-                var docElect = GenerarDocDGI.cargarDocumento(oTF);
+                var docElect = Funciones.getDocumentoElectronico(oTF);
                 return EnviarWS(oTF, docElect);
             }
             else
@@ -239,13 +239,13 @@ namespace PellaRa.HKAFEL
 
         private static WSTFHKAPan.ServiceClient getWSClient(CydeTra.cConfig oTF_oConfig)
         {
-            string WSPruebasDemostracion = "https://dgipa-fe.cytavia.la:40443/demoEFACWS/FacturacionElectronica";
+            string WSPruebasDemostracion = System.Configuration.ConfigurationManager.AppSettings["PellaRa.HKAFEL.WSPruebasDemostracion"] ?? "https://dgipa-fe.cytavia.la:40443/demoEFACWS/FacturacionElectronica";
 
-            string WSProduccion = "https://dgi-fep.mef.gob.pa:50443/CydeTra/FacturacionElectronica";
+            string WSProduccion = System.Configuration.ConfigurationManager.AppSettings["PellaRa.HKAFEL.WSProduccion"] ?? "https://dgi-fep.mef.gob.pa:50443/CydeTra/FacturacionElectronica";
 
-            string WSPruebasWSCliente = "https://dgipa-fe.cytavia.la:30443/testEFACWS/FacturacionElectronica";
+            string WSPruebasWSCliente = System.Configuration.ConfigurationManager.AppSettings["PellaRa.HKAFEL.WSPruebasWSCliente"] ?? "https://dgipa-fe.cytavia.la:30443/testEFACWS/FacturacionElectronica";
 
-            string WSProduccionCliente = "https://dgi-fep.mef.gob.pa:50443/CydeTra/FacturacionElectronica";
+            string WSProduccionCliente = System.Configuration.ConfigurationManager.AppSettings["PellaRa.HKAFEL.WSProduccionCliente"] ?? "https://dgi-fep.mef.gob.pa:50443/CydeTra/FacturacionElectronica";
             
             string urlProveedor;
 

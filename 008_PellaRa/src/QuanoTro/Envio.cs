@@ -18,10 +18,10 @@ namespace PellaRa.QuanoTro
     public static class Envio
     {
         /********************  desarrollo & test *******************/
-        private static readonly string Url_Dev = "http://demo.quanotro.com/sfepa-pa_tf/rest/QuanoTro/procesarComprobante";
-        private static readonly string Url_Web = "https://sfepa.quanotro.com/sfepa-pa_tf/rest/QuanoTro/procesarComprobante";
+        private static readonly string Url_Dev = System.Configuration.ConfigurationManager.AppSettings["PellaRa.QuanoTro.Url_Dev"] ?? "http://demo.quanotro.com/sfepa-pa_tf/rest/QuanoTro/procesarComprobante";
+        private static readonly string Url_Web = System.Configuration.ConfigurationManager.AppSettings["PellaRa.QuanoTro.Url_Web"] ?? "https://sfepa.quanotro.com/sfepa-pa_tf/rest/QuanoTro/procesarComprobante";
 
-        private static RestResponse putTransFT(cConfig oCfg, cTransaccion oDTE)
+        private static SYRERA.cRespREST putTransFT(cConfig oCfg, cTransaccion oDTE)
         {
             string sArchivo = AppDomain.CurrentDomain.BaseDirectory + "comprobante.txt";
             Txt oTxt = new Txt();
@@ -30,7 +30,7 @@ namespace PellaRa.QuanoTro
             return AccesoWS("putTransFT", oCfg, sArchivo);
         }
 
-        private static RestResponse AccesoWS(string sOpcion, cConfig oConfig, object oJson)
+        private static SYRERA.cRespREST AccesoWS(string sOpcion, cConfig oConfig, object oJson)
         {
             //se debe configurar el host para solicitar en RestSharp TLS o TLS12
             System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls;
@@ -104,7 +104,7 @@ namespace PellaRa.QuanoTro
             try
             {
                 IRestResponse response = client.Execute(request);
-                var res = new RestResponse();
+                var res = new SYRERA.cRespREST();
                 res.StatusCode = response.StatusCode.ToString();
                 res.Content = response.Content;
                 res.StatusDescription = response.StatusDescription;
@@ -114,7 +114,7 @@ namespace PellaRa.QuanoTro
             }
             catch (Exception ex)
             {
-                return new RestResponse { StatusCode = "500", Content = ex.Message, StatusDescription = ex.Message };
+                return new SYRERA.cRespREST { StatusCode = "500", Content = ex.Message, StatusDescription = ex.Message };
             }
         }
 
@@ -170,7 +170,7 @@ namespace PellaRa.QuanoTro
 
             if (bCliValido && sClave == Settings.Accion())
             {
-                var oDTE = TransBase.toTransaccion(oTF);
+                var oDTE = cArmadoTransaccion.GetTransaccion(oTF);
                 return Productive(oTF, oDTE);
             }
 
@@ -272,7 +272,7 @@ namespace PellaRa.QuanoTro
 
             DateTime dtWsEstado = DateTime.Now;
 
-            RestResponse respProcesar = putTransFT(oCfg, oDTE);
+            SYRERA.cRespREST respProcesar = putTransFT(oCfg, oDTE);
 
             oRes.WSRespuestaOri = respProcesar.Content;
 

@@ -19,8 +19,8 @@ namespace PellaRa.SYRERA
     /// </summary>
     public static class Envio
     {
-        static readonly string wsUrlProduccion = $"https://express.#2#/FacturaProductivaSYRERA2/";
-        static readonly string wsUrlTest = $"https://pruebas.#2#/FacturaCertifySYRERA2/";
+        static readonly string wsUrlProduccion = System.Configuration.ConfigurationManager.AppSettings["PellaRa.SYRERA.wsUrlProduccion"] ?? $"https://express.#2#/FacturaProductivaSYRERA2/";
+        static readonly string wsUrlTest = System.Configuration.ConfigurationManager.AppSettings["PellaRa.SYRERA.wsUrlTest"] ?? $"https://pruebas.#2#/FacturaCertifySYRERA2/";
         #region "WS Metodos Base"
 
         /// <summary>
@@ -68,7 +68,7 @@ namespace PellaRa.SYRERA
                 IRestResponse response = client.Execute(request);
                 cRespREST resp = new cRespREST
                 {
-                    StatusCode = response.StatusCode.ToString(),
+                    StatusCode = ((int)response.StatusCode).ToString(),
                     Content = response.Content,
                     StatusDescription = response.StatusDescription,
                     ErrorMessage = response.ErrorMessage
@@ -95,7 +95,7 @@ namespace PellaRa.SYRERA
             // cRespProv without contacting the service.
             if (sClave == "RUT de Prueba")
             {
-                cTransProv oCFEProducto = oTF.toTransPanamaSYRERA();
+                cTransProv oCFEProducto = A.TransProvBuilder.GetTransProv(oTF);
                 return EnviarWS(oTF, oCFEProducto);
             }
             return oResp;

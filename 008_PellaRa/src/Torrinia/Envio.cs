@@ -11,12 +11,12 @@ namespace PellaRa.Torrinia
     public static class Envio
     {
 
-        static string urlTest = "https://apisiteckphpprod.garnoviotray.com/index.php";
-        static string urlProd = "https://apisiteck.garnoviotray.com/index.php";
+        static string urlTest = System.Configuration.ConfigurationManager.AppSettings["PellaRa.Torrinia.urlTest"] ?? "https://apisiteckphpprod.garnoviotray.com/index.php";
+        static string urlProd = System.Configuration.ConfigurationManager.AppSettings["PellaRa.Torrinia.urlProd"] ?? "https://apisiteck.garnoviotray.com/index.php";
 
 
 
-        static cRespTryDep EnviarWS(string cJson, cConfig config)
+        static SYRERA.cRespREST EnviarWS(string cJson, cConfig config)
         {
             // The second assignment replaces the first, so only TLS 1.1 and 1.2 stay enabled; this
             // is process-wide and affects every other connection in the application.
@@ -39,7 +39,7 @@ namespace PellaRa.Torrinia
                 // Network failures usually come back in ErrorMessage with a non-200 status rather
                 // than as an exception, so both paths must be handled by the caller.
                 IRestResponse resp = client.Execute(request);
-                return new cRespTryDep
+                return new SYRERA.cRespREST
                 {
                     StatusCode = resp.StatusCode.ToString(),
                     Content = resp.Content,
@@ -51,7 +51,7 @@ namespace PellaRa.Torrinia
             {
                 // On an exception the message goes into Content and StatusDescription, and "ERROR"
                 // can never match the 200 status check.
-                return new cRespTryDep
+                return new SYRERA.cRespREST
                 {
                     StatusCode = "ERROR",
                     Content = ex.Message,
@@ -72,7 +72,7 @@ namespace PellaRa.Torrinia
 
             if (sClave == cConst.SISTECK_TOKEN)
             {
-                var oDocumento = Converter.transERPTocTran(oTF);
+                var oDocumento = CAT.get(oTF);
 
                 response = EnviarWS(oTF, oDocumento);
 
@@ -112,7 +112,7 @@ namespace PellaRa.Torrinia
 
                 var cjson = oDocEnvio.toJsonLite();
 
-                cRespTryDep rwst = EnviarWS(cjson, oConfig);
+                SYRERA.cRespREST rwst = EnviarWS(cjson, oConfig);
                 // Kept outside the try so the raw reply can be shown in WSRespuesta if parsing
                 // below throws.
                 jsonRes = rwst.Content;

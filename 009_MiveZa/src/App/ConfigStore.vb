@@ -1,13 +1,17 @@
 Imports MiveZa
 Namespace Global.App
 Module ConfigStore
+	' A data source that is to be replaced, and the source it is replaced with: their values are not visible in the
+	' code (no source list names them), so each stands under its own name.
+	Private Const cREPLACE As String = "REPLACE"
+	Private Const cNC0 As String = "NC0"
 	Public Sub SaveConfig(ByVal config As CydeTra.cConfig)
 		Try
 			' The control row is written only for station codes longer than one character.
 			If config.Estacion.Length > 1 Then
 				SpoolerQueries.putControl(config)
 			End If
-			SharedServices.TextLogger.WriteText(FiscalGlobals.ProgramLogPath, Newtonsoft.Json.JsonConvert.SerializeObject(config, Newtonsoft.Json.Formatting.Indented))
+			SharedServices.TextLogger.WriteTextFile(FiscalGlobals.ProgramLogPath, Newtonsoft.Json.JsonConvert.SerializeObject(config, Newtonsoft.Json.Formatting.Indented))
 		Catch ex As Exception
 			SharedServices.TextLogger.TXTLogJson($"Error Save Json {ex.Message}{ex.StackTrace}")
 			MsgBox(ex.Message, , $"{ProgramSettings.ProgramInfo.sNombre} Save Json")
@@ -54,13 +58,13 @@ Module ConfigStore
 
 				If oRet.BaseDatos.Length = 0 Then
 					saveRequired = True
-					oRet.BaseDatos = SharedServices.ConnectionParameters.DefaultDatabase
+					oRet.BaseDatos = SharedServices.ConnectionParameters.db
 				Else
 					'Control Codigos diferentes
-					If oRet.BaseDatos.ToUpper <> SharedServices.ConnectionParameters.DefaultDatabase.ToUpper And Left(System.Net.Dns.GetHostName(), 6) <> "FELVEN" Then
+					If oRet.BaseDatos.ToUpper <> SharedServices.ConnectionParameters.db.ToUpper And Left(System.Net.Dns.GetHostName(), 6) <> "FELVEN" Then
 						cGetODBCs = True
-						SharedServices.TextLogger.TXTLogJson($"Empresa {oRet.BaseDatos} vs Reg {SharedServices.ConnectionParameters.DefaultDatabase}")
-						Dim iResult = MsgBox($"La empresa: {oRet.BaseDatos}, debería ser {SharedServices.ConnectionParameters.DefaultDatabase}.",
+						SharedServices.TextLogger.TXTLogJson($"Empresa {oRet.BaseDatos} vs Reg {SharedServices.ConnectionParameters.db}")
+						Dim iResult = MsgBox($"La empresa: {oRet.BaseDatos}, debería ser {SharedServices.ConnectionParameters.db}.",
 							MsgBoxStyle.Exclamation, ProgramSettings.ProgramInfo.sNombre)
 					End If
 				End If

@@ -37,7 +37,7 @@ Module DatabaseUpgrader
 
 
     Private Sub CreateCustomerTables()
-        If Not SharedServices.ConnectorPrimary.ExisteTabla("CLIENTES") Then
+        If SharedServices.ConnectorPrimary.ExisteTabla("CLIENTES") Then
             SharedServices.ConnectionString = "DROP TABLE CLIENTES"
             SharedServices.ConnectorPrimary.Ejecutar(SharedServices.ConnectionString)
         End If

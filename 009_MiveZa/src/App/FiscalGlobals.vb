@@ -6,7 +6,7 @@ Module FiscalGlobals
     ''' Auditar la Transacción Fiscal para Desarrollo y Soporte
     ''' </summary>
     Public AuditEnabled As Boolean
-    Public MainForm As System.Windows.Forms.Form = MyServices.Forms.MainWindow
+    Public MainForm As System.Windows.Forms.Form = My.Forms.FrmSplashFactElec
     Public NoModel As String = ""
     Public DefaultModel As String = ""
     ''' <summary>

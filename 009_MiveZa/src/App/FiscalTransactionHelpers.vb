@@ -55,8 +55,8 @@ If ImpuestoMonto = Decimal.Zero And ActivoBaseIGTF = Decimal.Zero And MontoPay >
 MontoPay = If(MontoPay > oTrans.MtoTotal, oTrans.MtoTotal, MontoPay)
 oTrans.TGravableIGTF = MontoPay
 oTrans.MtoIGTF = (MontoPay * 3) / 100
-Using oFormX As New IGTF
-oFormX.oTF = oTF
+Using oFormX As New FrmIGTF
+oFormX.FiscalApp = oTF
 Dim oDialogResult As DialogResult = oFormX.ShowDialog
 Dim cTrans As CydeTra.cTransERP = oTF.oTransERP
 oFormX.Close()

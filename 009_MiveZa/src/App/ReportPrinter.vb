@@ -49,12 +49,12 @@ Module ReportPrinter
 
             End With
 
-            Dim nRes = SharedServices.Database.ReportBuilder(oRpt)
+            Dim nRes = SharedServices.ConnectorPrimary.ReportBuilder(oRpt)
 
         Catch ex As Exception
             ' Exceptions are logged and not rethrown, so the method returns True whether or not
             ' the report was built.
-            SharedServices.Logger.TXTLogJson(String.Format("Error de Impresion -> TipoFac: {0} Factura Numero: {1} Exception: {2} StackTrace: {3}", oTransERP.TipoFac, oTransERP.NumeroD, ex.Message, ex.StackTrace))
+            SharedServices.TextLogger.TXTLogJson(String.Format("Error de Impresion -> TipoFac: {0} Factura Numero: {1} Exception: {2} StackTrace: {3}", oTransERP.TipoFac, oTransERP.NumeroD, ex.Message, ex.StackTrace))
         End Try
         Return True
 
@@ -90,10 +90,10 @@ Module ReportPrinter
 
             End With
 
-            Dim nRes = SharedServices.Database.ReportBuilder(oRpt)
+            Dim nRes = SharedServices.ConnectorPrimary.ReportBuilder(oRpt)
 
         Catch ex As Exception
-            SharedServices.Logger.TXTLogJson(String.Format("Error de Impresion -> TipoFac: {0} Factura Numero: {1} Exception: {2} StackTrace: {3}", oTransERP.TipoFac, oTransERP.NumeroD, ex.Message, ex.StackTrace))
+            SharedServices.TextLogger.TXTLogJson(String.Format("Error de Impresion -> TipoFac: {0} Factura Numero: {1} Exception: {2} StackTrace: {3}", oTransERP.TipoFac, oTransERP.NumeroD, ex.Message, ex.StackTrace))
         End Try
         Return True
 

@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using BraneNix.DTO;
+using GarnoVio.Web.TotalCoin.DTO;
 using Newtonsoft.Json;
 using App.Extensions;
 
@@ -93,7 +94,7 @@ namespace BraneNix
                 #endregion
 
                 ObnoLiaVers_DTO registrarAppVers = new ObnoLiaVers_DTO();
-                registrarAppVers.TaLicense = LicenseKey;
+                registrarAppVers.TaLicense = licenseKey;
                 registrarAppVers.Vers = version;
                 registrarAppVers.IdApp = appId;
 

@@ -124,7 +124,7 @@ namespace BraneNix
 
                 using (LicenseHttpClient cs = new LicenseHttpClient())
                 {
-                    string encode = Base64Codec.EncodeBase64(EncryptExtensions.EncryptTextSync(LicenseKey));
+                    string encode = Base64Codec.EncodeBase64(EncryptExtensions.EncryptTextSync(licenseKey));
 
                     cs.ContentFormat = (ContentType)EmbeddedDataReader.ReadInt32(3252);
                     cs.ApiKey = AccessToken;
@@ -167,7 +167,7 @@ namespace BraneNix
 
                     using (LicenseHttpClient cs = new LicenseHttpClient())
                     {
-                        string encode = Base64Codec.EncodeBase64(EncryptExtensions.EncryptTextSync(LicenseKey + EmbeddedStringReader.ReadString(12365) + appId));
+                        string encode = Base64Codec.EncodeBase64(EncryptExtensions.EncryptTextSync(licenseKey + EmbeddedStringReader.ReadString(12365) + appId));
 
                         cs.ContentFormat = (ContentType)EmbeddedDataReader.ReadInt32(3304);
                         cs.ApiKey = AccessToken;

@@ -7,6 +7,7 @@ using System.Net;
 using App.Extensions;
 using BraneNix.DAL;
 using BraneNix.DTO;
+using GarnoVio.Web.TotalCoin.DTO;
 using BraneNix.Package;
 
 namespace BraneNix

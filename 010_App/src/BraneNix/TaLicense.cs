@@ -5,7 +5,7 @@ using System.Text;
 using System.Collections.Generic;
 using Newtonsoft.Json;
 using App.Extensions;
-using TotalApp.Web.TotalCoin.DTO;
+using GarnoVio.Web.TotalCoin.DTO;
 using BraneNix.DAL;
 using BraneNix.DTO;
 

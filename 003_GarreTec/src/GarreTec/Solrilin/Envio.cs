@@ -21,8 +21,8 @@ namespace GarreTec.Solrilin
         /// Set by putTransaccion. getUser reads it, so FromConfig must run before any login.
         /// </summary>
         static ProviderCredentials oFactElec;
-        private static readonly string WebService = "https://webapi-dev.unifactura.com.ve:4000/";
-        private static readonly string WebService_Production = "https://webapi.unifactura.com.ve:4000/";
+        private static readonly string WebService = System.Configuration.ConfigurationManager.AppSettings["GarreTec.Solrilin.UrlTest"] ?? "https://webapi-dev.unifactura.com.ve:4000/";
+        private static readonly string WebService_Production = System.Configuration.ConfigurationManager.AppSettings["GarreTec.Solrilin.UrlProd"] ?? "https://webapi.unifactura.com.ve:4000/";
         private static cUser objUser = new cUser();
 
         static ServiceResponse putPeticion(string Endpoints, Object oBody, cConfig oConfig, string Token)
@@ -175,7 +175,7 @@ namespace GarreTec.Solrilin
                     else
                     {
                         // Producción shows ON when Testeo is false.
-                        oRspSrvFisc.WSRespuesta = $"Error en credenciales. Producción: {(oTF.oConfig.oFactElec.Testeo ? "OFF" : "ON")}  ({objUser.information})";
+                        oRspSrvFisc.WSRespuesta = $"Error en credenciales. Producción: {(oTF.oConfig.oFactElec.Testeo ? "OFF" : "ON")}  ({(objUser.information == null ? "" : string.Join(", ", objUser.information))})";
                         return oRspSrvFisc;
                     }
                 }

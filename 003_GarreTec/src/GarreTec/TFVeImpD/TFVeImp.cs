@@ -18,8 +18,8 @@ namespace GarreTec.TFVeImpD
     /// </summary>
     public static class Envio
     {
-        static readonly string sUrlTest = "http://203.0.113.11:3002/Api/";
-        static readonly string sUrlProd = "https://api.invoicing-service.example/api/";
+        static readonly string sUrlTest = System.Configuration.ConfigurationManager.AppSettings["GarreTec.TFVeImpD.UrlTest"] ?? "http://203.0.113.11:3002/Api/";
+        static readonly string sUrlProd = System.Configuration.ConfigurationManager.AppSettings["GarreTec.TFVeImpD.UrlProd"] ?? "https://api.invoicing-service.example/api/";
         static cRespWSAutenticacion oResAuth = new cRespWSAutenticacion();
         private static ServiceResponse SendRequest(string _sMetodo, object o_Body, cConfig _oConfig, string _sToken)
         {

@@ -68,6 +68,15 @@ namespace App.Resources
                 return ((System.Drawing.Icon)(obj));
             }
         }
+
+        internal static System.Drawing.Icon LogoGarnoVioIcon
+        {
+            get
+            {
+                object obj = ResourceManager.GetObject("LogoGarnoVioIcon", resourceCulture);
+                return ((System.Drawing.Icon)(obj));
+            }
+        }
     }
 }
 namespace TalteRex.Licencias

@@ -2,7 +2,6 @@ using System;
 using System.Net;
 using System.IO;
 using System.Windows.Forms;
-using TalteRex.Firma;
 using App.Resources;
 
 namespace TalteRex.Funciones

@@ -2,12 +2,13 @@ using System;
 using System.Linq;
 using CydeTra;
 using CydeTra.Extensiones;
-using JalviMex.TFHKAColVPEmision;
+using JalviMex.BRANEVIOColVPEmision;
 using FiscalInvoicing;
 using System.ServiceModel;
 using System.ServiceModel.Channels;
+using System.Configuration;
 
-namespace JalviMex.CYTAVIA
+namespace JalviMex.CytaviaProvider
 {
     /// <summary>
     /// Static entry points for the e-invoicing service: sending documents and attachments, fetching
@@ -22,8 +23,8 @@ namespace JalviMex.CYTAVIA
         private static ServiceClient getClient(cConfig oConfig)
         {
             #region Obtiene URL
-            var urlTest = ("https://efacturacionadquirientesqa.einvoice.example/EmisionDocumentos/ColVPEmision");
-            var urlProd = ("https://efacturacionadquirientes.einvoice.example/EmisionDocumentos/ColVPEmision");
+            var urlTest = ConfigurationManager.AppSettings["JalviMex.CYTAVIA.EmisionUrlTest"] ?? ("https://efacturacionadquirientesqa.einvoice.example/EmisionDocumentos/ColVPEmision");
+            var urlProd = ConfigurationManager.AppSettings["JalviMex.CYTAVIA.EmisionUrlProd"] ?? ("https://efacturacionadquirientes.einvoice.example/EmisionDocumentos/ColVPEmision");
             var endpointUrl = !oConfig.oFactElec.Testeo ? urlProd : urlTest;
             // int.MaxValue lifts the WCF size limits so large PDF and XML payloads in responses
             // are not rejected by the default quotas.
@@ -38,9 +39,10 @@ namespace JalviMex.CYTAVIA
             binding.MaxReceivedMessageSize = maxRequestLength;
             binding.MaxBufferSize = maxRequestLength;
             binding.ReaderQuotas.MaxArrayLength = maxRequestLength;
+            binding.ReaderQuotas.MaxStringContentLength = maxRequestLength;
 
-            // Transport security is switched on only for https addresses. Both addresses here are
-            // https, so this branch always runs.
+            // Transport security is switched on only for https addresses. Both default addresses
+            // are https, so this branch runs unless a setting points the client at http.
             if (endpointUrl.Substring(0, 5) == ("https"))
             {
                 binding.Security.Mode = BasicHttpSecurityMode.Transport;
@@ -53,11 +55,11 @@ namespace JalviMex.CYTAVIA
         /// <summary>
         /// Same construction as getClient, but for the attachments service contract.
         /// </summary>
-        private static JalviMex.TFHKAColVPAdjuntos.ServiceClient getClientAdj(cConfig oConfig)
+        private static JalviMex.BRANEVIOColVPAdjuntos.ServiceClient getClientAdj(cConfig oConfig)
         {
             #region Obtiene URL
-            var urlTest = ("https://efacturacionadquirientesqa.einvoice.example/EmisionDocumentos/ColVPAdjuntos");
-            var urlProd = ("https://efacturacionadquirientes.einvoice.example/EmisionDocumentos/ColVPAdjuntos");
+            var urlTest = ConfigurationManager.AppSettings["JalviMex.CYTAVIA.AdjuntosUrlTest"] ?? ("https://efacturacionadquirientesqa.einvoice.example/EmisionDocumentos/ColVPAdjuntos");
+            var urlProd = ConfigurationManager.AppSettings["JalviMex.CYTAVIA.AdjuntosUrlProd"] ?? ("https://efacturacionadquirientes.einvoice.example/EmisionDocumentos/ColVPAdjuntos");
             var endpointUrl = !oConfig.oFactElec.Testeo ? urlProd : urlTest;
             int maxRequestLength = int.MaxValue;
             #endregion
@@ -77,7 +79,7 @@ namespace JalviMex.CYTAVIA
             }
             #endregion
 
-            return new JalviMex.TFHKAColVPAdjuntos.ServiceClient(binding, endpoint);
+            return new JalviMex.BRANEVIOColVPAdjuntos.ServiceClient(binding, endpoint);
         }
 
         /// <summary>
@@ -307,7 +309,7 @@ namespace JalviMex.CYTAVIA
                 if (bytePDF != null)
                 {
                     System.IO.FileInfo ofile = new System.IO.FileInfo(sArchivoFull);
-                    TFHKAColVPAdjuntos.CargarAdjuntos cAdjuntos = new JalviMex.TFHKAColVPAdjuntos.CargarAdjuntos
+                    BRANEVIOColVPAdjuntos.CargarAdjuntos cAdjuntos = new JalviMex.BRANEVIOColVPAdjuntos.CargarAdjuntos
                     {
                         archivo = bytePDF,
                         email = new string[] { oTransERP.oClient.Email },
@@ -394,7 +396,8 @@ namespace JalviMex.CYTAVIA
 
         /// <summary>
         /// Combines the remaining invoice count with the active-prefix report. Codes other than 200
-        /// and 101, and any exception, leave the default text.
+        /// and 101, and any exception, leave the default text. The reply is "status|detail" as the
+        /// spooler's status check reads it: status 0 lets sending go on, the service code stops it.
         /// </summary>
         public static string getFoliosRestantes(cConfig oConfig)
         {
@@ -404,7 +407,7 @@ namespace JalviMex.CYTAVIA
 
             // This default is also what the caller gets when the call throws, because the catch
             // block discards the message.
-            string oRetorno = "Consulta de folios en 0.";
+            string oRetorno = "0|Consulta de folios en 0.";
             try
             {
                 FoliosRemainingResponse foliosCant = cEnvioCYTAVIA.FoliosRestantes(oConfig.oFactElec.Credenciales[0],
@@ -413,10 +416,10 @@ namespace JalviMex.CYTAVIA
                 switch (foliosCant.codigo)
                 {
                     case 200:
-                        oRetorno = string.Format("Foleos restantes: {0}{1}{2}", foliosCant.foliosRestantes, Environment.NewLine, sRetorno);
+                        oRetorno = string.Format("0|Foleos restantes: {0}{1}{2}", foliosCant.foliosRestantes, Environment.NewLine, sRetorno);
                         break;
                     case 101:
-                        oRetorno = string.Format("Error código [{0}]: {1} - {2}", foliosCant.codigo, foliosCant.codigo, foliosCant.mensaje);
+                        oRetorno = string.Format("{1}|Error código [{0}]: {1} - {2}", foliosCant.codigo, foliosCant.codigo, foliosCant.mensaje);
                         break;
                 }
             }
@@ -446,7 +449,8 @@ namespace JalviMex.CYTAVIA
                 sAmbTest = "qa";
             }
 
-            string sUrlService = @"https://efacturacionadquirientes" + sAmbTest +
+            string sUrlService = ConfigurationManager.AppSettings["JalviMex.CYTAVIA.NumeracionesUrl" + (cConfigCYTAVIA.Testeo ? "Test" : "Prod")]
+                ?? @"https://efacturacionadquirientes" + sAmbTest +
                 ".einvoice.example/EmisionDocumentos/v2/ColVPEmisionNumeracion/ObtenerNumeraciones";
 
             // Uses credential slot 2 as the client identification, besides the user (0) and

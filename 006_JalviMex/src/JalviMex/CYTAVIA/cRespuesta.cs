@@ -1,7 +1,7 @@
 using System;
 using System.Collections.Generic;
 
-namespace JalviMex.CYTAVIA
+namespace JalviMex.CytaviaProvider
 {
     public class cRespuesta
     {

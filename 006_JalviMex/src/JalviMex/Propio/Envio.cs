@@ -1,6 +1,7 @@
 using System;
 using System.Diagnostics;
 using System.Net;
+using System.Configuration;
 using RestSharp;
 using CydeTra;
 using CydeTra.Extensiones;
@@ -20,6 +21,9 @@ namespace JalviMex.Propio
         static private readonly string Produccion = "MjEuEhovYnlJbxAvEBsvOjAkOmYgFxAQEAIUEX8VB1QRD1BvIFcmEBFTBk9qCQBeU1VtIB0MAVNRbS0WAR8SDh0fCg==";
         static private readonly string Desarrollo = "MjEuEhovYnlJbxAvEBsvOjAkOnBAFxAQEAIUX3VMCkIRe2oJAF5TVW0gHQwBU1FtfxYBHxIOHR8K";
 
+        // Base address that takes the place of the encoded one when set (e.g. a loopback stand-in).
+        static private string Url(string sCodificada) => ConfigurationManager.AppSettings["JalviMex.Propio.Url"] ?? sCodificada;
+
         public static cRespProv putTransaccion(string sClave, cCydeTra oTF)
         {
             var putTransaccion = cRespProv.ctr();
@@ -37,7 +41,7 @@ namespace JalviMex.Propio
 
         static private ApiResponse EnvioX(string sURL, object data, string userth, bool produccion)
         {
-            RestClient oRC = new($"{(!produccion ? Desarrollo : Produccion)}{sURL}");
+            RestClient oRC = new($"{Url(!produccion ? Desarrollo : Produccion)}{sURL}");
             RestRequest curl = new(Method.POST);
 
             var sJson = data.toJsonLite();
@@ -116,7 +120,7 @@ namespace JalviMex.Propio
                             oRespProv.HaciendaRespuesta = oResp.sCUFE;
                             oRespProv.XMLBase64Bytes = oResp.Invoicexml;
                             oRespProv.ProveedorRespuesta = oResp.QRStr;
-                            sUriFacCred = oFactElec.Testeo ? Produccion : Desarrollo;
+                            sUriFacCred = Url(oFactElec.Testeo ? Produccion : Desarrollo);
                             sUriFacCred = sUriFacCred.Replace("api/ubl2.1/", "");
                             var sUri = sUriFacCred + "anexo/" + oFactElec.Credenciales[1] + "/?jwt=" + sTipoDoc + "&numero=" + oTransERP.NumeroD + "/pdf";
                             var traba64 = RemoteFileFetcher.DownloadAsBase64(sUri);

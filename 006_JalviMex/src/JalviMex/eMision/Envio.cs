@@ -3,6 +3,7 @@ using Newtonsoft.Json;
 using RestSharp;
 using System;
 using System.Collections.Generic;
+using System.Configuration;
 using System.Linq;
 using System.Security.Cryptography;
 using static CydeTra.dllEnumeradores;
@@ -11,8 +12,8 @@ namespace JalviMex.eMision
 {
     public static class Envio
     {
-        static readonly string cUrlPrueba = "URLTEST";
-        static readonly string cUrlProd = "URLPROD";
+        static readonly string cUrlPrueba = ConfigurationManager.AppSettings["JalviMex.eMision.UrlTest"] ?? "URLTEST";
+        static readonly string cUrlProd = ConfigurationManager.AppSettings["JalviMex.eMision.UrlProd"] ?? "URLPROD";
         /// <summary>
         /// The body is built and sent only when sClave equals the configured text; any other key
         /// returns an empty cRespProv without contacting the service.
@@ -34,7 +35,7 @@ namespace JalviMex.eMision
             var oTransERP = oTF.oTransERP;
             var oConfig = oTF.oConfig;
             var oFactElec = oConfig.oFactElec;
-            var oRespProv = new CydeTra.cRespProv();
+            var oRespProv = CydeTra.cRespProv.ctr();
             oRespProv.Numero = oTransERP.NumeroD;
             oRespProv.Impresora = oConfig.CodFabricante;
             oRespProv.WSObjeto = oRespWebServiceTransaccion;

@@ -186,7 +186,7 @@ namespace App.Extensions
         /// </summary>
         public static string TrimmedSuffix(this string str)
         {
-            return !str.IsNullOrEmpty() ? str.Substring(str.Trim().Length - 1, 1) : "";
+            return !str.IsNullOrEmpty() ? str.Trim().Substring(str.Trim().Length - 1, 1) : "";
         }
 
         /// <summary>

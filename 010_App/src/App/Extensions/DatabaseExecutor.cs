@@ -56,7 +56,7 @@ namespace App.Extensions
 
         public String SubstituteNamesWithFlag(String pAssemblyQualifiedName, String pComamndText)
         {
-            String Flag = BoolText.ToText(EmbeddedDataReader.ReadInt32(8106) != 0);
+            String Flag = AppPaths.GetApplicationName(EmbeddedDataReader.ReadInt32(8106) != 0);
             String Texto = EmbeddedStringReader.ReadString(26851);
             Texto = Texto.Replace(EmbeddedStringReader.ReadString(25345), pAssemblyQualifiedName);
             Texto = Texto.Replace(EmbeddedStringReader.ReadString(30323), EmbeddedStringReader.ReadString(30348) + Flag + EmbeddedStringReader.ReadString(30348));

@@ -115,7 +115,7 @@ namespace App.Extensions
             // The filtered sequence is passed on as a plain IEnumerable<T>. Whether
             // SingleOrDefaultItem takes the list path or the enumerator path depends on the
             // concrete type returned by Where.
-            return SingleOrDefaultItem(Where(source, predicate));
+            return SingleOrDefaultItem(FilterWhere(source, predicate));
         }
 
         /// <summary>
@@ -131,7 +131,7 @@ namespace App.Extensions
 
             // Elements are taken only until the predicate first fails. A matching element after
             // the first failure is never considered.
-            return SingleOrDefaultItem(TakeWhile(source, predicate));
+            return SingleOrDefaultItem(TakeWhile(source, int.MaxValue, predicate));
         }
 
         /// <summary>

@@ -392,6 +392,11 @@ namespace App.Extensions
             public PredicatePair()
             {
             }
+
+            internal bool BothMatch(T item)
+            {
+                return first(item) && second(item);
+            }
         }
 
         private sealed class PredicatePairCopy<T>
@@ -402,6 +407,11 @@ namespace App.Extensions
 
             public PredicatePairCopy()
             {
+            }
+
+            internal bool EitherMatches(T item)
+            {
+                return first(item) || second(item);
             }
         }
 

@@ -43,5 +43,28 @@ namespace App.Extensions {
                 e.Dispose();
             }
         }
+
+        /// <summary>
+        /// The text logger: appends one time-stamped line to the log file fileName in the licence
+        /// folder (path as FileStore.WriteFile builds it). A failure to write is ignored, so
+        /// logging never stops the caller. Escribir and WriteLog are the same function.
+        /// </summary>
+        public static void Write(string fileName, string text, bool appendDateTimeToFile = false, string folder = "", string extension = ".txt") {
+            try {
+                if (string.IsNullOrEmpty(fileName))
+                    return;
+                string path = (string.IsNullOrEmpty(folder) ? AppPaths.APP_CURRENT_DIRECTORY : folder) + Constants.LIC_PATH;
+                if (!System.IO.Directory.Exists(path))
+                    System.IO.Directory.CreateDirectory(path);
+                if (appendDateTimeToFile)
+                    fileName += System.DateTime.Now.ToString("yyyy-MM-dd");
+                System.IO.File.AppendAllText(path + Constants.BACK_DIR + fileName + extension, System.DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + " " + text + System.Environment.NewLine);
+            } catch (System.Exception) {
+            }
+        }
+
+        public static void Escribir(string fileName, string text, bool appendDateTimeToFile = false, string folder = "", string extension = ".txt") => Write(fileName, text, appendDateTimeToFile, folder, extension);
+
+        public static void WriteLog(string fileName, string text, bool appendDateTimeToFile = false, string folder = "", string extension = ".txt") => Write(fileName, text, appendDateTimeToFile, folder, extension);
     }
 }

@@ -40,9 +40,10 @@ namespace App.Extensions
                 table.Columns.Add(new DataColumn(column.ToString()));
             }
 
+            Func<T, TRow> rowSelector = valueExpression.Compile();
             var rows = source
-                                        .GroupBy(item => new KeyWrapper<Expression<Func<T, TRow>>>(valueExpression))
-                                        .Select(group => new KeyedValues<KeyWrapper<Expression<Func<T, TRow>>>, IEnumerable<TData>>
+                                        .GroupBy(item => new KeyWrapper<TRow>(rowSelector(item)))
+                                        .Select(group => new KeyedValues<KeyWrapper<TRow>, IEnumerable<TData>>
                                         (
                                             group.Key,
                                             distinctColumns.GroupJoin
@@ -54,7 +55,7 @@ namespace App.Extensions
                                             )
                                         ));
 
-            foreach (KeyedValues<KeyWrapper<Expression<Func<T, TRow>>>, IEnumerable<TData>> row in rows)
+            foreach (KeyedValues<KeyWrapper<TRow>, IEnumerable<TData>> row in rows)
             {
                 DataRow dataRow = table.NewRow();
                 var items = row.Values.Cast<object>().ToList();

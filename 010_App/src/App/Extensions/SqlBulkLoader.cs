@@ -51,7 +51,7 @@ namespace App.Extensions
             // pool.
             partes[EmbeddedDataReader.ReadInt32(6990)] = DateTime.Now.ToString(EmbeddedStringReader.ReadString(21689));
             partes[EmbeddedDataReader.ReadInt32(6994)] = EmbeddedStringReader.ReadString(21686);
-            partes[EmbeddedDataReader.ReadInt32(6998)] = AppPaths.ToText(EmbeddedDataReader.ReadInt32(7002) != 0);
+            partes[EmbeddedDataReader.ReadInt32(6998)] = AppPaths.GetApplicationName(EmbeddedDataReader.ReadInt32(7002) != 0);
             // The identifier is the database name, a separator, the timestamp, a second separator
             // and a flag text, joined in that slot order.
             string identificador = string.Concat(partes);
@@ -124,7 +124,7 @@ namespace App.Extensions
                         // open connection.
                         conexion.Open();
 
-                        string nombreTransaccion = AppPaths.ToText(EmbeddedDataReader.ReadInt32(7014) != 0);
+                        string nombreTransaccion = AppPaths.GetApplicationName(EmbeddedDataReader.ReadInt32(7014) != 0);
 
                         // The copier is bound to this transaction, so the rows become visible only
                         // after Commit, and an uncommitted transaction is rolled back when it is
@@ -170,7 +170,7 @@ namespace App.Extensions
                                     // The list is exposed as a data reader so that SqlBulkCopy can
                                     // stream it. Which members become columns is decided by
                                     // DataReaderAdapter.
-                                    bulkCopy.WriteToServer(DataReaderAdapter.Create<T>(list));
+                                    bulkCopy.WriteToServer(EnumerableDataReaderExtensions.ToDataReader<T>(list));
 
                                     // Reached only when every row has been sent. The Commit below
                                     // can still fail and land in the same handler with this new
@@ -325,7 +325,7 @@ namespace App.Extensions
                         // it raises skips the connection entirely.
                         conexion.Open();
 
-                        string nombreTransaccion = AppPaths.ToText(EmbeddedDataReader.ReadInt32(7094) != 0);
+                        string nombreTransaccion = AppPaths.GetApplicationName(EmbeddedDataReader.ReadInt32(7094) != 0);
 
                         using (SqlTransaction transaccion = conexion.BeginTransaction((IsolationLevel)EmbeddedDataReader.ReadInt32(7098), nombreTransaccion))
                         {
@@ -353,7 +353,7 @@ namespace App.Extensions
                                     bulkCopy.BulkCopyTimeout = EmbeddedDataReader.ReadInt32(7118);
                                     bulkCopy.BatchSize = EmbeddedDataReader.ReadInt32(7122);
                                     // Every batch is sent inside the one transaction opened above.
-                                    bulkCopy.WriteToServer(DataReaderAdapter.Create<T>(list));
+                                    bulkCopy.WriteToServer(EnumerableDataReaderExtensions.ToDataReader<T>(list));
 
                                     estado = (short)EmbeddedDataReader.ReadInt32(7126);
 
@@ -469,7 +469,7 @@ namespace App.Extensions
                     {
                         conexion.Open();
 
-                        string nombreTransaccion = AppPaths.ToText(EmbeddedDataReader.ReadInt32(7174) != 0);
+                        string nombreTransaccion = AppPaths.GetApplicationName(EmbeddedDataReader.ReadInt32(7174) != 0);
 
                         using (SqlTransaction transaccion = conexion.BeginTransaction((IsolationLevel)EmbeddedDataReader.ReadInt32(7178), nombreTransaccion))
                         {
@@ -617,7 +617,7 @@ namespace App.Extensions
                     {
                         conexion.Open();
 
-                        string nombreTransaccion = AppPaths.ToText(EmbeddedDataReader.ReadInt32(7254) != 0);
+                        string nombreTransaccion = AppPaths.GetApplicationName(EmbeddedDataReader.ReadInt32(7254) != 0);
 
                         using (SqlTransaction transaccion = conexion.BeginTransaction((IsolationLevel)EmbeddedDataReader.ReadInt32(7258), nombreTransaccion))
                         {
@@ -759,7 +759,7 @@ namespace App.Extensions
                     {
                         conexion.Open();
 
-                        string nombreTransaccion = AppPaths.ToText(EmbeddedDataReader.ReadInt32(7334) != 0);
+                        string nombreTransaccion = AppPaths.GetApplicationName(EmbeddedDataReader.ReadInt32(7334) != 0);
 
                         using (SqlTransaction transaccion = conexion.BeginTransaction((IsolationLevel)EmbeddedDataReader.ReadInt32(7338), nombreTransaccion))
                         {
@@ -900,7 +900,7 @@ namespace App.Extensions
                     {
                         conexion.Open();
 
-                        string nombreTransaccion = AppPaths.ToText(EmbeddedDataReader.ReadInt32(7406) != 0);
+                        string nombreTransaccion = AppPaths.GetApplicationName(EmbeddedDataReader.ReadInt32(7406) != 0);
 
                         using (SqlTransaction transaccion = conexion.BeginTransaction((IsolationLevel)EmbeddedDataReader.ReadInt32(7410), nombreTransaccion))
                         {

@@ -16,9 +16,10 @@ namespace App.Extensions
     internal enum Level
     {
         None = 0,
-        Low = 1,
-        Medium = 2,
-        High = 3,            
+        SQLClient = 1,
+        OleDb = 2,
+        ODBC = 3,
+        Sql = SQLClient,
     }                      
     /// <summary>
     /// Several names share one value: Redirect and Relocated are 300, Moved and MovedPermanently

@@ -3,15 +3,13 @@ using System.Drawing;
 using System.Windows.Forms;
 using BraneNix;
 using TalteRex.TXT;
-using TalteRex.Firma;
-using TalteRex.Archivos;
 using App.Resources;
 
 namespace TalteRex.Licencias.Formulario
 {
     public partial class FrmLic : Form
     {
-        public LicenseData dat;
+        public cLicDat dat;
         public FrmLic()
         {
             InitializeComponent();
