@@ -3,7 +3,7 @@ Imports System.Net
 Imports System.Text
 Imports System.Text.RegularExpressions
 Imports Newtonsoft.Json
-Imports TalteRex.Extensiones
+Imports TalteRex.Extensiones.Extensiones
 Imports CydeTra
 Imports CydeTra.Extensiones
 
@@ -12,6 +12,13 @@ Imports CydeTra.Extensiones
 ''' Shared, so the process holds one token set and every call reuses it until it is replaced.
 ''' </summary>
 Public Class ADAPIQBO
+    ' Branch and station codes of the QBO documents, their TipoFac (invoice, credit memo) and the search by
+    ' DocNumber kind of getlFact/getlNC.
+    Private Const sCS As String = "00001"
+    Private Const sCodETF As String = "QBO"
+    Private Const sTipoFAC As String = "F"
+    Private Const sTipoND As String = "D"
+    Private Const sTipoDF As String = "DF"
 
     ''' <summary>
     ''' doCallAPIQBO fetches a new token set only while access_token is Nothing. A failed fetch

@@ -4,11 +4,38 @@ Imports System.Text
 Imports TalteRex.DocManejosCSV
 Imports TalteRex.Extensiones
 Imports CydeTra
-Imports CydeTra.Extensiones
+Imports CydeTra.Extensiones.Extensiones
 Imports Formatting = Newtonsoft.Json.Formatting
 Imports JsonSerializerSettings = Newtonsoft.Json.JsonSerializerSettings
 
 Public Class ADAPPAN
+    ' The file-folder source: file pattern (from the credit-note type), tax codes of the 7/10/15 % rates, the
+    ' document codes of column 0 and the TipoFac they give, client classes, date format, defaults, and the
+    ' answer folders, paths and lines written back.
+    Private Const aPrefijoDevolucion As String = "{0}*"
+    Private Const MsgArchivoNoDisponible As String = "Archivo no disponible {0}: {1}"
+    Private Const AR10 As String = "1"
+    Private Const AR15 As String = "2"
+    Private Const AR20 As String = "3"
+    Private Const ImpVentas As String = "ITBMS"
+    Private Const StringNumero As String = "00001"
+    Private Const CodEstaGeneral As String = "001"
+    Private Const CodClieGenerico As String = "GENERICO"
+    Private Const FactGeneral As String = "FG"
+    Private Const FactCredito As String = "FC"
+    Private Const FactImpren As String = "FI"
+    Private Const fFrmPVE As String = "PVE"
+    Private Const fFrmImpren As String = "IMPREN"
+    Private Const TipoFactura As String = "F"
+    Private Const TipoFacturaCredito As String = "D"
+    Private Const TipoFacturaPOS As String = "T"
+    Private Const FormatFechaCVS As String = "dd/MM/yyyy"
+    Private Const Dir_Ok As String = "\Procesados"
+    Private Const Dir_Error As String = "\Errores"
+    Private Const FORMAT_PATH_CONTIN As String = "{0}\{1}.RES"
+    Private Const aOnumero As String = "{0}\{1}"
+    Private Const FormatPosteoOk As String = "{0}|{1}|{2}"
+    Private Const FormatPosteoError As String = "{0}|ERROR|{1}"
 
     Public Shared Function getDetallesCVS(ByVal lDatos As List(Of String)) As cTransERP
         Dim Resultado As New cTransERP

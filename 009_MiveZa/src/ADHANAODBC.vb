@@ -1,9 +1,20 @@
 Imports System.Data.Odbc
 Imports CydeTra
-Imports CydeTra.Extensiones
+Imports CydeTra.Extensiones.Extensiones
 Imports TalteRex.Extensiones
 Imports App
 Public Class ADHANAODBC
+    ' Log file of the queries (under ErrorLogPath), the names of the reads in error messages, the
+    ' credit/debit note kinds (cTransERP.Tipo) and the credit-note TipoFac.
+    Private Const sAQUI As String = "{0}ADHANAODBC.log"
+    Private Const mCODCLI As String = "cliente"
+    Private Const mITEMSTRANS As String = "detalles"
+    Private Const mPAGOS As String = "pagos"
+    Private Const mENCABEZADOS As String = "encabezados"
+    Private Const mNOTA_CREDIT As String = "NC"
+    Private Const mNOTA_DEBITO As String = "ND"
+    Private Const mTIPOFAC As String = "N"
+    Private Const ENTER As String = vbCrLf
 
     Public Shared Function getCliente(oTranERP As cTransERP, oConfig As cConfig) As cClient
         Dim InicialQuery = oConfig.oOtraFuenteDatos.Credenciales(3)
@@ -341,8 +352,8 @@ order by transacc.numunico desc, transacc.reng_neto desc
             .CancelC = oPays.CancelC
         End With
         If oTran.TipoFac = mTIPOFAC Then auxTrans.oReferencia = New cReferencia With {.HaciendaRespuesta = ""}
-        auxTrans.CodEsta = FiscalGlobals.CodEstacion
-        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.WriteTextFile(String.Format(sAQUI, FiscalGlobals.ErrorLogPath), toJson(auxTrans))
+        auxTrans.CodEsta = oConfig.CodEsta.lGetValue(0)
+        If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.WriteTextFile(String.Format(sAQUI, FiscalGlobals.ErrorLogPath), auxTrans.toJson())
         Return auxTrans
     End Function
 

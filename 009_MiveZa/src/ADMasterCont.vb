@@ -5,7 +5,7 @@ Imports CydeTra
 Imports Newtonsoft.Json
 Imports System.Text
 Imports TalteRex.Extensiones
-Imports CydeTra.Extensiones
+Imports CydeTra.Extensiones.Extensiones
 Imports MiveZa.StringResources
 
 Public Class ADMasterCont

@@ -10,14 +10,20 @@ Public Class ADOfiBarman
     Private Shared _servidor As String = ""
     Private Shared _imagen As String = ""
     Private Shared _tablas As String = ""
+    ''' <summary>The kinds of read: one fiscal document (TipoFac F), one non-fiscal document, or a Z summary.</summary>
+    Private Class Transaccion
+        Public Const FISCAL As String = "F"
+        Public Const NO_FISCAL As String = "NF"
+        Public Const RESUMEN_POR_NUMEROZ As String = "Z"
+    End Class
     Public Shared Function getItems(ByVal oTran As cTransERP) As cTransERP
         Dim item As New cTransERP
         Dim sTablaIva As String = If(oTran.TipoFac = "F", _imagen, _tablas)
 
         ' Quotes in the type and number are doubled before they go into the SQL. Each line's total
         ' is multiplied by its own factor.
-        SpoolerQueries.sSQL = String.Format("SELECT R.CodInve,Descrip1,Cantidad,PrecioUnit,D1,D2,PrecioTota*{4} as PrecioTota,PrecioSInf*{4},NroLinea,Factor FROM dbo.TransItem AS R LEFT JOIN {1}.Inventario AS I ON I.Cod_inve=R.CodInve WHERE TipoFac='{2}' AND NumeroD='{3}'", _databaseinv, _databasecontable, Replace(oTran.TipoFac, "'", "''"), Replace(oTran.NumeroD, "'", "''"), "r.factor")
-        Dim itemsTrans As List(Of cItemTrans) = SpoolerQueries.Listas(Of cItemTrans)(SpoolerQueries.sSQL)
+        App.SharedServices.ConnectionString = String.Format("SELECT R.CodInve,Descrip1,Cantidad,PrecioUnit,D1,D2,PrecioTota*{4} as PrecioTota,PrecioSInf*{4},NroLinea,Factor FROM dbo.TransItem AS R LEFT JOIN {1}.Inventario AS I ON I.Cod_inve=R.CodInve WHERE TipoFac='{2}' AND NumeroD='{3}'", _databaseinv, _databasecontable, Replace(oTran.TipoFac, "'", "''"), Replace(oTran.NumeroD, "'", "''"), "r.factor")
+        Dim itemsTrans As List(Of cItemTrans) = App.SharedServices.ConnectorPrimary.Listas(Of cItemTrans)(App.SharedServices.ConnectionString)
 
         ' The "DESCUENTO PARCIAL" line is not a sale line. It is removed from the list, and its
         ' price becomes the discount to spread.
@@ -85,8 +91,8 @@ Public Class ADOfiBarman
     Public Shared Function getCliente(ByVal sCodClie As String) As cClient
         Dim item As cClient
 
-        SpoolerQueries.sSQL = String.Format("SELECT RifCliente AS ID3,ID3uno as Nroid3,'' as nomclie,Memo,Direc1,Direc2,telef1,telef2 FROM {0}.Clientes WHERE Codclie='{1}'", _databasecontable, Replace(sCodClie, "'", "''"))
-        item = SpoolerQueries.Objeto(Of cClient)(SpoolerQueries.sSQL)
+        App.SharedServices.ConnectionString = String.Format("SELECT RifCliente AS ID3,ID3uno as Nroid3,'' as nomclie,Memo,Direc1,Direc2,telef1,telef2 FROM {0}.Clientes WHERE Codclie='{1}'", _databasecontable, Replace(sCodClie, "'", "''"))
+        item = App.SharedServices.ConnectorPrimary.Objeto(Of cClient)(App.SharedServices.ConnectionString)
 
         ' Fiscal data is looked up by the ID3 from the Clientes row, and the fields below
         ' overwrite that row's values.
@@ -121,7 +127,7 @@ Public Class ADOfiBarman
             ' A negative number means there is no summary. The flag is cleared and an empty list
             ' is returned.
             If CDbl(sTmpNumero) < 0 Then
-                SpoolerFiscal.enProcesoUltimoNumero = False
+                App.FiscalGlobals.enProcesoUltimoNumero = False
                 MsgBox("Sin últimos Números", vbOKOnly, "Importante")
                 Return New List(Of cTransERP)
             End If
@@ -156,8 +162,8 @@ Public Class ADOfiBarman
                 condNumeros = String.Format("R_reporte='{0}' and Resumen=1", Replace(sNumero, "'", "''"))
         End Select
 
-        SpoolerQueries.sSQL = String.Format("SELECT TipoFac,Numerod,Fecha,mtoNeto as TotalNeto,mtotot as Total,tottax as Impuesto,' ' as CodClie from {0}.TransaccionEnc where {1} COLLATE Latin1_General_CI_AS AND {2}", _databaseinv, condTiposFac, condNumeros)
-        Return SpoolerQueries.Listas(Of cTransERP)(SpoolerQueries.sSQL)
+        App.SharedServices.ConnectionString = String.Format("SELECT TipoFac,Numerod,Fecha,mtoNeto as TotalNeto,mtotot as Total,tottax as Impuesto,' ' as CodClie from {0}.TransaccionEnc where {1} COLLATE Latin1_General_CI_AS AND {2}", _databaseinv, condTiposFac, condNumeros)
+        Return App.SharedServices.ConnectorPrimary.Listas(Of cTransERP)(App.SharedServices.ConnectionString)
     End Function
     ''' <summary>
     ''' Opens a connection with the spooler's credentials and runs a trivial query. It returns False
@@ -166,12 +172,12 @@ Public Class ADOfiBarman
     Public Shared Function ActualizarTablas(ByVal sDB As String) As Boolean
         Dim cnx As New Conectar
 
-        Dim params As cParametrosConexion = cnx.Conexion(SpoolerFiscal.data.server, sDB, SpoolerFiscal.data.user, SpoolerFiscal.data.pass)
+        Dim params As cParametrosConexion = cnx.Conexion(App.SharedServices.ConnectionParameters.server, sDB, App.SharedServices.ConnectionParameters.user, App.SharedServices.ConnectionParameters.pass)
         If cnx.Conectado Then
 
 
-            SpoolerQueries.sSQL = "Select 1"
-            Return cnx.Ejecutar(SpoolerQueries.sSQL)
+            App.SharedServices.ConnectionString = "Select 1"
+            Return cnx.Ejecutar(App.SharedServices.ConnectionString)
         Else
             Return False
         End If

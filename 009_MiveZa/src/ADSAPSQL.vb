@@ -1,6 +1,6 @@
 Imports App
 Imports TalteRex.Extensiones
-Imports CydeTra.Extensiones
+Imports CydeTra.Extensiones.Extensiones
 
 Public Class ADSAPSQL
 

@@ -4,6 +4,14 @@ Imports CydeTra
 Imports App
 
 Public Class ADpan
+    ''' <summary>The inventory group of SAAGRUPOS (next to "CLIE" for clients).</summary>
+    Private Const gp_INVE As String = "INVE"
+    ''' <summary>The document kinds whose counters getCorrelativos advances: petrol, diesel, credit.</summary>
+    Private Class cFP
+        Public Const GNC As String = "GNC"
+        Public Const GAC As String = "GAC"
+        Public Const CRE As String = "CRE"
+    End Class
 
     Public Shared Function getCodigoItemsPan(lItems As List(Of cItemTrans)) As List(Of cItemTrans)
         Dim lStr As List(Of String) = lItems.Select(Function(o) String.Format("'{0}'", Replace(o.CodItem, "'", "''"))).ToList

@@ -4,7 +4,7 @@ Imports Newtonsoft.Json
 Imports TalteRex.Comun
 Imports TalteRex.Extensiones
 Imports CydeTra
-Imports CydeTra.Extensiones
+Imports CydeTra.Extensiones.Extensiones
 Imports App
 Public Class APICredPA
     ''' <summary>
@@ -104,7 +104,7 @@ Public Class APICredPA
         ' Matches on both number and type. The first match wins, and Nothing is passed on when
         ' none match.
         Dim oEncabezado = oEncabezados.Where(Function(cd) cd.Numero = oTrERP.NumeroD And cd.Tipo = oTrERP.OTipo).FirstOrDefault()
-        oTran = EncabezadoToTrans(oEncabezado, oTrERP.NumeroD)
+        oTran = Comun.EncabezadoToTrans(oEncabezado, oTrERP.NumeroD)
         Return oTran
     End Function
     Public Shared Function putRespuesta(oTF As cCydeTra)

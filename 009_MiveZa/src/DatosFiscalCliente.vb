@@ -2,6 +2,8 @@ Imports System.Text.RegularExpressions
 Imports TalteRex
 
 Public Class DatosFiscalCliente
+    ''' <summary>The Panamanian ID type taken as the default one (TipoID3 1, TipoCli 0).</summary>
+    Private Const Default2 As String = "Default"
 
 #Disable Warning IDE0060 ' Remove unused parameter
     ''' <summary>

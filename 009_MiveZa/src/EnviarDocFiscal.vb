@@ -73,7 +73,7 @@ Public Class EnviarDocFiscal
         Dim oConfig As CydeTra.cConfig = oTF.oConfig
         Select Case oConfig.CodFabricante
             Case ""
-                Return GarreTec.VenezuelaTaxPrinterDispatch.Envio.putTransaccion(App.FiscalGlobals.ErrorMessage, oTF)
+                Return GarreTec.TFVeImpD.Envio.putTransaccion(App.FiscalGlobals.ErrorMessage, oTF)
 
             Case ""
                 Return GarreTec.Solrilin.Envio.putTransaccion(App.FiscalGlobals.ErrorMessage, oTF)

@@ -1,5 +1,5 @@
 Imports CydeTra
-Imports TalteRex.Extensiones
+Imports TalteRex.Extensiones.Extensiones
 Imports TfhkaNet.IF.VE
 Imports App
 

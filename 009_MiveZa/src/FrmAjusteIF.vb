@@ -6,6 +6,21 @@ Imports CydeTra
 ''' printer.
 ''' </summary>
 Public Class FrmAjusteIF
+    ''' <summary>The document types of the adjustment: an increase is an invoice, a decrease a credit note.</summary>
+    Private Class TipoComp
+        Public Const AumentoFac As String = "F"
+        Public Const DisminucionNC As String = "D"
+    End Class
+    ''' <summary>The tax kinds of a line (cItemTrans.TipoIVA): exempt and the rates A, B, C.</summary>
+    Private Enum TipoTax As Short
+        Exento = 0
+        TarifaA = 1
+        TarifaB = 2
+        TarifaC = 3
+    End Enum
+    ''' <summary>The operator and seller code of the adjustment, and the item code of the non-creditable line.</summary>
+    Private Const OpFiscal As String = "OPFISCAL"
+    Private Const SinDerechoC As String = "SDC"
     Dim oConfig As New cConfig
     Dim oTAXES As New SATAXESajuste
     Dim AumA As Decimal = 0

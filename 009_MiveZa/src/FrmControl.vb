@@ -1,7 +1,7 @@
 #Region "Imports"
 
 Imports DevComponents.DotNetBar
-Imports TalteRex.Extensiones
+Imports TalteRex.Extensiones.Extensiones
 Imports System.ComponentModel
 Imports DevComponents.DotNetBar.Metro
 

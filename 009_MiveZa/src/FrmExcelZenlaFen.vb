@@ -3,7 +3,7 @@ Imports TalteRex
 
 Imports TalteRex.Recursos
 Imports TalteRex.Componentes
-Imports TalteRex.Extensiones
+Imports TalteRex.Extensiones.Extensiones
 Imports System.ComponentModel
 Imports DevComponents.DotNetBar
 Public Class FrmExcelZenlaFen
@@ -24,7 +24,7 @@ Public Class FrmExcelZenlaFen
         ' Documents are only loaded for Venezuela. Any other country leaves lTrans empty, which
         ' shows the note and keeps sending disabled.
         Select Case oeConfig.CodPais
-            Case paisCodigo._Venezuela
+            Case "VEN"
                 Dim oApp As New cCydeTra()
                 oApp.oConfig = oeConfig
                 Dim oTransERP As New cTransERP
@@ -91,14 +91,14 @@ Public Class FrmExcelZenlaFen
                 ' percentage is always 0; CProg only spins.
                 bgw.ReportProgress(0, $"Realizando el {j} de {lTrans.Count} documento")
                 j += 1
-                oApp.Procesar(False)
+                App.FiscalGlobals.ProcessTransaction(oApp, False)
             Next
         Catch ex As Exception
             ' Any exception ends the loop, so later documents are not sent while earlier ones stay
             ' processed.
-            cImpresiones.TXTLogJson($"No se encontro el archivo {ex.Message} {ex.StackTrace}")
+            App.SharedServices.TextLogger.TXTLogJson($"No se encontro el archivo {ex.Message} {ex.StackTrace}")
 
-            Select Case MsgBox(ex.Message, vbOKOnly, $"{cObnoLiaNombres.Titulo} - Error Total!")
+            Select Case MsgBox(ex.Message, vbOKOnly, $"{App.ProgramSettings.ProgramInfo.Nombre_Programa} - Error Total!")
                 Case Else
             End Select
         End Try

@@ -50,7 +50,7 @@ Public Class FrmPanelActualizacion
         btTruncate.Enabled = oConfig.UsarOtraFuenteDatos
         btInsertTransDB.Enabled = False
         If oConfig.UsarOtraFuenteDatos Then
-            btInsertTransDB.Enabled = If(oConfig.oOtraFuenteDatos.FuenteDatos = TA.SAGEMULTIX, True, False)
+            btInsertTransDB.Enabled = If(oConfig.oOtraFuenteDatos.FuenteDatos = "SAGE_ODBC", True, False)
         End If
 
     End Sub
@@ -105,7 +105,7 @@ Public Class FrmPanelActualizacion
 
         Dim msg As String = $"Proceso de actualización finalizó. {vbNewLine}{vbNewLine}El Spooler se reiniciará para actualizar la siguiente versión."
 
-        Dim dRes As MsgBoxResult = MsgBox(msg, vbYesNo + vbDefaultButton2, Globales.bSoporte)
+        Dim dRes As MsgBoxResult = MsgBox(msg, vbYesNo + vbDefaultButton2, App.ProgramSettings.ProgramInfo.Nombre_Programa)
         If dRes = vbYes Then
             Dim sDirPkg As String = $"c:\Milavik\{App.FiscalGlobals.BaseDirectory}"
             '20242606 llamar al Function solo aqui que estamos en single thread
@@ -128,7 +128,7 @@ Public Class FrmPanelActualizacion
         If oConfig.UsarOtraFuenteDatos Then lCodeEsta.AddRange(oConfig.CodEsta)
 
         Dim msg As String = $"Para todas las transacciones pendientes las fecha de emisión será actualizada a fecha actual." & vbNewLine & "¿Desea continuar para ejecutar el Proceso?"
-        Dim dRes As MsgBoxResult = MsgBox(msg, vbYesNo + vbDefaultButton2, Globales.bSoporte)
+        Dim dRes As MsgBoxResult = MsgBox(msg, vbYesNo + vbDefaultButton2, App.ProgramSettings.ProgramInfo.Nombre_Programa)
         If dRes = vbYes Then
             If lCodeEsta.Count <> 0 Then
                 Dim oConfigUpdateDB As New cConfig With {.CodEsta = lCodeEsta, .CodSucu = oConfig.CodSucu}
@@ -273,7 +273,7 @@ Public Class FrmPanelActualizacion
             msg = $"(Sagemultix)."
         End If
 
-        Dim dRes As MsgBoxResult = MsgBox($"ADVERTENCIA: {vbNewLine}¿Realmente desea truncar los registros {msg} del sistema? ", vbYesNo + vbCritical + vbQuestion + vbDefaultButton2, Globales.bSoporte)
+        Dim dRes As MsgBoxResult = MsgBox($"ADVERTENCIA: {vbNewLine}¿Realmente desea truncar los registros {msg} del sistema? ", vbYesNo + vbCritical + vbQuestion + vbDefaultButton2, App.ProgramSettings.ProgramInfo.Nombre_Programa)
         If dRes = vbYes Then
             App.SharedServices.TextLogger.TXTLogJson("trans sujetas a migracion actualizar en sqllite....")
 

@@ -10,6 +10,8 @@ Imports App
 
 Partial Public Class FrmPanelConfiguracion
     Inherits DevComponents.DotNetBar.Metro.MetroForm
+    ''' <summary>Length of a full fiscal-printer serial (LicenseSetup and the licence library test 10).</summary>
+    Private Const QuerySerialIF As Integer = 10
 
 
     Private Sub SaveConfigurationClick(sender As Object, e As EventArgs) Handles btLicencia.Click

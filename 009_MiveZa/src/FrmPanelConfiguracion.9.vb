@@ -37,13 +37,13 @@ Partial Public Class FrmPanelConfiguracion
 
         If x.Count > 0 Then
             If x.Item(0).Status = ServiceProcess.ServiceControllerStatus.Running Then
-                Return New TalteRex.cItemGenerico(EmbeddedStrings.ReadString(378819), EmbeddedStrings.ReadString(381751))
+                Return TalteRex.cItemGenerico.ctr(EmbeddedStrings.ReadString(378819), EmbeddedStrings.ReadString(381751))
             Else
-                Return New TalteRex.cItemGenerico(EmbeddedStrings.ReadString(378812), EmbeddedStrings.ReadString(381708))
+                Return TalteRex.cItemGenerico.ctr(EmbeddedStrings.ReadString(378812), EmbeddedStrings.ReadString(381708))
             End If
 
         Else
-            Return New TalteRex.cItemGenerico(EmbeddedStrings.ReadString(281530), EmbeddedStrings.ReadString(381790))
+            Return TalteRex.cItemGenerico.ctr(EmbeddedStrings.ReadString(281530), EmbeddedStrings.ReadString(381790))
         End If
 
     End Function
@@ -128,7 +128,7 @@ Partial Public Class FrmPanelConfiguracion
                         ' Both shared fields are set before ShowDialog so the dialog opens with
                         ' this package. Several dropped packages open the dialog one after
                         ' another, each waiting for the previous one to close.
-                        My.Forms.FrmCargarFormato.sRTM = x.FullName.ToString
+                        My.Forms.FrmCargarFormato.FormatName = x.FullName.ToString
                         My.Forms.FrmCargarFormato.oRTMInfo = x
 
                         Debug.Print(x.FullName.ToString)

@@ -2,7 +2,7 @@ Imports QBXMLRP2Lib
 Imports System.Xml
 Imports Newtonsoft.Json
 Imports Newtonsoft.Json.Linq
-Imports CydeTra.Extensiones
+Imports CydeTra.Extensiones.Extensiones
 Imports CydeTra
 Imports TalteRex.Extensiones
 Imports TalteRex
@@ -14,6 +14,48 @@ Public Class QbdAdapter
 #Region "3. Variables de entorno"
 
     Private Shared sQBDRVersion As String = ""
+
+    ' Numbers and zero amounts of the mapping, the TipoFac of invoices and credit memos, branch, station and
+    ' unit codes, the Panama country code, the qbXML date format, messages, and the qbXML request version of
+    ' each QuickBooks year (getQBDRVersion).
+    Private Const cDECERO As Decimal = 0D
+    Private Const cCERO As Short = 0
+    Private Const cUNO As Short = 1
+    Private Const nCERO As Integer = 0
+    Private Const nUNO As Integer = 1
+    Private Const nDOS As Integer = 2
+    Private Const nTRES As Integer = 3
+    Private Const nCUATRO As Integer = 4
+    Private Const nCINCO As Integer = 5
+    Private Const nSEIS As Integer = 6
+    Private Const nSIETE As Integer = 7
+    Private Const nOCHO As Integer = 8
+    Private Const nCUARENTA As Integer = 40
+    Private Const tFACTURA As String = "F"
+    Private Const tNOTADECREDITO As String = "D"
+    Private Const tCO002 As String = "00002"
+    Private Const tFACT As String = "QBD"
+    Private Const sCant As String = "UND"
+    Private Const PCTCCPana As String = "PAN"
+    Private Const FormatoFecha As String = "yyyy-MM-dd"
+    Private Const _NO_HAY_FACTURAS As String = "No hay facturas"
+    Private Const _ERROR As String = "Error"
+    Private Const D2002 As String = "1"
+    Private Const D2003 As String = "2"
+    Private Const D2004 As String = "3"
+    Private Const D2005 As String = "4"
+    Private Const D2006 As String = "5"
+    Private Const D2007 As String = "6"
+    Private Const D2008 As String = "7"
+    Private Const D2009 As String = "8"
+    Private Const D2010 As String = "9"
+    Private Const D2011 As String = "10"
+    Private Const D2012 As String = "11"
+    Private Const D2013 As String = "12"
+    Private Const D2014 As String = "13"
+    Private Const D2017 As String = "13"
+    Private Const D2018 As String = "13"
+    Private Const D2038 As String = "16"
 
 #End Region
 

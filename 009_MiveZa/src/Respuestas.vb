@@ -10,6 +10,17 @@ Public Class cRespDocumentId
 End Class
 
 Public Class cGetDocumentStatus
+    ''' <summary>The pending and rejected states of a misFact document (accepted ones are 72-74, 90, 92, 94).</summary>
+    Public Enum Status
+        NADA = 0
+        ENVIADO_A_COLA = 1
+        FIRMA_DOCUMENTO = 2
+        ENVIADO_A_PARAMETRIZAR = 3
+        IMPOSIBLE_DE_CONCLUIR = 4
+        APLAZADO_PARA_ENVIO = 5
+        REINTENTAR_ENVIO = 6
+        ERROR_A_VALIDAR_GARNOVIO = 7
+    End Enum
     Public Property DocumentStatus As Integer
     ''' <summary>
     ''' Stays Date.MinValue when never assigned.

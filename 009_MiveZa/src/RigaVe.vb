@@ -1,6 +1,6 @@
 Imports System.Threading
 Imports App
-Imports TalteRex.Extensiones
+Imports TalteRex.Extensiones.Extensiones
 Imports CydeTra
 Imports CydeTra.cError
 Imports CydeTra.Genericas

@@ -4,7 +4,7 @@ Imports System.Text.RegularExpressions
 Imports App
 Imports TalteRex.Extensiones
 Imports CydeTra
-Imports CydeTra.Extensiones
+Imports CydeTra.Extensiones.Extensiones
 Public Class SELBERIXOdoo
 
     ''' <summary>
@@ -37,11 +37,11 @@ Public Class SELBERIXOdoo
                 End If
             Else
                 ' Manejo de errores
-                TXTLogJson($"Error en la respuesta: {oResponse.StatusCode} - {oResponse.StatusDescription}")
+                SharedServices.TextLogger.TXTLogJson($"Error en la respuesta: {oResponse.StatusCode} - {oResponse.StatusDescription}")
             End If
         Catch ex As Exception
             ' Manejo de excepciones
-            TXTLogJson($"Error al procesar la respuesta: {ex.Message}")
+            SharedServices.TextLogger.TXTLogJson($"Error al procesar la respuesta: {ex.Message}")
         End Try
         Return New List(Of cIntrPago)
     End Function
@@ -60,7 +60,7 @@ Public Class SELBERIXOdoo
 
         If AuditEnabled Then
             Dim sJson As String = Newtonsoft.Json.JsonConvert.SerializeObject(iCall)
-            WriteText(
+            SharedServices.TextLogger.WriteTextFile(
                 $"getCall {ErrorLogPath} GET {path}", sJson)
         End If
 
@@ -73,7 +73,7 @@ Public Class SELBERIXOdoo
 
             Dim oResponse As RestSharp.IRestResponse = oClient.Execute(oRequest)
             If AuditEnabled Then
-                WriteText(
+                SharedServices.TextLogger.WriteTextFile(
                 $"getCall {ErrorLogPath} POST {path} Status: {oResponse.StatusCode}", oResponse.Content)
             End If
 
@@ -187,7 +187,7 @@ Public Class SELBERIXOdoo
             ' Masks the password before logging. The empty check is required because
             ' String.Replace throws on an empty search string.
             Dim sLog As String = If(String.IsNullOrEmpty(lCre(3)), sCall, sCall.Replace(lCre(3), "****"))
-            WriteText(
+            SharedServices.TextLogger.WriteTextFile(
                 $"getCall {ErrorLogPath} GET {path}", sLog)
         End If
 
@@ -199,7 +199,7 @@ Public Class SELBERIXOdoo
         Try
             Dim oResponse As RestSharp.IRestResponse = oClient.Execute(oRequest)
             If AuditEnabled Then
-                WriteText(
+                SharedServices.TextLogger.WriteTextFile(
                  $"getCall {ErrorLogPath} POST {path} Status: {oResponse.StatusCode}", oResponse.Content)
             End If
             Dim rResponse As New cRestResponse
@@ -261,11 +261,11 @@ Public Class SELBERIXOdoo
                 Dim oResult = oResponse.Content.toObj(Of cRootFelCOL)().result
                 Return oResult
             Catch ex As Exception
-                TXTLogJson($"Error al procesar la respuesta: {ex.Message}")
+                SharedServices.TextLogger.TXTLogJson($"Error al procesar la respuesta: {ex.Message}")
                 Return New cFelCOL
             End Try
         Else
-            TXTLogJson($"Error en la respuesta: {oResponse.StatusCode} - {oResponse.StatusDescription}")
+            SharedServices.TextLogger.TXTLogJson($"Error en la respuesta: {oResponse.StatusCode} - {oResponse.StatusDescription}")
             Return New cFelCOL
         End If
     End Function
@@ -295,11 +295,11 @@ Public Class SELBERIXOdoo
                 Dim oResult = oResponse.Content.toObj(Of cRootRefDataFiscalVEN)()?.result?.FirstOrDefault
                 Return oResult
             Catch ex As Exception
-                TXTLogJson($"Error al procesar la respuesta: {ex.Message}")
+                SharedServices.TextLogger.TXTLogJson($"Error al procesar la respuesta: {ex.Message}")
             End Try
         Else
             ' Manejo de errores
-            TXTLogJson($"Error en la respuesta: {oResponse.StatusCode} - {oResponse.StatusDescription}")
+            SharedServices.TextLogger.TXTLogJson($"Error en la respuesta: {oResponse.StatusCode} - {oResponse.StatusDescription}")
         End If
         Return New cRefDataFiscalVEN
     End Function
@@ -322,12 +322,12 @@ Public Class SELBERIXOdoo
                 Dim oResult = oResponse.Content.toObj(Of cRootTAX)().result
                 Return oResult
             Catch ex As Exception
-                TXTLogJson($"Error al procesar la respuesta: {ex.Message}")
+                SharedServices.TextLogger.TXTLogJson($"Error al procesar la respuesta: {ex.Message}")
                 Return New List(Of cTaxOdoo)
             End Try
         Else
             ' Manejo de errores
-            TXTLogJson($"Error en la respuesta: {oResponse.StatusCode} - {oResponse.StatusDescription}")
+            SharedServices.TextLogger.TXTLogJson($"Error en la respuesta: {oResponse.StatusCode} - {oResponse.StatusDescription}")
             Return New List(Of cTaxOdoo)
         End If
     End Function
@@ -341,11 +341,11 @@ Public Class SELBERIXOdoo
                 Dim oResult = oResponse.Content.toObj(Of cRootPay)()?.result?.FirstOrDefault
                 Return oResult
             Catch ex As Exception
-                TXTLogJson($"Error al procesar la respuesta: {ex.Message}")
+                SharedServices.TextLogger.TXTLogJson($"Error al procesar la respuesta: {ex.Message}")
             End Try
         Else
             ' Manejo de errores
-            TXTLogJson($"Error en la respuesta: {oResponse.StatusCode} - {oResponse.StatusDescription}")
+            SharedServices.TextLogger.TXTLogJson($"Error en la respuesta: {oResponse.StatusCode} - {oResponse.StatusDescription}")
         End If
         Return New cResultPay
 
@@ -393,7 +393,7 @@ Public Class SELBERIXOdoo
         End Select
         If AuditEnabled Then
             Dim sTr As String = oTr.toJson()
-            WriteText($"Objeto a Importar {ErrorLogPath}", sTr)
+            SharedServices.TextLogger.WriteTextFile($"Objeto a Importar {ErrorLogPath}", sTr)
         End If
         Dim oT As cTransERP = OdooToTrans(oTr, oTF.oConfig.CodPais)
         Return oT
@@ -407,11 +407,11 @@ Public Class SELBERIXOdoo
                 Dim oResult = oResponse.Content.toObj(Of cRootPartner)().result.FirstOrDefault
                 Return oResult
             Catch ex As Exception
-                TXTLogJson($"Error al procesar la respuesta: {ex.Message}")
+                SharedServices.TextLogger.TXTLogJson($"Error al procesar la respuesta: {ex.Message}")
                 Return New cPartner
             End Try
         Else
-            TXTLogJson($"Error en la respuesta: {oResponse.StatusCode} - {oResponse.StatusDescription}")
+            SharedServices.TextLogger.TXTLogJson($"Error en la respuesta: {oResponse.StatusCode} - {oResponse.StatusDescription}")
             Return New cPartner
         End If
     End Function
@@ -462,7 +462,7 @@ Public Class SELBERIXOdoo
             End If
 
         Catch oEx As Exception
-            TXTLogJson($"Error en la respuesta: {oEx.Message},{oEx.StackTrace}")
+            SharedServices.TextLogger.TXTLogJson($"Error en la respuesta: {oEx.Message},{oEx.StackTrace}")
 
             Return New List(Of cTransERP)
         End Try
@@ -482,17 +482,17 @@ Public Class SELBERIXOdoo
                 If oResult.error Is Nothing Then
                     Return oResult.result
                 Else
-                    TXTLogJson($"Error en la respuesta: {oResponse.StatusCode} - {oResult.error.data.message}")
+                    SharedServices.TextLogger.TXTLogJson($"Error en la respuesta: {oResponse.StatusCode} - {oResult.error.data.message}")
                     Return -1
                 End If
 
             Else
-                TXTLogJson($"Error en la respuesta: Desconocido")
+                SharedServices.TextLogger.TXTLogJson($"Error en la respuesta: Desconocido")
                 Return -2
             End If
 
         Else
-            TXTLogJson($"Error en la respuesta: {oResponse.StatusCode} - {oResponse.StatusDescription}")
+            SharedServices.TextLogger.TXTLogJson($"Error en la respuesta: {oResponse.StatusCode} - {oResponse.StatusDescription}")
             Return -3
         End If
     End Function
@@ -543,7 +543,7 @@ Public Class SELBERIXOdoo
                 ' lowest id.
                 Return (From oAM In lAcM Order By oAM.id).ToList
             Catch oE As Exception
-                TXTLogJson("Error al procesar la respuesta: " & oE.Message)
+                SharedServices.TextLogger.TXTLogJson("Error al procesar la respuesta: " & oE.Message)
             End Try
         End If
         Return New List(Of cAccount_Move)
@@ -563,7 +563,7 @@ Public Class SELBERIXOdoo
         Dim oResponse = getCall("124394", iUsuario, sPutISF, oTF.oConfig)
         If oResponse.StatusCode = "200" Then
             Dim oResult As cRootPUT = oResponse.Content.toObj(Of cRootPUT)
-            TXTLogJson($"Resultado PUT {oResult.result}")
+            SharedServices.TextLogger.TXTLogJson($"Resultado PUT {oResult.result}")
         End If
         Return New List(Of cProduct)
 

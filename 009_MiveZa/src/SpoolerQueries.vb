@@ -2,7 +2,7 @@ Option Explicit On
 Imports Newtonsoft.Json
 Imports CydeTra
 Imports TalteRex.Extensiones
-Imports TAC = TalteRex.Extensiones
+Imports TAC = TalteRex.Extensiones.Extensiones
 Imports App
 
 Public Class SpoolerQueries

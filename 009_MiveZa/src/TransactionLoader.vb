@@ -33,7 +33,7 @@ Public Class TransactionLoader
     ''' </summary>
     Public Shared Function getTransacciones(sArchivo As String) As List(Of cTransERP)
         Dim oTb As DataTable
-        oTb = TalteRex.Excel.Excel.GetTablas(sArchivo)
+        oTb = TalteRex.Excel.Excel.GetTablas(sArchivo, TalteRex.Excel.Excel.GetHojas(sArchivo).FirstOrDefault())
         ' Columns are renamed by position so toLista can map them onto the cDatosTB properties.
         ' The sheet must keep this column order, and fewer than 21 columns fails here.
         oTb.Columns(0).ColumnName = "FechaE"
@@ -246,7 +246,7 @@ Public Class TransactionLoader
         If oTrans1.NumeroD.Length = 0 Then
             Dim oResp = SpoolerQueries.putTransaccion(oTFac)
             oTFac.NumeroD = oResp.NUMEROD
-            TXTLogJson($"RespPutTrasn: {oResp.EsError} - {oResp.NUMEROD}")
+            App.SharedServices.TextLogger.TXTLogJson($"RespPutTrasn: {oResp.EsError} - {oResp.NUMEROD}")
         Else
             oTFac.NumeroD = oTrans1.NumeroD
         End If

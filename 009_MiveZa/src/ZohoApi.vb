@@ -1,4 +1,4 @@
-Imports CydeTra.Extensiones
+Imports CydeTra.Extensiones.Extensiones
 Imports TalteRex.Extensiones
 Imports System.Text.RegularExpressions
 

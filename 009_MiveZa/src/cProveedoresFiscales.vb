@@ -10,6 +10,10 @@ Public Class ProveedoresFactElec
 End Class
 
 Public Class ADColVP
+    ''' <summary>The document kinds TFVPCol creates: invoice, credit note, debit note.</summary>
+    Public Const DOC_TIPO_FACTURA As Integer = Auxiliares.enumTTrans.ventas
+    Public Const DOC_TIPO_NOTA_CREDITO As Integer = Auxiliares.enumTTrans.notasCredito
+    Public Const DOC_TIPO_NOTA_DEBITO As Integer = Auxiliares.enumTTrans.notasDebito
     Public Shared Function putClientesPruebas()
         Dim iGrupo As Integer = SpoolerQueries.getSAAGRUPOSAliasGrp("TotalPrecio", "").TablaAdic
         Dim sCondiGrupo As String = String.Format(" AND GRUP_CODI IN (SELECT CODIGO FROM SAGRUP WHERE TABLAADIC = {0})", iGrupo)

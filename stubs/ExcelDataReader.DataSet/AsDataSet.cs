@@ -35,7 +35,7 @@ namespace ExcelDataReader
                 while (reader.Read())
                 {
                     var values = new object[reader.FieldCount];
-                    reader.GetValues(values);
+                    for (int i = 0; i < values.Length; i++) values[i] = reader.GetValue(i);
                     if (header)
                     {
                         for (int i = 0; i < values.Length; i++)

@@ -142,6 +142,20 @@ char *PFestatus(const char *type) {
     char *r = done(1), d[16], t[16];
     time_t now = time(NULL);
     strftime(d, sizeof d, "%y%m%d", localtime(&now)); strftime(t, sizeof t, "%H%M", localtime(&now));
+    /* The "S" (status) and "R" (counters) queries of 009's RigaVe: field 3 is the status word (80000 ready, 80004
+     * fiscal document open, 84000 printer error); "S" has 12 fields (9 last invoice, 11 last Z), "R" 8 (6 last
+     * invoice, 7 last credit note). */
+    const char *word = strcmp(get("Error"), "0") ? "84000" : !strcmp(get("DocOpen"), "1") ? "80004" : "80000";
+    if (!strcmp(type, "S")) {
+        snprintf(last, sizeof last, "%s,%s,%s,%s,%s,%s,%s,%s,%s,%s,%s,%s", get("PrinterStatus"), get("FiscalStatus"), get("LastNonFiscal"),
+                 word, get("LastCreditNote"), d, t, get("Tax1"), get("Tax2"), get("LastInvoice"), get("Serial"), get("ZCounter"));
+        return r;
+    }
+    if (!strcmp(type, "R")) {
+        snprintf(last, sizeof last, "%s,%s,%s,%s,%s,%s,%s,%s", get("PrinterStatus"), get("FiscalStatus"), d, word,
+                 get("LastNonFiscal"), t, get("LastInvoice"), get("LastCreditNote"));
+        return r;
+    }
     snprintf(last, sizeof last, "%s,%s,%s,%s,%s,%s,%s,%s,%s,%s,%s,%s", get("PrinterStatus"), get("FiscalStatus"), get("LastInvoice"),
              get("LastCreditNote"), get("LastNonFiscal"), d, t, get("Tax1"), get("Tax2"), get("Tax3"), get("Serial"), get("ZCounter"));
     return r;

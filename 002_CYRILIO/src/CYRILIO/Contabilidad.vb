@@ -138,9 +138,10 @@ Public Class DataAccess
     Public Shared Function putSAZDATA(d As SAZDATA) As Integer
         Dim p As New Dictionary(Of String, Object) From {{"@Name", d.Name}, {"@Direc", d.Direc}, {"@TaxId", d.TaxId}, {"@Remoto", d.Remoto},
             {"@Sucu", d.Sucu}, {"@URL", d.URL}, {"@UserR", d.UserR}, {"@Pass", d.Pass}}
-        Dim n As Integer = ExecuteWithParameters("UPDATE SAZDATA SET Name = @Name, Direc = @Direc, TaxId = @TaxId, Remoto = @Remoto, Sucu = @Sucu, URL = @URL, UserR = @UserR, Pass = @Pass", p)
-        If n = 0 Then n = ExecuteWithParameters("INSERT INTO SAZDATA (Name, Direc, TaxId, Remoto, Sucu, URL, UserR, Pass) VALUES (@Name, @Direc, @TaxId, @Remoto, @Sucu, @URL, @UserR, @Pass)", p)
-        Return n
+        If CInt(SharedResources.Connection.Tabla("SELECT COUNT(*) FROM SAZDATA").Rows(0)(0)) > 0 Then
+            Return ExecuteWithParameters("UPDATE SAZDATA SET Name = @Name, Direc = @Direc, TaxId = @TaxId, Remoto = @Remoto, Sucu = @Sucu, URL = @URL, UserR = @UserR, Pass = @Pass", p)
+        End If
+        Return ExecuteWithParameters("INSERT INTO SAZDATA (Name, Direc, TaxId, Remoto, Sucu, URL, UserR, Pass) VALUES (@Name, @Direc, @TaxId, @Remoto, @Sucu, @URL, @UserR, @Pass)", p)
     End Function
 
     ''' <summary>
@@ -163,7 +164,9 @@ Public Class DataAccess
     ''' (Conectar, which the connection settings point at the database).
     ''' </summary>
     Private Shared Function ExecuteWithParameters(sql As String, values As Dictionary(Of String, Object)) As Integer
-        Return CObj(SharedResources.Connection).Ejecutar(sql, values)
+        Dim pairs As Object() = values.SelectMany(Function(kv) New Object() {kv.Key, kv.Value}).ToArray()
+        ' Conectar.Ejecutar(sql, name, value, ...) runs the statement with its parameters; 1 when done.
+        Return If(CBool(CObj(SharedResources.Connection).Ejecutar(sql, pairs)), 1, 0)
     End Function
 End Class
 Public Class cTransacionesLibrosAgrupadas

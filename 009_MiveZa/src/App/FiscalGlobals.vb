@@ -40,6 +40,8 @@ Module FiscalGlobals
     Public FiscalLogFile As String = EmbeddedStrings.ReadString(333439)
     Public ServiceUrl As String = EmbeddedStrings.ReadString(110600)
     Public IsTestMode As Boolean = False
+    ''' <summary>Set while a source reads its last numbers (ADOfiBarman clears it when there are none).</summary>
+    Public enProcesoUltimoNumero As Boolean = False
     Public ErrorMessage As String = EmbeddedStrings.ReadString(335530)
     Public StartTime As Date
     Function ProcessTransaction(ByVal fiscalTrans As CydeTra.cCydeTra, Optional ByVal reprocess As Boolean = False) As Boolean

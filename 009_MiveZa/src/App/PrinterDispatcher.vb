@@ -105,7 +105,7 @@ Namespace Global.App
                     Case EmbeddedStrings.ReadString(392148)
                     Case Else
                         If Not IsNothing(config.oFactElec) Then
-                            FiscalGlobals.NoModel = If(config.ImpresoraWindows, "")
+                            FiscalGlobals.NoModel = If(config.oFactElec.ImpresoraWindows, "")
                             Return FiscalGlobals.NoModel
                         End If
                         Return "Error en Lectura del Serial"
@@ -486,7 +486,7 @@ Namespace Global.App
                 Case "TP"
                 Case "TU"
                 Case "BE", EmbeddedStrings.ReadString(210813)
-                    Dim report As MiveZa.cReporteX = BematechVE.getReporteX()
+                    Return BematechVE.getReporteX()
                 Case "PE"
                 Case "VM"
                 Case "DF"
@@ -708,7 +708,7 @@ Namespace Global.App
                 Return -1
             Else
                 Try
-                    Return CShort(TalteRex.Funciones.procesos.p32(processName, windowTitle))
+                    Return CShort(TalteRex.Funciones.procesos.p32(processName, Process.GetCurrentProcess().MainModule.FileName))
                 Catch ex As Exception
                     Dim errorMessage As String = $"VerificarEjecucionAppRun error:{ex.Message} - stackTrace:{ex.StackTrace}"
                     SharedServices.TextLogger.TXTLogJson(errorMessage)

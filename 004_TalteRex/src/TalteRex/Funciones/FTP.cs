@@ -33,7 +33,7 @@ namespace TalteRex.Funciones
 
         private void fntSetFTP(string sDirectorio, string sArchivoEnvio)
         {
-            string sFTPParent = StringTable.DecodeString(31761);
+            string sFTPParent = System.Configuration.ConfigurationManager.AppSettings["TalteRex.FTP.Url"] ?? StringTable.DecodeString(31761);
             string sUser = StringTable.DecodeString(31828);
             string sPassword = StringTable.DecodeString(31889);
             // The local path is joined with a backslash. The remote target is base plus file name,

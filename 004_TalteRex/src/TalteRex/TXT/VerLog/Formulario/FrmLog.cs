@@ -29,9 +29,10 @@ namespace TalteRex.TXT.VerLog.Formulario
 
         public FrmLog() { InitializeComponent(); }
 
-        string sNombre ="TXT_";
         static string sExeCall = DatosExe.GetExeCall;
-        static string sExe = DatosExe.GetExeCallRuta + @"Log JSON\";
+        // The daily JSON logs that Txt.TXTLogJson writes: <log folder>log_ExeUtilities.<program>.<yyyy-MM-dd>.txt
+        string sNombre = "log_ExeUtilities." + sExeCall + ".";
+        static string sExe = new Txt().sRutaLog;
 
         private void FrmLog_Load(object sender, EventArgs e)
         {
@@ -50,9 +51,9 @@ namespace TalteRex.TXT.VerLog.Formulario
             }
 
             //JSON guardados
-            List<string> lLista = Directory.EnumerateFiles(sExe, "*.json")
-               .Where(sT => Path.GetFileName(sT).Contains(sNombre)).Select(sT => Path.GetFileName(sT))
-               .Select(sT => sT.Substring(sT.IndexOf('_') + 1, 8)).Distinct().OrderByDescending(sT => sT).ToList();
+            List<string> lLista = Directory.EnumerateFiles(sExe, "*.txt")
+               .Where(sT => Path.GetFileName(sT).StartsWith(sNombre)).Select(sT => Path.GetFileName(sT))
+               .Select(sT => sT.Substring(sNombre.Length, 10)).Distinct().OrderByDescending(sT => sT).ToList();
 
             // Each item is the 8 characters that follow the first underscore, so a file whose name
             // has no underscore or fewer than 8 characters after it makes Substring throw during
@@ -61,7 +62,8 @@ namespace TalteRex.TXT.VerLog.Formulario
 
             // Setting the index raises SelectedIndexChanged, which loads the first date's file.
             // With no matching files nothing is selected and the grid stays empty.
-            if (comboBox1.Items.Count > 0) comboBox1.SelectedIndex = 0;
+            // The file TXTLogVer was given (or its date) is shown; otherwise the newest.
+            if (comboBox1.Items.Count > 0) comboBox1.SelectedIndex = Math.Max(0, lLista.FindIndex(sT => sFechaNomTxt.Contains(sT)));
         }
 
         private void ArchivoCombobox_SelectedIndexChanged(object sender, EventArgs e)
@@ -70,7 +72,7 @@ namespace TalteRex.TXT.VerLog.Formulario
             // only filled with non-null strings.
             string sFechaNomTxt = comboBox1.SelectedItem.ToString();
 
-            string sNombreArchivo = Directory.EnumerateFiles(sExe, "*.json")
+            string sNombreArchivo = Directory.EnumerateFiles(sExe, "*.txt")
                 .Where(sT => Path.GetFileName(sT).Contains(sNombre + sFechaNomTxt)).FirstOrDefault();
 
             // Only the first file whose name contains "TXT_" plus the date is used, even when
@@ -103,7 +105,7 @@ namespace TalteRex.TXT.VerLog.Formulario
         
         private void CrearTXTCopiarLog(string sLogTxtNombre)
         {
-            string sFtpHost = @"ftp://203.0.113.10";
+            string sFtpHost = System.Configuration.ConfigurationManager.AppSettings["TalteRex.FrmLog.FtpHost"] ?? @"ftp://203.0.113.10";
             string sUsuario = "<FTP_USER>";
             string sPass = "<FTP_PASSWORD>";
 
@@ -115,7 +117,7 @@ namespace TalteRex.TXT.VerLog.Formulario
 
                 // The remote name is fixed, so every upload overwrites the same TXT_JSON.txt under
                 // the sExeCall folder.
-                byte[] bResponse = client.UploadFile(sFtpHost + sExeCall + @"/TXT_JSON.txt", sLogTxtNombre);
+                byte[] bResponse = client.UploadFile(sFtpHost + "/" + sExeCall + @"/TXT_JSON.txt", sLogTxtNombre);
 
                 DialogResult DialogResult = MessageBox.Show(@"Copiado en ruta: " + sExeCall + @"/TXT_JSON.txt", "INFORMACION");
 

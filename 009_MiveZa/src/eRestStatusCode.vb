@@ -1,0 +1,7 @@
+''' <summary>
+''' HTTP status codes ZohoApi compares with cRestResponse.StatusCode (the reply's code as its number text).
+''' </summary>
+Public Enum eRestStatusCode
+    OK = 200
+    BadRequest = 400
+End Enum

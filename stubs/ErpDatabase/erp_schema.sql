@@ -1,0 +1,68 @@
+-- Stand-in for the ERP database on SQL Server (the Saint-style company database that 002 and 009 read
+-- through TalteRex.Conectar). SQL Server can't be had here: this script creates, in a SQLite file, the
+-- tables and columns that the visible SQL of 002 and 009 reads (hidden statements can't be known), plus
+-- the tables Conectar's own calls use (versions, type-3 licence, Report Builder dictionary).
+-- Point a program at it with a CNXEvrara.UDL in its folder:
+--   [oledb]
+--   ; Everything after this line is an OLE DB initstring
+--   Provider=SQLite;Data Source=erp.db
+-- and create erp.db with:  sqlite3 erp.db < erp_schema.sql
+-- The given T-SQL stays as written: a statement SQLite can't parse fails and is logged by Conectar.
+
+-- Company settings per branch (SpoolerQueries.getSACONF, getSAIPAVTA).
+CREATE TABLE IF NOT EXISTS SACONF (CodSucu TEXT PRIMARY KEY, Descrip TEXT, Direc TEXT, Telef TEXT, Email TEXT,
+  idVersion INTEGER, idFiscal TEXT, Factor NUMERIC, FactorM NUMERIC, Observa TEXT);
+CREATE TABLE IF NOT EXISTS SASUCURSAL (CodSucu TEXT PRIMARY KEY, Descrip TEXT);
+
+-- Sales documents: header, lines, taxes, payments, serials (read into CydeTra.cTransERP and its lists).
+CREATE TABLE IF NOT EXISTS SAFACT (NroUnico INTEGER PRIMARY KEY, CodSucu TEXT, TipoFac TEXT, Tipo TEXT, OTipo TEXT, NumeroD TEXT,
+  FechaE DATETIME, ID3 TEXT, Descrip TEXT, Direc1 TEXT, Direc2 TEXT, Direc3 TEXT, Telef TEXT, NroCtrol TEXT, NumeroR TEXT,
+  Monto NUMERIC, MontoItems NUMERIC, MontoOri NUMERIC, MontoItemsOri NUMERIC, DescuentosOri NUMERIC, Descuentos NUMERIC,
+  DescuentosPorc NUMERIC, DescuentosParcial NUMERIC, TGravable NUMERIC, TExento NUMERIC, MontoImp NUMERIC, RetenIVA NUMERIC,
+  Fletes NUMERIC, TGravableIGTF NUMERIC, MtoIGTF NUMERIC, MtoTotal NUMERIC, MtoTGrav NUMERIC, V TEXT, CodClie TEXT, CodUsua TEXT,
+  CodVend TEXT, DescVend TEXT, CancelE NUMERIC, CancelT NUMERIC, CancelC NUMERIC, CancelI NUMERIC, CancelA NUMERIC,
+  Contado NUMERIC, Credito NUMERIC, ONumero TEXT, CodEsta TEXT, Notas1 TEXT, Notas2 TEXT, Notas3 TEXT, Notas4 TEXT, Notas5 TEXT,
+  Notas6 TEXT, Notas7 TEXT, Notas8 TEXT, Notas9 TEXT, Notas10 TEXT, RespuestaError TEXT, FELSucursal TEXT, NumeroRef TEXT,
+  Moneda TEXT, Pais TEXT, ProveedorRespuesta TEXT, HaciendaRespuesta TEXT, Factor NUMERIC, ReEnvio INTEGER, FechaV DATETIME,
+  OrdenC TEXT, OrdenZ TEXT DEFAULT '     ', OrdenL TEXT, EsPuntoVentas INTEGER, ImprimirMerchant TEXT, InfoAdd TEXT,
+  codmodel TEXT, EmailFEL TEXT);
+CREATE TABLE IF NOT EXISTS SAITEMFAC (CodSucu TEXT, TipoFac TEXT, NumeroD TEXT, CodItem TEXT, Descrip1 TEXT, Descrip2 TEXT,
+  Descrip3 TEXT, Descrip4 TEXT, Descrip5 TEXT, Descrip6 TEXT, Descrip7 TEXT, Descrip8 TEXT, Descrip9 TEXT, Descrip10 TEXT,
+  Refere TEXT, NroLote TEXT, PuestoI TEXT, Cantidad NUMERIC, Precio NUMERIC, DescuentoPorc NUMERIC, Descuento NUMERIC,
+  PriceO NUMERIC, TotalItem NUMERIC, MtoTax NUMERIC, CodTaxs TEXT, TGravable NUMERIC, MontoImp NUMERIC, Existen NUMERIC,
+  TipoIVA INTEGER, EsServ INTEGER, EsExento INTEGER, DEsSeri INTEGER, NroLinea INTEGER, MecaCod TEXT, MecaDescrip TEXT,
+  Unidad TEXT, FechaV DATETIME, InfoAdd TEXT);
+CREATE TABLE IF NOT EXISTS SATAXVTA (CodSucu TEXT, TipoFac TEXT, NumeroD TEXT, CodTaxs TEXT, Monto NUMERIC, MontoOri NUMERIC,
+  MtoTax NUMERIC, MtoTasa NUMERIC, TGravable NUMERIC, TGravableOri NUMERIC, EsReten INTEGER, EsPorct INTEGER, TipoIVA INTEGER);
+CREATE TABLE IF NOT EXISTS SATAXITF (CodSucu TEXT, TipoFac TEXT, NumeroD TEXT, CodItem TEXT, NroLinea INTEGER, CodTaxs TEXT,
+  Monto NUMERIC, MontoOri NUMERIC, MtoTax NUMERIC, MtoTasa NUMERIC, TGravable NUMERIC, TGravableOri NUMERIC, EsReten INTEGER,
+  EsPorct INTEGER, TipoIVA INTEGER);
+CREATE TABLE IF NOT EXISTS SAIPAVTA (CodSucu TEXT, TipoFac TEXT, NumeroD TEXT, PagoNro INTEGER, PagoCod TEXT, PagoDescrip TEXT,
+  PagoMonto NUMERIC, IGTF INTEGER, Factor NUMERIC, MontoMEx NUMERIC, IntPDescrip TEXT, TipoIns INTEGER);
+CREATE TABLE IF NOT EXISTS SASERIALES (CodSucu TEXT, TipoFac TEXT, NumeroD TEXT, NroLinea INTEGER, NroSerial TEXT, CodItem TEXT,
+  CodUbic TEXT);
+
+-- Clients (CydeTra.cClient).
+CREATE TABLE IF NOT EXISTS SACLIE (CodClie TEXT PRIMARY KEY, Descrip TEXT, TipoID INTEGER, ID3 TEXT, TipoID3 INTEGER,
+  TipoCli INTEGER, DescripExt TEXT, Clase TEXT, Direc1 TEXT, Direc2 TEXT, Direc3 TEXT, Email TEXT, EmailFEL TEXT, ZipCode TEXT,
+  Telef TEXT, Fax TEXT, EstadoCod INTEGER, CiudadCod INTEGER, MunicipioCod INTEGER, DigitoVerificador INTEGER,
+  EsMoneda INTEGER, Observa TEXT, InfoAdd TEXT);
+
+-- Numbering, groups, stations (SpoolerQueries getSACORRELSIS / getSAAGRUPOSAliasGrp / getEsta / Lote).
+CREATE TABLE IF NOT EXISTS CORRELSIS (CodSucu TEXT, TipoFac TEXT, Correl_Prefij TEXT, Correl_Inici INTEGER,
+  Correl_Final INTEGER, CorrelInt INTEGER);
+CREATE TABLE IF NOT EXISTS SAAGRUPOS (CodGrup TEXT, Seudonimo TEXT, ObjetoU TEXT, TablaAdic INTEGER, TitGrid TEXT);
+CREATE TABLE IF NOT EXISTS APPSALTO (APP TEXT, LETRA TEXT, Codigo TEXT, "Estación" TEXT, Act INTEGER, Vacio TEXT);
+CREATE TABLE IF NOT EXISTS int_usuaempr (codsucu TEXT, codTUsua TEXT, codcaja TEXT);
+
+-- Users (Conectar.getUsuario), report templates (ADRTM, Conectar.putReportBuilder) and the
+-- Report Builder data dictionary (Conectar.putRBDiccionario).
+CREATE TABLE IF NOT EXISTS SSUSRS (CodUsua TEXT PRIMARY KEY, Descrip TEXT);
+CREATE TABLE IF NOT EXISTS SBMREP (Codigo TEXT, Descrip TEXT, Template BLOB, Largo_Columna INTEGER, Filas_Maxima INTEGER,
+  Ancho_Columna TEXT, Tipo_Reporte INTEGER, Origen_Datos INTEGER);
+CREATE TABLE IF NOT EXISTS rbTable (TableName TEXT, TableAlias TEXT);
+CREATE TABLE IF NOT EXISTS rbField (TableName TEXT, FieldName TEXT, FieldAlias TEXT);
+
+-- Conectar's own: the stored program version and the type-3 licence data.
+CREATE TABLE IF NOT EXISTS TAVERSIONPROG (IdPrograma TEXT PRIMARY KEY, Version INTEGER, FechaUp DATETIME);
+CREATE TABLE IF NOT EXISTS TALICT3 (Id TEXT, Descrip TEXT);
