@@ -505,7 +505,7 @@ Public Class ADAPIQBO
         ' This sets a process-wide static, so it affects every later HTTPS connection in the
         ' application, not just this client.
         System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12 Or SecurityProtocolType.Tls11
-        Dim sBaseUrl = "https://qbo-gateway.example/query/CompanyId"
+        Dim sBaseUrl = If(System.Configuration.ConfigurationManager.AppSettings("QBO.GatewayUrl"), "https://qbo-gateway.example/query/CompanyId")
         ' The entity path or "query" goes in q and the realm in environment, both on the same
         ' gateway URL.
         Dim sParametros = String.Format("?environment={0}&q={1}", sRealm, Metodo)
@@ -572,7 +572,7 @@ Public Class ADAPIQBO
         ' Clearing the token set makes the next API call request a fresh token once the user has
         ' granted access.
         oDataTotalAppAuth = New cDataTotalAppAuth
-        Dim url_redirect As String = String.Format("https://integrations.example/integrations/CallBack/{0}", sIntegracion_id)
+        Dim url_redirect As String = String.Format(If(System.Configuration.ConfigurationManager.AppSettings("QBO.CallBackUrl"), "https://integrations.example/integrations/CallBack") & "/{0}", sIntegracion_id)
 
         Dim scope As String = "com.intuit.quickbooks.accounting"
         ' Under OAuth 2.0 the state value comes back unchanged to the redirect URI. The callback
@@ -580,7 +580,7 @@ Public Class ADAPIQBO
         Dim state As String = String.Format("ID_Programa:{0}.Licencia:{1}.Client_id:{2}.Client_Secret:{3}", sIDPrograma, sLicencia, sIntegracion_id, sClient_Secret)
         Dim authparams As String = Convert.ToBase64String(Encoding.UTF8.GetBytes(state))
         Dim state_encode As String = String.Format("state={0}", authparams)
-        Dim uri_request = String.Format("https://appcenter.intuit.com/connect/oauth2?client_id={0}&response_type=code&scope={2}&redirect_uri={1}&{3}", sCliente_id, url_redirect, scope, state_encode)
+        Dim uri_request = String.Format("{4}?client_id={0}&response_type=code&scope={2}&redirect_uri={1}&{3}", sCliente_id, url_redirect, scope, state_encode, If(System.Configuration.ConfigurationManager.AppSettings("QBO.ConnectUrl"), "https://appcenter.intuit.com/connect/oauth2"))
 
 
         ' On .NET Framework, Process.Start with a URL opens it in the default browser. The grant
@@ -596,7 +596,7 @@ Public Class ADAPIQBO
     ''' </summary>
     Private Shared Function ObtenerTokenAutorizacionUsuario() As cDataTotalAppAuth
         System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12 Or SecurityProtocolType.Tls11
-        Dim sUrl As String = "https://integrations.example:8443/integrations/multi/CallBack/QBO/authorization"
+        Dim sUrl As String = If(System.Configuration.ConfigurationManager.AppSettings("QBO.AuthorizationUrl"), "https://integrations.example:8443/integrations/multi/CallBack/QBO/authorization")
         Dim _client = New RestClient(String.Format(App.EmbeddedStrings.ReadString(124949), sUrl))
         ' Anonymous type member names are inferred from the source properties, so the JSON keys
         ' are ID_Programa, Licencia and gd_64String.
@@ -636,7 +636,7 @@ Public Class ADAPIQBO
     ''' </summary>
     Private Shared Function ObtenerTokenAutorizacionUsuario_RTOKEN() As cDataTotalAppAuth
         System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12 Or SecurityProtocolType.Tls11
-        Dim sUrl As String = "https://integrations.example:8443/integrations/multi/CallBack/QBO/authorization"
+        Dim sUrl As String = If(System.Configuration.ConfigurationManager.AppSettings("QBO.AuthorizationUrl"), "https://integrations.example:8443/integrations/multi/CallBack/QBO/authorization")
         Dim _client = New RestClient(String.Format(App.EmbeddedStrings.ReadString(124949), sUrl))
         ' Uses Basic authentication with the integration id and secret. grant_type and
         ' refresh_token travel in the form-encoded body.

@@ -10,29 +10,29 @@ Public Class ADHibrid
 			' unlisted FuenteDatos returns an empty list.
 			If (oConfig.UsarOtraFuenteDatos And Not oTrans.ErrorIF) Then
 				Select Case oConfig.oOtraFuenteDatos.FuenteDatos
-					Case "API_ALEGRA"
+					Case SELBERIX.cnASAlegra
 						oRet = SELBERIXAlegra.getEncabezados(oConfig, oTrans)
-					Case "API_ODOO"
+					Case SELBERIX.cnASADOdoo
 						oRet = SELBERIXOdoo.getEncabezados(oConfig, oTrans)
-					Case "SAGE_ODBC"
+					Case SELBERIX.cnASADSAGESQL
 						oRet = SageOdbcGateway.getEncabezados(oConfig, oTrans)
-					Case "API_QBO"
+					Case SELBERIX.cnASAQBO
 						oRet = ADAPIQBO.getEncabezados(oConfig, oTrans)
-					Case "API_QBD"
+					Case SELBERIX.cnASIQBD
 						oRet = QbdAdapter.getEncabezados(oConfig, oTrans)
-					Case "SAPSQL"
+					Case SELBERIX.cnASADSAPSQL
 						oRet = ADSAPSQL.getEncabezados(oConfig, oTrans)
-					Case "HANAODBC"
+					Case SELBERIX.cnASADHANAODBC
 						oRet = ADHANAODBC.getEncabezados(oConfig, oTrans)
-					Case "OFIBARMAN"
+					Case SELBERIX.cnASAOfiBarman
 						oRet = ADOfiBarman.getEncabezados(oConfig, oTrans)
-					Case "PA_CREDIT"
+					Case SELBERIX.cnApiCredPA
 						oRet = APICredPA.getEncabezados(oConfig, oTrans)
-					Case "APPAN"
+					Case SELBERIX.cnApiAppan
 						oRet = ADAPPAN.getEncabezados(oConfig)
-					Case "MASTERCONT"
+					Case SELBERIX.cnASAMasterCont
 						oRet = ADMasterCont.getEncabezados(oConfig, oTrans)
-					Case "API_ZOHO"
+					Case SELBERIX.cnASAZoho
 						oRet = ZohoApi.getEncabezados(oConfig, oTrans)
 				End Select
 			Else

@@ -8,7 +8,7 @@ Public Class ADVPos
     ''' </summary>
     Public Shared Function getTaSpVpos(oVn As cTransERP) As String
         If SharedServices.ConnectorPrimary.ExisteTabla("saspvpos") Then
-            SharedServices.ConnectionString = String.Format("select DllPosfis from saspvpos where04CodSuc = '{0}' and TipoFac = '{1}' and DocOrigen = '{2}'", SqlTexto(oVn.CodSucu), SqlTexto(oVn.TipoFac), SqlTexto(oVn.NumeroD))
+            SharedServices.ConnectionString = String.Format("select DllPosfis from saspvpos where CodSucu = '{0}' and TipoFac = '{1}' and DocOrigen = '{2}'", SqlTexto(oVn.CodSucu), SqlTexto(oVn.TipoFac), SqlTexto(oVn.NumeroD))
             Dim dt As DataTable = SharedServices.ConnectorPrimary.Tabla(SharedServices.ConnectionString)
             If dt.Rows.Count > 0 Then Return dt.Rows(0).Item(0)
         End If

@@ -223,7 +223,7 @@ Public Class WS
 
         ' The response code is compared as text.
         Select Case oWSDatos.codigo
-            Case "200" ' Resultado exitoso
+            Case "0" ' Resultado exitoso
 
                 Dim oCli1 As New cClient
                 With oCli1

@@ -91,17 +91,17 @@ Public Class EnviarDocFiscal
         'Panama
         Dim oConfig As CydeTra.cConfig = oTF.oConfig
         Select Case oConfig.CodFabricante
-            Case ""
+            Case "TU"
                 Return FiscalPrinterService.PrintDocFiscal(oTF)
 
-            Case ""
+            Case App.EmbeddedStrings.ReadString(210813)
                 Return BematechVE.PrintDocFiscal(oTF)
 
-            Case ""
+            Case "DF"
                 Return DfiscalPrinter.PrintDocFiscal(oTF)
 
-            Case "",
-                 ""
+            Case "CYTAVIA-PAN",
+                 "CYTAVIA-PAN-CTE"
                 Return PellaRa.HKAFEL.Envio.putTransaccion(App.FiscalGlobals.ErrorMessage, oTF)
 
             Case ""
@@ -126,7 +126,7 @@ Public Class EnviarDocFiscal
     Public Shared Function DOM(oTF As CydeTra.cCydeTra) As CydeTra.cRespProv
         Dim oConfig As CydeTra.cConfig = oTF.oConfig
         Select Case oConfig.CodFabricante
-            Case ""
+            Case "TP"
                 Return App.PrinterBridge.PrintInvoice(oTF)
 
             Case ""
@@ -198,7 +198,7 @@ Public Class EnviarDocFiscal
         Dim oConfig As CydeTra.cConfig = oTF.oConfig
 
         Select Case oConfig.CodPais
-            Case "CO"
+            Case "COL"
             Case Else
                 App.SharedServices.TextLogger.TXTLogJson($"PDF ReEnviarRGP: {oConfig.CodFabricante}")
                 Exit Sub
@@ -229,12 +229,13 @@ Public Class EnviarDocFiscal
 
             Case "COL-eMision"
                 Dim bArch As Boolean
-                bArch = Archivos.toFiles($"{sRutaFileEntradaPDF}", oTF.oRespProv.XMLBase64Bytes)
+                Dim sRutaFileXML As String = IO.Path.ChangeExtension(sRutaFileEntradaPDF, ".xml")
+                bArch = Archivos.toFiles(sRutaFileXML, oTF.oRespProv.XMLBase64Bytes)
                 Dim oListaArch = New List(Of String)
                 oListaArch.Add($"{sRutaFileEntradaPDF}")
-                oListaArch.Add($"{sRutaFileEntradaPDF}")
+                oListaArch.Add(sRutaFileXML)
                 Dim bComp As Boolean
-                bComp = Archivos.Comprimir(oListaArch, $"{sRutaFileEntradaPDF}", 9)
+                bComp = Archivos.Comprimir(oListaArch, IO.Path.ChangeExtension(sRutaFileEntradaPDF, ".zip"), 9)
                 Dim oArchivoPDF As Byte() = Archivos.toByte($"{sRutaFileEntradaPDF}")
                 sRutaRespRGP = JalviMex.eMision.Envio.EnviarArchivosAdjuntos(oTF, oArchivoPDF)
             Case "COL-MISF"
@@ -250,20 +251,20 @@ Public Class EnviarDocFiscal
         Dim oConfig As CydeTra.cConfig = oTF.oConfig
         Select Case oConfig.CodFabricante
 
-            Case ""
+            Case "TF"
                 Return FiscalPrinterService2.PrintDocFiscal(oTF)
 
-            Case "",
-                 ""
+            Case "BE",
+                 App.EmbeddedStrings.ReadString(210813)
                 Return BematechVE.PrintDocFiscal(oTF)
 
-            Case ""
+            Case "PE"
                 Return FiscalPrinter.PrintDocFiscal(oTF)
 
-            Case ""
+            Case "VM"
                 Return VmaxVe.PrintDocFiscal(oTF)
 
-            Case ""
+            Case "IT"
                 Return RigaVe.PrintDocFiscal(oTF)
 
             Case "",

@@ -15,9 +15,9 @@ Imports JalviMex
 ''' </summary>
 Public Class DispCol
 
-    Const c_URL_DEVELOPMENT As String = "https://pffe1.factura.com/WsEnviarDocumento.svc/basicHttp"
+    Private Shared ReadOnly c_URL_DEVELOPMENT As String = If(System.Configuration.ConfigurationManager.AppSettings("DispCol.UrlDevelopment"), "https://pffe1.factura.com/WsEnviarDocumento.svc/basicHttp")
     Const c_URL_DEVELOPMENT_HTTPS As String = "https://pffe1.factura.com/WsEnviarDocumento.svc"
-    Const c_URL_PRODUCTION As String = "https://api.fact.app/WsEnviarDocumento.svc/basicHttp"
+    Private Shared ReadOnly c_URL_PRODUCTION As String = If(System.Configuration.ConfigurationManager.AppSettings("DispCol.UrlProduction"), "https://api.fact.app/WsEnviarDocumento.svc/basicHttp")
     Const c_URL_PRODUCTION_HTTPS As String = "https://api.fact.app/WsEnviarDocumento.svc"
     Private Shared _ws As New WsEnviarDocumentoClient
 
@@ -46,6 +46,7 @@ Public Class DispCol
             .ReaderQuotas.MaxArrayLength = maxInt
         End With
         Dim url = If(oFE.Testeo, c_URL_DEVELOPMENT, c_URL_PRODUCTION)
+        oBH.Security.Mode = If(url.StartsWith("https"), ServiceModel.BasicHttpSecurityMode.Transport, ServiceModel.BasicHttpSecurityMode.None)
         ' Builds a new client from the shared client's binding and replaces the shared instance,
         ' so the test or production endpoint is chosen again on every call from oFE.Testeo.
         _ws = New WsEnviarDocumentoClient(oBH, New EndpointAddress(url))

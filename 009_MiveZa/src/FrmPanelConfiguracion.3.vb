@@ -42,8 +42,8 @@ Partial Public Class FrmPanelConfiguracion
             Dim lP = FiscalCatalog.getPaises()
 
             With cbPais
-                .ValueMember = "id"
-                .DisplayMember = "text"
+                .ValueMember = "cod"
+                .DisplayMember = "descrip"
                 .DataSource = lP
             End With
 
@@ -79,7 +79,7 @@ Partial Public Class FrmPanelConfiguracion
             Dim lFiscal = FiscalCatalog.getProveedoresGeneral(PaisSeleccionado.cod)
             With cbProveedorFiscal
                 .ValueMember = "cod"
-                .DisplayMember = "text"
+                .DisplayMember = "descrip"
                 .DataSource = lFiscal
             End With
 
@@ -141,8 +141,8 @@ Partial Public Class FrmPanelConfiguracion
         RemoveHandler Me.cbSASUCURSAL.SelectedIndexChanged, AddressOf cbSASUCURSAL_SelectedIndexChanged
 
         With cbSASUCURSAL
-            .ValueMember = "nu_sucusiste"
-            .DisplayMember = "text"
+            .ValueMember = "CodSucu"
+            .DisplayMember = "Descrip"
             .DataSource = SpoolerQueries.getSASUCURSAL()
 
         End With
@@ -274,7 +274,7 @@ Partial Public Class FrmPanelConfiguracion
 
         With cbRepresentacionGrafica
             .ValueMember = "cod"
-            .DisplayMember = "text"
+            .DisplayMember = "descrip"
             .DataSource = FiscalCatalog.getTipoRepresentacionGraficas()
 
         End With

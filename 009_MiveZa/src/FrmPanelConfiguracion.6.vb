@@ -189,7 +189,7 @@ Partial Public Class FrmPanelConfiguracion
                         ' sError, so it does not stop the save.
                         Dim arra = token.Split(".")
                         If arra.Length < 3 Then
-                            Dim y = MsgBox(String.Format("En los token debe haber dos punto(s), ingresaste {0}", vbNewLine, vbNewLine, vbNewLine, vbNewLine, vbNewLine, vbNewLine), MsgBoxStyle.OkOnly, "Token")
+                            Dim y = MsgBox(String.Format("En los token debe haber dos punto(s), ingresaste {0}", arra.Length - 1, vbNewLine, vbNewLine, vbNewLine, vbNewLine, vbNewLine), MsgBoxStyle.OkOnly, "Token")
 
                         End If
                 End Select

@@ -220,19 +220,19 @@ Public Class FrmTransPendientes
 
                     Dim oContextMenu As New Windows.Forms.ContextMenu()
                     Dim oMenuItemRePro As New System.Windows.Forms.MenuItem("Reproceso")
-                    AddHandler oMenuItemRePro.Click, AddressOf Me.oMenuItemMontosActualizar_Click
+                    AddHandler oMenuItemRePro.Click, AddressOf Me.oMenuItemRePro_Click
                     Dim j As Integer = oContextMenu.MenuItems.Add(oMenuItemRePro)
 
                     If oaConfig.oFactElec IsNot Nothing And oaConfig.CodPais = CydeTra.cPais.cPaiCodigo.Venezuela Then
                         Dim oMenuItemActualizarMontos As New System.Windows.Forms.MenuItem("Actualizar Montos")
-                        AddHandler oMenuItemActualizarMontos.Click, AddressOf Me.oMenuItemAnular_Click
+                        AddHandler oMenuItemActualizarMontos.Click, AddressOf Me.oMenuItemMontosActualizar_Click
                         Dim k As Integer = oContextMenu.MenuItems.Add(oMenuItemActualizarMontos)
 
                     End If
 
                     If oaConfig.CodFabricante = CydeTra.cFabricante.TradicionalGarnoVio Then
-                        Dim oMenuItemAnular As New System.Windows.Forms.MenuItem("Reproceso")
-                        AddHandler oMenuItemAnular.Click, AddressOf Me.oMenuItemRePro_Click
+                        Dim oMenuItemAnular As New System.Windows.Forms.MenuItem("Anular")
+                        AddHandler oMenuItemAnular.Click, AddressOf Me.oMenuItemAnular_Click
                         Dim i As Integer = oContextMenu.MenuItems.Add(oMenuItemAnular)
                     End If
 

@@ -90,7 +90,7 @@ Public Class QbdAdapter
         Public Property MajorVersion As String
         Public Property MinorVersion As String
         Public Property Country As String
-        Public Property SupportedQBDRVersion As List(Of String)
+        Public Property SupportedQBXMLVersion As List(Of String)
         Public Property IsAutomaticLogin As String
         Public Property QBFileMode As String
 
@@ -98,10 +98,10 @@ Public Class QbdAdapter
         ''' Entries that do not parse as Decimal rank as Decimal.MinValue. For {"12.0","13.0"} the
         ''' result is "13.0". Parsing uses the current culture.
         ''' </summary>
-        Public ReadOnly Property MaxSupportedQBDRVersion As String
+        Public ReadOnly Property MaxSupportedQBXMLVersion As String
             Get
-                If SupportedQBDRVersion IsNot Nothing AndAlso SupportedQBDRVersion.Any() Then
-                    Return SupportedQBDRVersion.Max(Function(s) If(Decimal.TryParse(s, Nothing), Decimal.Parse(s), Decimal.MinValue)).ToString()
+                If SupportedQBXMLVersion IsNot Nothing AndAlso SupportedQBXMLVersion.Any() Then
+                    Return SupportedQBXMLVersion.Max(Function(s) If(Decimal.TryParse(s, Nothing), Decimal.Parse(s), Decimal.MinValue)).ToString()
                 Else
                     Return Nothing
                 End If
@@ -249,10 +249,10 @@ Public Class QbdAdapter
         End Property
     End Class
     Public Class cRespQBD
-        Public Property QBDR As ResponseBody
+        Public Property QBXML As ResponseBody
     End Class
     Public Class ResponseBody
-        Public Property QBDRMsgsRs As MessagesResponse
+        Public Property QBXMLMsgsRs As MessagesResponse
     End Class
     Public Class MessagesResponse
         Public Property InvoiceQueryRs As cInvoicequeryrs
@@ -356,7 +356,7 @@ Public Class QbdAdapter
         Dim oRes As cRespQBD = sRes.toObj(Of cRespQBD)
         ' An empty or failed response yields an empty cCompanyret instead of Nothing.
         If oRes IsNot Nothing Then
-            Dim oCompanyret As cCompanyret = oRes.QBDR.QBDRMsgsRs.CompanyQueryRs.CompanyRet
+            Dim oCompanyret As cCompanyret = oRes.QBXML.QBXMLMsgsRs.CompanyQueryRs.CompanyRet
             Return oCompanyret
         Else
             Return New cCompanyret
@@ -376,7 +376,7 @@ Public Class QbdAdapter
 
         Dim oRes As cRespQBD = sRes.toObj(Of cRespQBD)
 
-        Dim oCustomerQueryRs As cCustomerQueryRs = oRes.QBDR.QBDRMsgsRs.CustomerQueryRs
+        Dim oCustomerQueryRs As cCustomerQueryRs = oRes.QBXML.QBXMLMsgsRs.CustomerQueryRs
         Return oCustomerQueryRs
     End Function
 
@@ -431,10 +431,10 @@ Public Class QbdAdapter
         Dim oRes As cRespQBD = sRes.toObj(Of cRespQBD)
 
         If oRes IsNot Nothing Then
-            Dim oQRet As cHostret = oRes.QBDR.QBDRMsgsRs.HostQueryRs.HostRet
+            Dim oQRet As cHostret = oRes.QBXML.QBXMLMsgsRs.HostQueryRs.HostRet
             ' CInt turns text such as "13.0" into 13. The Short return then goes through
             ' getQBDRVersion's numeric conversion.
-            Return CInt(oQRet.MaxSupportedQBDRVersion.Trim())
+            Return CInt(oQRet.MaxSupportedQBXMLVersion.Trim())
         Else
             Return 0
         End If
@@ -475,7 +475,7 @@ Public Class QbdAdapter
         Dim sRes As String = post(sQXML, oConfig, "QBDTrans")
         If sRes.Length > 0 Then
             Dim oResp As cRespQBD = sRes.toObj(Of cRespQBD)
-            Dim lRes As List(Of cInvoiceret) = oResp.QBDR.QBDRMsgsRs.InvoiceQueryRs.lInvoiceRet
+            Dim lRes As List(Of cInvoiceret) = oResp.QBXML.QBXMLMsgsRs.InvoiceQueryRs.lInvoiceRet
             lRes.ForEach(Sub(i) i.Tipo = oTran.Tipo)
             ' A lookup by number returns every match unfiltered. A date-range lookup keeps
             ' TxnNumber >= oNumero, so the transaction equal to the last known number is included
@@ -515,7 +515,7 @@ Public Class QbdAdapter
         Dim sRes As String = post(sQXML, oAConfig, "Item")
         Dim oRes As cRespQBD = sRes.toObj(Of cRespQBD)
 
-        Dim oItemQueryRs As cItemQueryRs = oRes.QBDR.QBDRMsgsRs.ItemQueryRs
+        Dim oItemQueryRs As cItemQueryRs = oRes.QBXML.QBXMLMsgsRs.ItemQueryRs
         Return oItemQueryRs
     End Function
     ''' <summary>
@@ -621,9 +621,9 @@ Public Class QbdAdapter
             Dim sQXML_ = sQXML.Replace("version='13.0'", QBDRVersion) 'Aplicar la version seleccionada
             Dim sQBDRes As String = sessionManager.ProcessRequest(ticket, sQXML_)
 
-            ' Both a response without "<QBDR>" and any exception make post return an empty string.
+            ' Both a response without "<QBXML>" and any exception make post return an empty string.
             ' Callers must handle "" as well as real JSON.
-            If sQBDRes.Contains("<QBDR>") Then
+            If sQBDRes.Contains("<QBXML>") Then
                 Dim xmlDoc As New XmlDocument
                 xmlDoc.LoadXml(sQBDRes)
 

@@ -2,22 +2,23 @@ Imports Newtonsoft.Json
 Imports TalteRex
 
 Public Class SELBERIX
-    ' The data-source values, as ADHibrid.getHDoc compares them. ADAPIEXPAN's and TransactionLoader's values are not
-    ' visible anywhere in the code (FiscalCatalog.getFuentesDatos reads them through hidden strings): each stands
-    ' under its adapter's name until they are.
-    Private Const cnASAlegra As String = "API_ALEGRA"
-    Private Const cnASAQBO As String = "API_QBO"
-    Private Const cnASIQBD As String = "API_QBD"
-    Private Const cnASADSAGESQL As String = "SAGE_ODBC"
-    Private Const cnASADSAPSQL As String = "SAPSQL"
-    Private Const cnASADHANAODBC As String = "HANAODBC"
-    Private Const cnASADOdoo As String = "API_ODOO"
-    Private Const cnASAExpan As String = "ADAPIEXPAN"
-    Private Const cnApiAppan As String = "APPAN"
-    Private Const cnApiCredPA As String = "PA_CREDIT"
-    Private Const cnASAMasterCont As String = "MASTERCONT"
-    Private Const cnIntegAMemas As String = "TransactionLoader"
-    Private Const cnASAZoho As String = "API_ZOHO"
+    ' The data-source values (cConfig.oOtraFuenteDatos.FuenteDatos), one definition read by ADHibrid.getHDoc too.
+    ' ADAPIEXPAN's and TransactionLoader's values are not visible anywhere in the code (FiscalCatalog.getFuentesDatos
+    ' reads them through hidden strings): each stands under its adapter's name until they are.
+    Friend Const cnASAlegra As String = "API_ALEGRA"
+    Friend Const cnASAQBO As String = "API_QBO"
+    Friend Const cnASIQBD As String = "API_QBD"
+    Friend Const cnASADSAGESQL As String = "SAGE_ODBC"
+    Friend Const cnASADSAPSQL As String = "SAPSQL"
+    Friend Const cnASADHANAODBC As String = "HANAODBC"
+    Friend Const cnASADOdoo As String = "API_ODOO"
+    Friend Const cnASAExpan As String = "ADAPIEXPAN"
+    Friend Const cnApiAppan As String = "APPAN"
+    Friend Const cnApiCredPA As String = "PA_CREDIT"
+    Friend Const cnASAMasterCont As String = "MASTERCONT"
+    Friend Const cnIntegAMemas As String = "TransactionLoader"
+    Friend Const cnASAZoho As String = "API_ZOHO"
+    Friend Const cnASAOfiBarman As String = "OFIBARMAN"
 
     Public Shared Function getObtenerDatos(oTF As CydeTra.cCydeTra) As CydeTra.cCydeTra
         ' APICredPA is handed this incoming transaction, while every other source receives oTF.
@@ -72,6 +73,8 @@ Public Class SELBERIX
                 oTransERP1 = TransactionLoader.ObtenerDatos(oTF)
             Case cnASAZoho
                 oTransERP1 = ZohoApi.ObtenerDatos(oTF)
+            Case cnASAOfiBarman
+                oTransERP1 = ADOfiBarman.ObtenerDatos(oTF)
             Case Else
                 ' An unknown source yields an empty sale with no items, so later steps still get a
                 ' non-null list.

@@ -420,7 +420,7 @@ Public Class SpoolerQueries
         If FiscalCatalog.getVENImpDigital().Contains(oC.CodFabricante) Then sLib = $", ObjetoU = '{[oR].HaciendaRespuesta}'"
 
         If Not FiscalGlobals.SpoolFoldersExist Then
-            ConnectionString = $"update SAFACT set Notas5={[oR].NumeroZ}, Notas6='{[oR].Impresora}', Notas7='{[oR].Numero}', Notas8='{[oR].HaciendaRespuesta}', Notas9='{[oR].HaciendaRespuesta2}',
+            ConnectionString = $"update SAFACT set Notas5='{[oR].NumeroZ}', Notas6='{[oR].Impresora}', Notas7='{[oR].Numero}', Notas8='{[oR].HaciendaRespuesta}', Notas9='{[oR].HaciendaRespuesta2}',
             ProveedorRespuesta = '{[oR].ProveedorRespuesta}', OrdenC = '        '{sLib}, EsMonedaTran = {[oR].EsMonedaTran}
             WHERE CodSucu = '{oC.CodSucu}' and NumeroD = '{oTran.NumeroD}' and TipoFac = '{oTran.TipoFac}' "
             Dim oRes = ConnectorPrimary.Transaccion(ConnectionString)
@@ -734,8 +734,9 @@ Public Class SpoolerQueries
     End Function
 
     Public Shared Sub putCmdControl(Esta As String, tipo As String)
-        ConnectionString = $"insert into iffact (APP, NumeroD, CodSucu, codTUsua, numero, orden, orden2, FechaE) 
-                select '{Esta}' + '-' + '4', Notas10, codsucu, codTUsua, NumeroD, 0, 0, CURRENT_TIMESTAMP 
+        ' The stations read their own code as APP and act on Comando ("FP" X report, "AUDITAR" audit and Z report).
+        ConnectionString = $"insert into iffact (APP, Comando, NumeroD, CodSucu, codTUsua, numero, orden, orden2, FechaE) 
+                select '{Esta}', '{If(tipo = "546654", "AUDITAR", "FP")}', Notas10, codsucu, codTUsua, NumeroD, 0, 0, CURRENT_TIMESTAMP 
                 from safact where codsucu = '{Esta}' and codTUsua = '{tipo}' and ordenz = 'PRINT' and nume00 = -1"
         ConnectorPrimary.Ejecutar(ConnectionString)
     End Sub

@@ -19,11 +19,11 @@ Partial Public Class ZohoApi
 
         Dim aCred As List(Of String) = c.oOtraFuenteDatos.Credenciales
         Dim sOrgParam As String = "organizationid=" & aCred(0)
-        Dim sUrl As String = "https://invoice.zoho.com/api/v3/"
+        Dim sUrl As String = If(System.Configuration.ConfigurationManager.AppSettings("Zoho.ApiUrl"), "https://invoice.zoho.com/api/v3/")
         Dim rc As RestSharp.RestClient
         Dim request As RestSharp.RestRequest
         Select Case sMethod
-            Case "getToken" : sUrl = "https://accounts.zoho.com/oauth/v2/token"
+            Case "getToken" : sUrl = If(System.Configuration.ConfigurationManager.AppSettings("Zoho.TokenUrl"), "https://accounts.zoho.com/oauth/v2/token")
             Case "organizations?" : sUrl &= "organizations?"
             Case "GET", "POST" : sUrl &= sCommand & sOrgParam
         End Select

@@ -7,8 +7,8 @@ Imports CydeTra
 Imports TalteRex.Extensiones
 
 Public Class misFact
-    Private Shared ReadOnly UrlTest As String = "https://test.fiscal-api.example/api/dian"
-    Private Shared ReadOnly UrlProdu As String = "https://fiscal-api.example/api/dian"
+    Private Shared ReadOnly UrlTest As String = If(System.Configuration.ConfigurationManager.AppSettings("misFact.UrlTest"), "https://test.fiscal-api.example/api/dian")
+    Private Shared ReadOnly UrlProdu As String = If(System.Configuration.ConfigurationManager.AppSettings("misFact.UrlProdu"), "https://fiscal-api.example/api/dian")
     Public Shared Function API(sServicio As String, sAToken As String, oTran As Object, bTesteo As Boolean, Optional sRutaPDF As String = "") As cRestResponse
         ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
         ' SecurityProtocol is process-wide, so this setting also applies to every other connection

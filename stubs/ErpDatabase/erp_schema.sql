@@ -25,7 +25,7 @@ CREATE TABLE IF NOT EXISTS SAFACT (NroUnico INTEGER PRIMARY KEY, CodSucu TEXT, T
   Notas6 TEXT, Notas7 TEXT, Notas8 TEXT, Notas9 TEXT, Notas10 TEXT, RespuestaError TEXT, FELSucursal TEXT, NumeroRef TEXT,
   Moneda TEXT, Pais TEXT, ProveedorRespuesta TEXT, HaciendaRespuesta TEXT, Factor NUMERIC, ReEnvio INTEGER, FechaV DATETIME,
   OrdenC TEXT, OrdenZ TEXT DEFAULT '     ', OrdenL TEXT, EsPuntoVentas INTEGER, ImprimirMerchant TEXT, InfoAdd TEXT,
-  codmodel TEXT, EmailFEL TEXT);
+  codmodel TEXT, EmailFEL TEXT, CodTUsua TEXT, REFERE TEXT, ObjetoU TEXT, ObjetoR TEXT, EsMonedaTran INTEGER, nume00 INTEGER);
 CREATE TABLE IF NOT EXISTS SAITEMFAC (CodSucu TEXT, TipoFac TEXT, NumeroD TEXT, CodItem TEXT, Descrip1 TEXT, Descrip2 TEXT,
   Descrip3 TEXT, Descrip4 TEXT, Descrip5 TEXT, Descrip6 TEXT, Descrip7 TEXT, Descrip8 TEXT, Descrip9 TEXT, Descrip10 TEXT,
   Refere TEXT, NroLote TEXT, PuestoI TEXT, Cantidad NUMERIC, Precio NUMERIC, DescuentoPorc NUMERIC, Descuento NUMERIC,
@@ -46,7 +46,8 @@ CREATE TABLE IF NOT EXISTS SASERIALES (CodSucu TEXT, TipoFac TEXT, NumeroD TEXT,
 CREATE TABLE IF NOT EXISTS SACLIE (CodClie TEXT PRIMARY KEY, Descrip TEXT, TipoID INTEGER, ID3 TEXT, TipoID3 INTEGER,
   TipoCli INTEGER, DescripExt TEXT, Clase TEXT, Direc1 TEXT, Direc2 TEXT, Direc3 TEXT, Email TEXT, EmailFEL TEXT, ZipCode TEXT,
   Telef TEXT, Fax TEXT, EstadoCod INTEGER, CiudadCod INTEGER, MunicipioCod INTEGER, DigitoVerificador INTEGER,
-  EsMoneda INTEGER, Observa TEXT, InfoAdd TEXT);
+  EsMoneda INTEGER, Observa TEXT, InfoAdd TEXT, Rif TEXT, Inactivo INTEGER DEFAULT 0, Estado INTEGER, Ciudad INTEGER,
+  Municipio INTEGER, Telef1 TEXT, CodPostal TEXT);
 
 -- Numbering, groups, stations (SpoolerQueries getSACORRELSIS / getSAAGRUPOSAliasGrp / getEsta / Lote).
 CREATE TABLE IF NOT EXISTS CORRELSIS (CodSucu TEXT, TipoFac TEXT, Correl_Prefij TEXT, Correl_Inici INTEGER,
@@ -66,3 +67,37 @@ CREATE TABLE IF NOT EXISTS rbField (TableName TEXT, FieldName TEXT, FieldAlias T
 -- Conectar's own: the stored program version and the type-3 licence data.
 CREATE TABLE IF NOT EXISTS TAVERSIONPROG (IdPrograma TEXT PRIMARY KEY, Version INTEGER, FechaUp DATETIME);
 CREATE TABLE IF NOT EXISTS TALICT3 (Id TEXT, Descrip TEXT);
+
+-- 002 FP Manager: its company and remote-server settings (SAZDATA, written by FrmConf "Aceptar") and the store
+-- of the printers' Z reports (FPZRP, the name of putRPTFPZRPRetenIVA / oRptfpzrp: the table the sales book
+-- reports; its own queries are hidden), written by the Z report form.
+CREATE TABLE IF NOT EXISTS SAZDATA (Version INTEGER, Name TEXT, Direc TEXT, TaxId TEXT, Remoto INTEGER, Sucu TEXT, URL TEXT,
+  UserR TEXT, Pass TEXT);
+CREATE TABLE IF NOT EXISTS FPZRP (Serial TEXT, NroZ INTEGER, FechaZ DATETIME, FreeSalesTax NUMERIC, GeneralRate1Sale NUMERIC,
+  GeneralRate1Tax NUMERIC, ReducedRate2Sale NUMERIC, ReducedRate2Tax NUMERIC, AdditionalRate3Sale NUMERIC,
+  AdditionalRate3Tax NUMERIC, FreeTaxDevolution NUMERIC, GeneralRateDevolution NUMERIC, GeneralRateTaxDevolution NUMERIC,
+  ReducedRateDevolution NUMERIC, ReducedRateTaxDevolution NUMERIC, AdditionalRateDevolution NUMERIC,
+  AdditionalRateTaxDevolution NUMERIC, PRIMARY KEY (Serial, NroZ));
+
+-- 009 spooler, the pending-document pipeline (SpoolerQueries getSAFACT / getClient / getITEMFAC / getSASEPRFAC /
+-- getSAIPAVTA, FiscalDataLoader): the document-type calendar joined to SAFACT, the client master, the document lines
+-- (GRAVADO is read as EsExento), lot serials and the payment tables; and the central audit store of the fiscal
+-- transactions (ADIFTrans, ADHibrid.putTotalApp_IFTrans / syncTotalApp_IFTrans).
+CREATE TABLE IF NOT EXISTS STOCALDE (CodCalDe TEXT);
+CREATE TABLE IF NOT EXISTS int_cliemae (CodClie TEXT PRIMARY KEY, Descrip TEXT, TipoID INTEGER, ID3 TEXT, TipoID3 INTEGER,
+  TipoCli INTEGER, DescripExt TEXT, Clase TEXT, Direc1 TEXT, Direc2 TEXT, Direc3 TEXT, Email TEXT, ZipCode TEXT, Telef TEXT,
+  Fax TEXT, EstadoCod INTEGER, CiudadCod INTEGER, MunicipioCod INTEGER, DigitoVerificador INTEGER, EsMoneda INTEGER);
+CREATE TABLE IF NOT EXISTS ITEMFAC (CodSucu TEXT, TipoFac TEXT, NumeroD TEXT, NroLinea INTEGER, CodItem TEXT, Descrip1 TEXT,
+  GRAVADO INTEGER, Cantidad NUMERIC, Precio NUMERIC, PriceO NUMERIC, Descuento NUMERIC, TotalItem NUMERIC, MtoTax NUMERIC,
+  TipoIVA INTEGER, EsServ INTEGER, Unidad TEXT);
+CREATE TABLE IF NOT EXISTS SASEPRFAC (NumeroD TEXT, CodSucu TEXT, CodTUsua TEXT, CodItem TEXT, CodUnid TEXT, RenglonD INTEGER,
+  CodLote TEXT, Cantidad NUMERIC, FechaR DATETIME);
+CREATE TABLE IF NOT EXISTS FACAFO (IDREFER TEXT, IDPAGO TEXT, FC_CODI TEXT, FC_NUME INTEGER, FC_DESC TEXT, FC_MONT NUMERIC,
+  FC_FCPI TEXT, FC_INST INTEGER, FC_FCTC NUMERIC, FC_FCMX NUMERIC);
+CREATE TABLE IF NOT EXISTS FACAVT (FCAVT_CODS TEXT, FCAV_TIPOC TEXT, FCAVTA_CODI TEXT, FCAVTA_NUME TEXT, FCAVT_DESC TEXT,
+  FCAVT_MONT NUMERIC, FCAVT_FCPI TEXT, FCAVT_INST INTEGER, FCAVT_FCTC NUMERIC, FCAVT_FCMX NUMERIC);
+CREATE TABLE IF NOT EXISTS TOTALAPP_IFTRANS (FECHATICKS INTEGER, ESTACION TEXT, DATOS TEXT);
+-- Supervisor node commands to the stations (SpoolerQueries putCmdControl / getControlIF / getControlIFPut, cControlIF).
+CREATE TABLE IF NOT EXISTS IFFACT (APP TEXT, Comando TEXT, NumeroD TEXT, CodSucu TEXT, codTUsua TEXT, numero TEXT,
+  orden INTEGER, orden2 INTEGER, FechaE DATETIME, Estacion TEXT, Tipo TEXT, Fecha DATETIME, NFact INTEGER, NNC INTEGER,
+  NError INTEGER, Total NUMERIC);

@@ -166,7 +166,7 @@ Public Class DataAccess
     Private Shared Function ExecuteWithParameters(sql As String, values As Dictionary(Of String, Object)) As Integer
         Dim pairs As Object() = values.SelectMany(Function(kv) New Object() {kv.Key, kv.Value}).ToArray()
         ' Conectar.Ejecutar(sql, name, value, ...) runs the statement with its parameters; 1 when done.
-        Return If(CBool(CObj(SharedResources.Connection).Ejecutar(sql, pairs)), 1, 0)
+        Return If(SharedResources.Connection.Ejecutar(sql, pairs), 1, 0)
     End Function
 End Class
 Public Class cTransacionesLibrosAgrupadas

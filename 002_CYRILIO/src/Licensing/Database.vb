@@ -31,6 +31,31 @@ Module Database
     Public ConnectionParts() As String
     Private WithEvents myWebClientDLL As New System.Net.WebClient()
     Private _companies As New List(Of CYRILIO.cEmpresas)
+    ''' <summary>
+    ''' True when the connection file names the SQLite stand-in of the ERP database: the statements then go
+    ''' to Conectar (SharedResources.Connection), which the main window opens first; OleDb is not used.
+    ''' </summary>
+    Public OnConectar As Boolean = False
+
+    ''' <summary>
+    ''' The rows of a statement run by Conectar. Conectar logs a failure and answers a table without
+    ''' columns: that is raised here, so the caller's own error handling runs as it does for OleDb.
+    ''' </summary>
+    Private Function ConectarTable(ByVal query As String) As DataTable
+        Dim table As DataTable = SharedResources.Connection.Tabla(query)
+        If table.Columns.Count = 0 Then Throw New DataException(query)
+        table.TableName = "Table" ' the name a data adapter's Fill gives it (the Excel sales book names its sheet so)
+        Return table
+    End Function
+
+    ''' <summary>
+    ''' Runs a statement on Conectar; a failure is raised as in ConectarTable. Conectar does not count the
+    ''' rows a statement changes: 1 stands for done.
+    ''' </summary>
+    Private Function ConectarExecute(ByVal query As String) As Integer
+        If Not SharedResources.Connection.Ejecutar(query) Then Throw New DataException(query)
+        Return 1
+    End Function
 
     Public Function VerifyDatabase(Optional reload As Boolean = False) As Boolean
         Dim loaded As Boolean = LoadConnectionSettings(reload)
@@ -54,6 +79,14 @@ Module Database
         Dim hasOpen As Boolean = False : Dim hasClose As Boolean = False : Dim hasBase64 As Boolean = False
         Dim hasSeparator As Boolean = False : Dim loaded As Boolean = False : Dim fileFound As Boolean = False
         Try
+            ' The connection file of Conectar (CNXEvrara.UDL) names the SQLite stand-in: its login is this one.
+            OnConectar = SharedResources.Connection.EsSQLite
+            If OnConectar Then
+                Dim login() As String = SharedResources.Connection.sConexObnolia
+                ServerName = login(0) : DatabaseName = login(1) : UserName = login(2) : Password = login(3) : DefaultDatabase = DatabaseName
+                ConnectionParts = New String() {ServerName, Password, UserName, DatabaseName}
+                Return SharedResources.Connection.Conectado
+            End If
             Dim configPath As String = AppDirectory & StringTable.GetString(4473)
             If System.IO.File.Exists(AppDirectory & String.Format(StringTable.GetString(4494), My.Computer.Name)) Then configPath = AppDirectory & String.Format(StringTable.GetString(4494), My.Computer.Name)
 
@@ -120,8 +153,12 @@ Module Database
         Dim dataSetResult As New DataSet() : Dim result As New DataTable()
         If query <> "" Then
             Try
+                If OnConectar Then
+                    result = ConectarTable(query)
+                Else
                 _command = New System.Data.OleDb.OleDbCommand(query, Connection) : _command.CommandTimeout = 600
                 _adapter = New System.Data.OleDb.OleDbDataAdapter(_command) : Dim filled As Integer = _adapter.Fill(dataSetResult) : result = dataSetResult.Tables(0).Copy()
+                End If
             Catch ex As Exception
                 Dim serverInfo As String = StringTable.GetString(5519) & ServerName & StringTable.GetString(5522) & DatabaseName
                 Debug.Print(query) : result = New DataTable() : WriteLogFile(String.Format(StringTable.GetString(5527), query, StringTable.GetString(3196), StringTable.GetString(3196), ex.Message, StringTable.GetString(3196)))
@@ -153,8 +190,12 @@ Module Database
         If query = StringTable.GetString(5512) Then query = Sql
         Dim dataSetResult As New DataSet() : Dim table As New DataTable() : HasError = False : Dim result = Nothing
         Try
+            If OnConectar Then
+                dataSetResult.Tables.Add(ConectarTable(query))
+            Else
             _command = New System.Data.OleDb.OleDbCommand(query, Connection) : _command.CommandTimeout = 600
             _adapter = New System.Data.OleDb.OleDbDataAdapter(_command) : Dim filled As Integer = _adapter.Fill(dataSetResult)
+            End If
             If dataSetResult.Tables(0).Rows.Count = 1 Then result = ConvertTableToObject(Of T)(dataSetResult.Tables(0).Copy()) Else result = New T()
         Catch ex As Exception
             result = New T()
@@ -173,8 +214,12 @@ Module Database
         If query = StringTable.GetString(5512) Then query = Sql
         HasError = False : Dim dataSetResult As New DataSet() : Dim table As New DataTable() : Dim result As Object = New List(Of T)
         Try
+            If OnConectar Then
+                dataSetResult.Tables.Add(ConectarTable(query))
+            Else
             _command = New System.Data.OleDb.OleDbCommand(query, Connection) : _command.CommandTimeout = 600
             _adapter = New System.Data.OleDb.OleDbDataAdapter(_command) : Dim filled As Integer = _adapter.Fill(dataSetResult)
+            End If
             Dim json As String = JsonConvert.SerializeObject(dataSetResult.Tables(0).Copy()) : result = JsonConvert.DeserializeObject(Of List(Of T))(json)
             If result.Count = 0 Then result = New List(Of T)
         Catch ex As Exception
@@ -194,8 +239,13 @@ Module Database
         HasError = False
         Dim response As New CYRILIO.RespTran() : response.EsError = True : response.ErrorMsg = StringTable.GetString(7279) : response.ErrorLine = 0 : response.NUMEROD = ""
         Try
+            If OnConectar Then
+                dataSetResult.Tables.Add(ConectarTable(query))
+            Else
             _command = New System.Data.OleDb.OleDbCommand(query, Connection) : _command.CommandTimeout = 600
-            _adapter = New System.Data.OleDb.OleDbDataAdapter(_command) : Dim filled As Integer = _adapter.Fill(dataSetResult) : response = ConvertTableToObject(Of CYRILIO.RespTran)(dataSetResult.Tables(0).Copy())
+            _adapter = New System.Data.OleDb.OleDbDataAdapter(_command) : Dim filled As Integer = _adapter.Fill(dataSetResult)
+            End If
+            response = ConvertTableToObject(Of CYRILIO.RespTran)(dataSetResult.Tables(0).Copy())
         Catch ex As Exception
             response.EsError = True : response.ErrorMsg = StringTable.GetString(7306) & ex.Message
         End Try
@@ -231,7 +281,9 @@ Module Database
         HasError = False
         Dim affected As Integer
         Try
-            If query <> "" Then
+            If query <> "" And OnConectar Then
+                affected = ConectarExecute(query)
+            ElseIf query <> "" Then
                 _command = New System.Data.OleDb.OleDbCommand(query, Connection) With {.CommandTimeout = 6000}
                 affected = _command.ExecuteNonQuery()
             End If
@@ -256,8 +308,12 @@ Module Database
         HasError = False
         Try
             Dim affected As Integer
+            If OnConectar Then
+                affected = ConectarExecute(query)
+            Else
             _command = New System.Data.OleDb.OleDbCommand(query, Connection) With {.CommandTimeout = 6000}
             affected = _command.ExecuteNonQuery()
+            End If
             Sql = "" : Return True
         Catch ex As Exception
             Dim serverInfo As String = String.Format(StringTable.GetString(6086), ServerName, DatabaseName)
@@ -295,6 +351,7 @@ Module Database
                 ExecuteCommand(script, False)
             End If
 
+            If OnConectar Then Return SharedResources.Connection.BuilkTb(tableName, table, recreate)
             Using connection As SqlClient.SqlConnection = New SqlClient.SqlConnection(connText)
                 connection.Open()
                 Using bulkCopy As New SqlClient.SqlBulkCopy(connection)
@@ -320,6 +377,7 @@ Module Database
     Public Function TryRunStatement(ByVal objectName As String, ByVal fileName As String, Optional ByVal writeMode As Boolean = True) As Boolean
         Try
             Dim affected As Integer : Dim statement As String = If(writeMode, String.Format(StringTable.GetString(8478), objectName, fileName), String.Format(StringTable.GetString(8365), objectName, fileName))
+            If OnConectar Then Return ConectarExecute(statement) > 0
             _command = New System.Data.OleDb.OleDbCommand(statement, Connection) With {.CommandTimeout = 6000}
             affected = _command.ExecuteNonQuery()
             Return True
@@ -398,6 +456,7 @@ Module Database
     Public Function TryDropTable(ByVal tableName As String) As Boolean
         Try
             Dim affected As Integer
+            If OnConectar Then Return ConectarExecute(StringTable.GetString(10214) & tableName & StringTable.GetString(10265)) > 0
             _command = New System.Data.OleDb.OleDbCommand(StringTable.GetString(10214) & tableName & StringTable.GetString(10265), Connection) With {.CommandTimeout = 6000}
             affected = _command.ExecuteNonQuery()
             Return True
@@ -487,8 +546,13 @@ Module Database
     Public Function QueryXml(ByVal query As String) As String
         Dim dataSetResult As New DataSet() : Dim table As New DataTable() : Dim xml As String = ""
         Try
+            If OnConectar Then
+                dataSetResult.Tables.Add(ConectarTable(query))
+            Else
             _command = New System.Data.OleDb.OleDbCommand(query, Connection) : _command.CommandTimeout = 200
-            _adapter = New System.Data.OleDb.OleDbDataAdapter(_command) : Dim filled As Integer = _adapter.Fill(dataSetResult) : Dim writer = New IO.StringWriter() : dataSetResult.WriteXml(writer, System.Data.XmlWriteMode.IgnoreSchema) : Dim text As String = writer.ToString() : xml = text
+            _adapter = New System.Data.OleDb.OleDbDataAdapter(_command) : Dim filled As Integer = _adapter.Fill(dataSetResult)
+            End If
+            Dim writer = New IO.StringWriter() : dataSetResult.WriteXml(writer, System.Data.XmlWriteMode.IgnoreSchema) : Dim text As String = writer.ToString() : xml = text
         Catch ex As Exception
             If ShowMessages Then Dim answer As MsgBoxResult = MsgBox(ex.Message, vbExclamation + vbOKOnly, StringTable.GetString(14714))
         End Try : Return xml

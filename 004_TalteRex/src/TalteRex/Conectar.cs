@@ -36,7 +36,8 @@ namespace TalteRex
         public string[] sConexObnolia => new[] { Parametros.server, Parametros.db, Parametros.user, Parametros.pass };
 
         cParametrosConexion Parametros => oParametros ?? Conexion();
-        bool EsSQLite => string.Equals(Parametros.tipoDB, SQLITE, StringComparison.OrdinalIgnoreCase);
+        /// <summary> True when the connection settings name the SQLite stand-in. </summary>
+        public bool EsSQLite => string.Equals(Parametros.tipoDB, SQLITE, StringComparison.OrdinalIgnoreCase);
 
         #region Conexion
         /// <summary> Reads the connection file of the program folder. </summary>
@@ -142,7 +143,8 @@ namespace TalteRex
         /// <summary> Runs a statement (or batch); false when it fails. </summary>
         public bool Ejecutar(string sSql) => Ejecutar(sSql, new object[0]);
 
-        bool Ejecutar(string sSql, params object[] aParams)
+        /// <summary> Runs a statement with its values as parameters (name, value, name, value...); false when it fails. </summary>
+        public bool Ejecutar(string sSql, params object[] aParams)
         {
             try
             {

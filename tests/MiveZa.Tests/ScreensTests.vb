@@ -1,0 +1,141 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports App
+Imports MiveZa.My
+Imports Xunit
+
+''' <summary>
+''' The spooler's screens, opened as FrmPpal and its forms open them (My.Forms default instances, ShowDialog) on the
+''' SQLite ERP stand-in and the simulated printer, each driven through its main button.
+''' </summary>
+Public Class ScreensTests
+    Private Shared ReadOnly Repo As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", ".."))
+    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "mzscreens-" & Guid.NewGuid().ToString("N"))
+
+    ''' <summary>A working folder with the UDL file and a fresh ERP file, opened as FrmPpal_Load opens it, and the given config saved.</summary>
+    Private Sub Setup(config As CydeTra.cConfig, ParamArray sql As String())
+        Directory.CreateDirectory(_dir)
+        Environment.CurrentDirectory = _dir
+        Environment.SetEnvironmentVariable("FPSIM_DIR", Path.Combine(_dir, "fpsim"))
+        File.WriteAllText(Path.Combine(_dir, TalteRex.Conectar.ArchivoUDL), "[oledb]" & vbCrLf & "; Everything after this line is an OLE DB initstring" & vbCrLf & "Provider=SQLite;Data Source=erp.db;Initial Catalog=ERP" & vbCrLf)
+        SharedServices.ConnectionParameters = SharedServices.ConnectorPrimary.Conexion(Path.Combine(_dir, TalteRex.Conectar.ArchivoUDL))
+        Assert.True(SharedServices.ConnectorPrimary.Ejecutar(File.ReadAllText(Path.Combine(Repo, "stubs", "ErpDatabase", "erp_schema.sql"))))
+        For Each s In sql
+            Assert.True(SharedServices.ConnectorPrimary.Ejecutar(s), s)
+        Next
+        ConfigStore.SaveConfig(config)
+    End Sub
+
+    ''' <summary>Shows the form modally; steps run once it is up (nested dialogs included), then what is still open is closed.</summary>
+    Private Shared Sub ShowDialogAnd(f As Form, steps As Action)
+        Dim err As Exception = Nothing
+        Dim t As New Timer With {.Interval = 300}
+        AddHandler t.Tick, Sub()
+                               t.Stop()
+                               Try
+                                   steps()
+                               Catch ex As Exception
+                                   err = ex
+                               End Try
+                               If Not f.IsDisposed Then f.Close()
+                           End Sub
+        t.Start()
+        f.ShowDialog()
+        If err IsNot Nothing Then Throw New Exception(err.ToString())
+    End Sub
+
+    ''' <summary>While it runs, every message box and every form of type T that opens is answered/closed (after look(form)).</summary>
+    Private Shared Function Watch(Of T As Form)(look As Action(Of T), Optional answer As DialogResult = DialogResult.Yes) As Timer
+        Dim w As New Timer With {.Interval = 200}
+        AddHandler w.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                   If f.Visible AndAlso f.GetType().Name.Contains("MessageBox") Then
+                                       f.DialogResult = answer
+                                   ElseIf f.Visible AndAlso TypeOf f Is T AndAlso f.Modal Then
+                                       look(DirectCast(f, T))
+                                       f.Close()
+                                   End If
+                               Next
+                           End Sub
+        w.Start()
+        Return w
+    End Function
+
+    Private Shared Sub Key(c As Control, k As Char)
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyPressEventArgs(k)})
+    End Sub
+
+    Private Shared Function Toasts(c As Control) As String
+        Return String.Join("|", c.Controls.OfType(Of Label)().Where(Function(l) l.GetType() Is GetType(Label)).Select(Function(l) l.Text))
+    End Function
+
+    Private Shared Function PrinterConfig() As CydeTra.cConfig
+        Return New CydeTra.cConfig With {.Save = True, .BaseDatos = "ERP", .CodPais = EmbeddedStrings.ReadString(109803), .CodFabricante = EmbeddedStrings.ReadString(213800),
+            .CodSucu = "00001", .CodEsta = New List(Of String) From {"001"}, .Puerto = "COM1", .NoVerificarEjecucionApp = True}
+    End Function
+
+    ''' <summary>FrmLogin opens FrmConf (with the settings panel) only for SYSDBA, SPECIAL or SOPORTE; another ERP user is refused.</summary>
+    <Fact>
+    Public Sub LoginRefusesAnOrdinaryUserAndOpensTheSettingsForSysdba()
+        Setup(PrinterConfig(), "INSERT INTO SSUSRS VALUES ('SYSDBA', 'Admin'), ('CAJERO', 'Caja')")
+        Dim opened As New List(Of String)
+        Using Watch(Of FrmConf)(Sub(c) opened.Add(c.SideNavPanelConfiguracion.Controls.OfType(Of Form)().Single().GetType().Name))
+            For Each sUser As String In {"CAJERO", "SYSDBA"}
+                Dim login As FrmLogin = MyProject.Forms.FrmLogin
+                Dim refused As String = ""
+                ShowDialogAnd(login, Sub()
+                                         login.txUsuario.Text = sUser
+                                         Key(login.txUsuario, ChrW(13))
+                                         Key(login.txPassword, ChrW(13))
+                                         Assert.True(login.btAceptar.Enabled)
+                                         login.btAceptar.PerformClick()
+                                         refused = Toasts(login)
+                                     End Sub)
+                If sUser = "CAJERO" Then
+                    Assert.Equal("Usuario sin Acceso", refused)
+                    Assert.Empty(opened)
+                End If
+            Next
+        End Using
+        Assert.Equal({"FrmPanelConfiguracion"}, opened)
+    End Sub
+
+    ''' <summary>
+    ''' FrmConf's side menu opens the panels (FrmPanelActualizacion's Load stops on the SQLite stand-in at getAppFE's
+    ''' T-SQL TOP, see the README); the settings panel saves the printer settings (ConfigStore) and shows
+    ''' them again when the settings are opened anew.
+    ''' </summary>
+    <Fact>
+    Public Sub SettingsOpenTheirPanelsAndSaveAndReloadThePrinterSettings()
+        Dim c = PrinterConfig()
+        c.ClietesReten = True
+        Setup(c, "INSERT INTO APPSALTO (APP, LETRA, Codigo, ""Estación"", Act) VALUES ('SP', 'A', '001', 'Caja 1', 1)",
+              "INSERT INTO SASUCURSAL VALUES ('00001', 'Principal')")
+        Dim conf As FrmConf = MyProject.Forms.FrmConf
+        ShowDialogAnd(conf, Sub()
+                                Console.WriteLine("DBG " & conf.SideNavPanelConfiguracion.Controls.Count & " " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(x) x.Name & x.Parent?.Name)))
+                                For Each item In conf.SideNav1.Items.OfType(Of DevComponents.DotNetBar.Controls.SideNavItem)().Where(Function(i) i.Name <> "SideNavActualizacion")
+                                    conf.SideNav1.SelectedItem = item
+                                    Console.WriteLine("DBG " & item.Name & conf.SideNavPanelConfiguracion.Controls.Count)
+                                Next
+                                Assert.IsType(Of FrmPanelMetodosPagos)(conf.SideNavPanelMetodosPago.Controls(0))
+                                Assert.IsType(Of FrmPanelClientesTipoReten)(conf.SideNavPanelClientesRet.Controls(0))
+                                Dim p = DirectCast(conf.SideNavPanelConfiguracion.Controls(0), FrmPanelConfiguracion)
+                                Assert.Equal("COM1", p.cbPuertos.Text)
+                                p.cbPuertos.Text = "COM3"
+                                p.ckDocHoy.Checked = True
+                                p.btGuardar.PerformClick()
+                            End Sub)
+        Dim saved = ConfigStore.LoadConfig()
+        Assert.Equal("COM3", saved.Puerto)
+        Assert.True(saved.DocHoy)
+        Assert.Equal({"001"}, saved.CodEsta)
+        conf = MyProject.Forms.FrmConf
+        ShowDialogAnd(conf, Sub()
+                                Dim p = DirectCast(conf.SideNavPanelConfiguracion.Controls(0), FrmPanelConfiguracion)
+                                Assert.Equal("COM3", p.cbPuertos.Text)
+                                Assert.True(p.ckDocHoy.Checked)
+                            End Sub)
+    End Sub
+End Class

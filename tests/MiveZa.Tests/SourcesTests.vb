@@ -1,0 +1,157 @@
+Imports System.IO
+Imports CydeTra
+Imports Xunit
+
+''' <summary>
+''' Documents read from the other data sources (UsarOtraFuenteDatos): ADHibrid.getHDoc lists the pending documents of
+''' the configured source, SELBERIX.getObtenerDatos maps one into the cCydeTra and SELBERIX.putTransaccion writes the
+''' result back, each source on its stand-in.
+''' </summary>
+Public Class SourcesTests
+    Implements IDisposable
+    Private ReadOnly _dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "sources-" & Guid.NewGuid().ToString("N"))).FullName
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(_dir, True)
+    End Sub
+
+    Private Shared Function Config(fuente As String, ParamArray credenciales As String()) As cConfig
+        Return New cConfig With {.CodPais = "PAN", .UsarOtraFuenteDatos = True,
+            .oOtraFuenteDatos = New cOtraFuenteDatos With {.FuenteDatos = fuente, .Credenciales = credenciales.ToList()}}
+    End Function
+
+    ''' <summary>getHDoc, then getObtenerDatos on the first listed document.</summary>
+    Private Shared Function ReadFirst(c As cConfig, ByRef listed As List(Of cTransERP), Optional t As cTransaccion = Nothing) As cCydeTra
+        listed = ADHibrid.getHDoc(c, If(t, New cTransaccion))
+        Assert.NotEmpty(listed)
+        Return SELBERIX.getObtenerDatos(New cCydeTra With {.oConfig = c, .oTransERP = listed(0)})
+    End Function
+
+    ''' <summary>APPAN: the pipe-separated files of the source folder; the answer goes to Procesados next to the file.</summary>
+    <Fact>
+    Public Sub AppanReadsTheFolderFileAndMovesItWithItsAnswer()
+        Dim inDir = Directory.CreateDirectory(Path.Combine(_dir, "in")).FullName
+        Dim outDir = Path.Combine(_dir, "out")
+        File.WriteAllLines(Path.Combine(inDir, "FG0042.txt"), {
+            "FG|42|14/12/2026|14/12/2026|CLIENTE UNO|8-123-456|8-123-456|CALLE 1|c@x.pa|555|CALLE 1|NOTA|OC1|0|0|F0041|14/12/2026|AUT1|||C01",
+            "A1|ARTICULO UNO|D10|R1|2|10.50|0|x|1|UND",
+            "A2|ARTICULO DOS|D10|R2|1|5|0|x|0|UND"})
+        File.WriteAllText(Path.Combine(inDir, "XX0001.txt"), "not a document of the credit-note pattern")
+        Dim c = Config("APPAN", inDir, outDir, "FG")
+        Dim listed As List(Of cTransERP) = Nothing
+        Dim oTF = ReadFirst(c, listed)
+
+        Assert.Equal("FG0042.txt", Assert.Single(listed).NumeroD)
+        Dim tr = oTF.oTransERP
+        Assert.Equal(("F", "0000000042", "C01", "CLIENTE UNO"), (tr.TipoFac, tr.NumeroD, tr.CodClie, tr.oClient.Descrip))
+        Assert.Equal({"A1", "A2"}, tr.lItemsTrans.Select(Function(i) i.CodItem))
+        Assert.Equal(7D, Assert.Single(tr.lItemsTax).MtoTax)
+        Assert.Equal("F0041", tr.oReferencia.NumeroD)
+
+        oTF.oRespProv = New cRespProv With {.HaciendaRespuesta = "H1", .ProveedorRespuesta = "P1"}
+        Assert.True(SELBERIX.putTransaccion(oTF))
+        Assert.Equal("0000000042|H1|P1", File.ReadAllText(Path.Combine(outDir, "Procesados", "FG0042.txt.RES")).Trim())
+        Assert.True(File.Exists(Path.Combine(outDir, "Procesados", "FG0042.txt")))
+        Assert.False(File.Exists(Path.Combine(inDir, "FG0042.txt")))
+    End Sub
+
+    ''' <summary>API_QBD: the QuickBooks Desktop company file behind the request-processor stand-in (stubs/QBXMLRP2Lib).</summary>
+    <Fact>
+    Public Sub QbdReadsTheInvoiceOfTheCompanyFile()
+        Dim company = Path.Combine(_dir, "company.xml")
+        File.WriteAllText(company, "<Company>
+            <CustomerRet><ListID>80-1</ListID><FullName>CLIENTE QBD</FullName><Phone>555</Phone><Fax>RUC.8-1-2.33</Fax></CustomerRet>
+            <InvoiceRet><TxnID>T1</TxnID><TxnNumber>7</TxnNumber><CustomerRef><ListID>80-1</ListID><FullName>CLIENTE QBD</FullName></CustomerRef>
+              <TxnDate>2026-12-14</TxnDate><RefNumber>1001</RefNumber><Subtotal>30.00</Subtotal><SalesTaxPercentage>7</SalesTaxPercentage>
+              <SalesTaxTotal>2.10</SalesTaxTotal><ItemSalesTaxRef><FullName>ITBMS</FullName></ItemSalesTaxRef>
+              <InvoiceLineRet><ItemRef><ListID>I-1</ListID></ItemRef><Desc>SERVICIO</Desc><Quantity>3</Quantity><Rate>10</Rate><Amount>30</Amount><SalesTaxCodeRef><FullName>Non</FullName></SalesTaxCodeRef></InvoiceLineRet>
+            </InvoiceRet>
+            <InvoiceRet><TxnNumber>8</TxnNumber><CustomerRef><ListID>80-1</ListID></CustomerRef><TxnDate>2026-12-14</TxnDate><RefNumber>1002</RefNumber><Subtotal>1</Subtotal><SalesTaxTotal>0</SalesTaxTotal></InvoiceRet>
+            <ItemServiceRet><ListID>I-1</ListID><Name>SERVICIO</Name></ItemServiceRet>
+          </Company>")
+        Dim listed As List(Of cTransERP) = Nothing
+        Dim oTF = ReadFirst(Config("API_QBD", company, "2024"), listed, New cTransaccion With {.Tipo = "F", .Numero = "1001"})
+
+        Assert.Equal(("1001", "80-1", 32.1D), (Assert.Single(listed).NumeroD, listed(0).CodClie, listed(0).MtoTotal))
+        Dim tr = oTF.oTransERP
+        Assert.Equal(("F", "1001", "CLIENTE QBD", "555"), (tr.TipoFac, tr.NumeroD, tr.oClient.Descrip, tr.oClient.Telef))
+        Dim item = Assert.Single(tr.lItemsTrans)
+        Assert.Equal(("I-1", 3D, 10D), (item.CodItem, item.Cantidad, item.Precio))
+        Assert.Equal(2.1D, Assert.Single(tr.lItemsTax).Monto)
+    End Sub
+
+    ''' <summary>SAPSQL: the SQLite stand-in of its database (stubs/ErpDatabase/sapsql_schema.sql) behind CNXVMAX.UDL.</summary>
+    <Fact>
+    Public Sub SapSqlReadsThePendingDocumentAndWritesItsAnswer()
+        Dim repo = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", ".."))
+        File.WriteAllText(Path.Combine(_dir, "CNXVMAX.UDL"), "[oledb]" & vbCrLf & "Provider=SQLite;Data Source=sap.db" & vbCrLf)
+        Dim cnx As New TalteRex.Conectar
+        cnx.Conexion(Path.Combine(_dir, "CNXVMAX.UDL"))
+        Assert.True(cnx.Ejecutar(File.ReadAllText(Path.Combine(repo, "stubs", "ErpDatabase", "sapsql_schema.sql")) &
+            "INSERT INTO DACABE (NroUnico, CodUsua, TipoFac, NumeroD, FechaE, CodClie, MtoTotal, Contado, CancelE, FechaRespDoc) VALUES
+               (4, 'CAJA1', 'F', 'F4', '2026-12-13', 'C1', 1, 1, 1, '2026-12-13'), (5, 'CAJA1', 'F', 'F5', '2026-12-14', 'C1', 31.7, 31.7, 31.7, NULL);
+             INSERT INTO DADETA VALUES (5, 'CAJA1', 1, 'A1', 'ARTICULO', 2, 10, 20, 'S', 0), (5, 'CAJA1', 2, 'A2', 'EXENTO', 1, 9.7, 9.7, '', 1);
+             INSERT INTO DACLIE VALUES ('C1', 'GOBIERNO', '8-1-2', 4, 'CALLE', 'CIUDAD', '555', 'g@x.pa');"))
+        Dim baseDir = App.FiscalGlobals.BaseDirectory
+        App.FiscalGlobals.BaseDirectory = _dir
+        Try
+            Dim listed As List(Of cTransERP) = Nothing
+            Dim oTF = ReadFirst(Config("SAPSQL"), listed)
+            Assert.Equal("F5", Assert.Single(listed).NumeroD)
+            Dim tr = oTF.oTransERP
+            Assert.Equal(("F5", 2, "CIUDAD CALLE", 31.7D), (tr.NumeroD, tr.oClient.TipoCli, tr.oClient.Direc1, tr.CancelE))
+            Assert.Equal(2, tr.lItemsTrans.Count)
+            Assert.Equal((10D, 2), (Assert.Single(tr.lItemsTax).MtoTax, tr.lItemsTax(0).TipoIVA))
+
+            oTF.oRespProv = New cRespProv With {.HaciendaRespuesta = "H5", .ProveedorRespuesta = "P5", .XMLBase64Bytes = "", .TransBase64Bytes = ""}
+            Assert.True(SELBERIX.putTransaccion(oTF))
+            Assert.Equal("H5", cnx.Tabla("SELECT HaciendaRespuesta FROM DACABE WHERE FechaRespDoc IS NOT NULL AND NroUnico = 5").Rows(0)(0))
+            Assert.Empty(ADHibrid.getHDoc(Config("SAPSQL"), New cTransaccion))
+        Finally
+            App.FiscalGlobals.BaseDirectory = baseDir
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' MASTERCONT: its Firebird database (DF_VENTA, and the s/sOrden/sReserva line tables its given SQL names), made
+    ''' with Debian's Firebird 3 (isql-fb, embedded) and served on localhost:3051, where the adapter connects.
+    ''' </summary>
+    <Fact>
+    Public Sub MasterContReadsTheDocumentFromFirebird()
+        Dim db = Path.Combine(_dir, "mc.fdb")
+        Dim tbl = "numerounicoi INTEGER, numerounico INTEGER, numeroD VARCHAR(20));"
+        File.WriteAllText(Path.Combine(_dir, "mk.sql"), $"CREATE DATABASE '{db}' USER 'SYSDBA' DEFAULT CHARACTER SET UTF8;
+            CREATE OR ALTER USER MCUSER PASSWORD 'mcpass';
+            CREATE TABLE DF_VENTA (iD3 INTEGER, ID3Fac VARCHAR(20), TipoFac VARCHAR(20), NumeroD VARCHAR(20), NumeroR VARCHAR(20),
+              FechaE TIMESTAMP, Descrip VARCHAR(60), CodClie VARCHAR(20), Monto NUMERIC(18,2), MontoItems NUMERIC(18,2),
+              MontoImp NUMERIC(18,2), MtoTotal NUMERIC(18,2), Descuentos NUMERIC(18,2), TGravable NUMERIC(18,2), TExento NUMERIC(18,2),
+              Incluido1 NUMERIC(18,2), Incluido2 NUMERIC(18,2), Incluido3 NUMERIC(18,2), Contado NUMERIC(18,2), CancelE NUMERIC(18,2),
+              Credito NUMERIC(18,2), Nota001 VARCHAR(60), Nota002 VARCHAR(60), Nota003 VARCHAR(60), Nota004 VARCHAR(60), Nota005 VARCHAR(60),
+              Nota006 VARCHAR(60), Nota007 VARCHAR(60), Nota008 VARCHAR(60), Nota009 VARCHAR(60), Nota010 VARCHAR(60), Direc1 VARCHAR(60),
+              CodUsua VARCHAR(20), CodVend VARCHAR(20), Retencion NUMERIC(18,2), Retencion1 NUMERIC(18,2), Retencion2 NUMERIC(18,2),
+              Factor NUMERIC(18,4), NroLote VARCHAR(20), Moneda VARCHAR(10), numerounicoi INTEGER);
+            CREATE TABLE s ({tbl} CREATE TABLE sOrden ({tbl} CREATE TABLE sReserva ({tbl}
+            INSERT INTO DF_VENTA (iD3, TipoFac, NumeroD, FechaE, Descrip, CodClie, Monto, MtoTotal, Factor, Direc1, numerounicoi, Contado, Credito, Retencion, Retencion1, Retencion2)
+              VALUES (1, 'Factura', 'FAC0001', '2026-12-14', 'CLIENTE MC', 'MC1', 100, 118, 1, 'AV 1', 11, 118, 0, 0, 0, 0);
+            INSERT INTO DF_VENTA (iD3, TipoFac, NumeroD, FechaE, Descrip, CodClie, Monto, MtoTotal, Factor, numerounicoi, Contado, Credito, Retencion, Retencion1, Retencion2)
+              VALUES (2, 'Factura', 'FAC0002', '2026-12-14', 'OTRO', 'MC2', 1, 1, 1, 12, 1, 0, 0, 0, 0);
+            COMMIT;
+            GRANT ALL ON DF_VENTA TO USER MCUSER; GRANT ALL ON s TO USER MCUSER; COMMIT;")
+        ' The embedded engine makes the file before the server starts (the server then holds the security database).
+        Using p = Process.Start(New ProcessStartInfo("isql-fb", "-q -i mk.sql") With {.WorkingDirectory = _dir, .UseShellExecute = False})
+            Assert.True(p.WaitForExit(30000) AndAlso p.ExitCode = 0)
+        End Using
+        Using server = Process.Start(New ProcessStartInfo("/usr/sbin/firebird", "-p 3051") With {.UseShellExecute = False})
+            Try
+                Threading.Thread.Sleep(1500)
+                Dim listed As List(Of cTransERP) = Nothing
+                Dim oTF = ReadFirst(Config("MASTERCONT", "MCUSER", "mcpass", db), listed, New cTransaccion With {.Numero = "11"})
+                Assert.Equal("FAC0001", Assert.Single(listed).NumeroD)
+                Dim tr = oTF.oTransERP
+                Assert.Equal(("FAC0001", "MC1", 118D, "CLIENTE MC", "AV 1"), (tr.NumeroD, tr.CodClie, tr.MtoTotal, tr.oClient.Descrip, tr.oClient.Direc1))
+            Finally
+                server.Kill()
+            End Try
+        End Using
+    End Sub
+End Class
