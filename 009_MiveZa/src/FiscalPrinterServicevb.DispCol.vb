@@ -517,9 +517,9 @@ Public Class DispCol
 
         For i = 1 To 10
 
-            ' Each of TextoLibre1 to TextoLibre10 must exist on the transaction type and hold a
-            ' non-Nothing string, or this call or the Length check throws.
-            Dim sCampo = DirectCast(cT.GetType().GetProperty($"TextoLibre{i}").GetValue(cT), String)
+            ' The ten free texts TextoLibre1 to TextoLibre10 are the transaction's Notas1 to Notas10 (cTransERP
+            ' holds no TextoLibre members); each must hold a non-Nothing string, or the Length check throws.
+            Dim sCampo = DirectCast(cT.GetType().GetProperty($"Notas{i}").GetValue(cT), String)
             If sCampo.Length > 0 Then
                 Dim oCA As New felCampoAdicional With {
                     .nombreCampo = $"TextoLibre{i}",

@@ -26,21 +26,21 @@ Public Class FrmIFTrans
         bsTransERP.DataSource = New cTransERP()
         bsRespProv.DataSource = New cRespProv()
         ' Adding a second binding to the same Text property throws, so the bindings are only added
-        ' when none exist yet.
+        ' when none exist yet. Each label binds the member of cTransERP / cRespProv its name gives.
         If lbMonto.DataBindings.Count = 0 Then
             With lbMonto.DataBindings.Add("Text", bsTransERP, "MtoTotal")
                 .FormattingEnabled = True
                 .FormatString = GridHelpers.NumberFormat
             End With
-            With lbDescuento.DataBindings.Add("Text", bsTransERP, "DescuentoGeneral")
+            With lbDescuento.DataBindings.Add("Text", bsTransERP, "Descuentos")
                 .FormattingEnabled = True
                 .FormatString = GridHelpers.NumberFormat
             End With
-            With lbExento.DataBindings.Add("Text", bsTransERP, "MontoExento")
+            With lbExento.DataBindings.Add("Text", bsTransERP, "TExento")
                 .FormattingEnabled = True
                 .FormatString = GridHelpers.NumberFormat
             End With
-            With lbBaseImpo.DataBindings.Add("Text", bsTransERP, "MontoGravado")
+            With lbBaseImpo.DataBindings.Add("Text", bsTransERP, "TGravable")
                 .FormattingEnabled = True
                 .FormatString = GridHelpers.NumberFormat
             End With
@@ -52,16 +52,16 @@ Public Class FrmIFTrans
                 .FormattingEnabled = True
                 .FormatString = GridHelpers.NumberFormat
             End With
-            lbNumero.DataBindings.Add("Text", bsRespProv, "ComprobanteX")
-            lbNumeroZ.DataBindings.Add("Text", bsRespProv, "Zeta")
-            With lbHaciendaFecha.DataBindings.Add("Text", bsRespProv, "FDoc")
+            lbNumero.DataBindings.Add("Text", bsRespProv, "Numero")
+            lbNumeroZ.DataBindings.Add("Text", bsRespProv, "NumeroZ")
+            With lbHaciendaFecha.DataBindings.Add("Text", bsRespProv, "HaciendaFecha")
                 .FormattingEnabled = True
                 .FormatString = "dd/MM/yyyy hh:mm tt"
             End With
             ' Hidden until a row is selected; SelectionChanged shows it again.
             lbHaciendaFecha.Visible = False
-            lbHaciendaRespuesta.DataBindings.Add("Text", bsRespProv, "Descrip")
-            lbWSRespuesta.DataBindings.Add("Text", bsRespProv, "DetalleFiscal")
+            lbHaciendaRespuesta.DataBindings.Add("Text", bsRespProv, "HaciendaRespuesta")
+            lbWSRespuesta.DataBindings.Add("Text", bsRespProv, "WSRespuesta")
         End If
     End Sub
     Private Sub btVer_Click(sender As Object, e As EventArgs) Handles btVer.Click

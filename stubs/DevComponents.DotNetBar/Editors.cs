@@ -33,7 +33,8 @@ namespace DevComponents.Editors
 
     public class IntegerInput : NumericInputBase
     {
-        public new int Value { get { return (int)base.Value; } set { base.Value = value; } }
+        // A value outside MinValue..MaxValue is brought into the range (as DotNetBar does) instead of throwing.
+        public new int Value { get { return (int)base.Value; } set { base.Value = Math.Max(Minimum, Math.Min(Maximum, value)); } }
         public int MinValue { get { return (int)Math.Max(Minimum, int.MinValue); } set { Minimum = value; } }
         public int MaxValue { get { return (int)Math.Min(Maximum, int.MaxValue); } set { Maximum = value; } }
         public new int Increment { get { return (int)base.Increment; } set { base.Increment = value; } }
@@ -42,7 +43,7 @@ namespace DevComponents.Editors
     public class DoubleInput : NumericInputBase
     {
         public DoubleInput() { DecimalPlaces = 2; }
-        public new double Value { get { return (double)base.Value; } set { base.Value = (decimal)value; } }
+        public new double Value { get { return (double)base.Value; } set { base.Value = Math.Max(Minimum, Math.Min(Maximum, (decimal)value)); } }
         public double MinValue { get { return (double)Minimum; } set { Minimum = (decimal)value; } }
         public double MaxValue { get { return (double)Maximum; } set { Maximum = (decimal)value; } }
         public new double Increment { get { return (double)base.Increment; } set { base.Increment = (decimal)value; } }

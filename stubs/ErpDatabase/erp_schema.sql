@@ -12,7 +12,7 @@
 -- Company settings per branch (SpoolerQueries.getSACONF, getSAIPAVTA).
 CREATE TABLE IF NOT EXISTS SACONF (CodSucu TEXT PRIMARY KEY, Descrip TEXT, Direc TEXT, Telef TEXT, Email TEXT,
   idVersion INTEGER, idFiscal TEXT, Factor NUMERIC, FactorM NUMERIC, Observa TEXT);
-CREATE TABLE IF NOT EXISTS SASUCURSAL (CodSucu TEXT PRIMARY KEY, Descrip TEXT);
+CREATE TABLE IF NOT EXISTS SASUCURSAL (CodSucu TEXT PRIMARY KEY, Descrip TEXT, Observa TEXT);
 
 -- Sales documents: header, lines, taxes, payments, serials (read into CydeTra.cTransERP and its lists).
 CREATE TABLE IF NOT EXISTS SAFACT (NroUnico INTEGER PRIMARY KEY, CodSucu TEXT, TipoFac TEXT, Tipo TEXT, OTipo TEXT, NumeroD TEXT,
@@ -51,8 +51,8 @@ CREATE TABLE IF NOT EXISTS SACLIE (CodClie TEXT PRIMARY KEY, Descrip TEXT, TipoI
 
 -- Numbering, groups, stations (SpoolerQueries getSACORRELSIS / getSAAGRUPOSAliasGrp / getEsta / Lote).
 CREATE TABLE IF NOT EXISTS CORRELSIS (CodSucu TEXT, TipoFac TEXT, Correl_Prefij TEXT, Correl_Inici INTEGER,
-  Correl_Final INTEGER, CorrelInt INTEGER);
-CREATE TABLE IF NOT EXISTS SAAGRUPOS (CodGrup TEXT, Seudonimo TEXT, ObjetoU TEXT, TablaAdic INTEGER, TitGrid TEXT);
+  Correl_Final INTEGER, CorrelInt INTEGER, Correl_Ultim INTEGER, TipoTR TEXT);
+CREATE TABLE IF NOT EXISTS SAAGRUPOS (CodGrup TEXT, Seudonimo TEXT, ObjetoU TEXT, TablaAdic INTEGER, TitGrid TEXT, CRECOR INTEGER);
 CREATE TABLE IF NOT EXISTS APPSALTO (APP TEXT, LETRA TEXT, Codigo TEXT, "Estación" TEXT, Act INTEGER, Vacio TEXT);
 CREATE TABLE IF NOT EXISTS int_usuaempr (codsucu TEXT, codTUsua TEXT, codcaja TEXT);
 
@@ -101,3 +101,15 @@ CREATE TABLE IF NOT EXISTS TOTALAPP_IFTRANS (FECHATICKS INTEGER, ESTACION TEXT, 
 CREATE TABLE IF NOT EXISTS IFFACT (APP TEXT, Comando TEXT, NumeroD TEXT, CodSucu TEXT, codTUsua TEXT, numero TEXT,
   orden INTEGER, orden2 INTEGER, FechaE DATETIME, Estacion TEXT, Tipo TEXT, Fecha DATETIME, NFact INTEGER, NNC INTEGER,
   NError INTEGER, Total NUMERIC);
+-- Payment instruments and taxes (SpoolerQueries getSATARJ / getTaxes / getSATAXES: FrmPanelMetodosPagos, FrmAjusteIF).
+CREATE TABLE IF NOT EXISTS SATARJ (CODCLIE TEXT, CRETAR_CODI TEXT, CRETAR_NUME TEXT, CRETAR_DESC TEXT, CRETAR_ACTI INTEGER);
+CREATE TABLE IF NOT EXISTS SATAXES (CodTaxs TEXT, Descrip TEXT, Descri TEXT, MtoTax NUMERIC);
+-- Point-of-sale prefix (SpoolerQueries.getPrefijoFacturaPuntoVentas: the settings panel's save).
+CREATE TABLE IF NOT EXISTS SACENTROS (CodSucu TEXT, Observa TEXT);
+CREATE TABLE IF NOT EXISTS SACONTABLES (NOMBRE TEXT, COMENTARIO TEXT);
+-- Point-of-sale texts printed as non-fiscal documents by the spooler's timer pass, and the POS printer of a document (ADVPos).
+CREATE TABLE IF NOT EXISTS taVposAdmin (Id INTEGER);
+CREATE TABLE IF NOT EXISTS taVposAdminDET (Adm_IdReg INTEGER, Adm_Id INTEGER, Adm_Accion TEXT, Text TEXT);
+CREATE TABLE IF NOT EXISTS saspvpos (CodSucu TEXT, TipoFac TEXT, DocOrigen TEXT, DllPosfis TEXT);
+-- Report formats by code (SpoolerQueries.getRpt: the first column is the format ReportPrinter prints).
+CREATE TABLE IF NOT EXISTS SAASENTDIA (Formato TEXT, GuidD TEXT);

@@ -34,8 +34,8 @@ Public Class PipelineTests
         Return SharedServices.ConnectorPrimary.Tabla(s).Rows(0)(0)
     End Function
 
-    Private Shared Sub PendingInvoice(sPais As String)
-        Assert.True(Sql("INSERT INTO SACONF (CodSucu, Descrip, idVersion, idFiscal, Observa) VALUES ('00001', 'EMPRESA', 70000, 'J000000001', '01');
+    Private Shared Sub PendingInvoice(sPais As String, Optional sTipo As String = "FA", Optional sNumero As String = "100")
+        Assert.True(Sql(("INSERT INTO SACONF (CodSucu, Descrip, idVersion, idFiscal, Observa) VALUES ('00001', 'EMPRESA', 70000, 'J000000001', '01');
             INSERT INTO int_usuaempr VALUES ('00001', 'FA', '01');
             INSERT INTO int_cliemae (CodClie, Descrip, DescripExt, ID3, TipoID, TipoID3, TipoCli, Direc1, Email) VALUES ('C1', 'CLIENTE', '', 'V12345678', 0, 0, 0, 'CARACAS', 'c@example.test');
             INSERT INTO ITEMFAC (CodSucu, TipoFac, NumeroD, NroLinea, CodItem, Descrip1, GRAVADO, Cantidad, Precio, PriceO, Descuento, TotalItem, MtoTax, TipoIVA, EsServ, Unidad)
@@ -43,7 +43,7 @@ Public Class PipelineTests
             INSERT INTO FACAVT (FCAVT_CODS, FCAV_TIPOC, FCAVTA_CODI, FCAVTA_NUME, FCAVT_DESC, FCAVT_MONT, FCAVT_INST, FCAVT_FCTC, FCAVT_FCMX) VALUES ('00001', 'FA', 'EFECTIVO', '100', 'EFECTIVO', 50, 0, 0, 0);
             INSERT INTO SAFACT (NroUnico, CodSucu, TipoFac, CodTUsua, NumeroD, FechaE, CodClie, ID3, Descrip, Direc1, REFERE, ORDENL, Monto, MontoItems, MontoOri, MontoItemsOri,
               MtoTotal, TExento, MontoImp, CancelE, Contado, NroCtrol, HaciendaRespuesta, ProveedorRespuesta, Notas10)
-              VALUES (1, '00001', 'FA', 'FA', '100', date('now'), 'C1', 'V12345678', 'CLIENTE', 'CARACAS', '" & sPais & "', '', 50, 50, 50, 50, 50, 50, 0, 50, 50, '', '', '', '');"))
+              VALUES (1, '00001', 'FA', 'FA', '100', date('now'), 'C1', 'V12345678', 'CLIENTE', 'CARACAS', '" & sPais & "', '', 50, 50, 50, 50, 50, 50, 0, 50, 50, '', '', '', '');").Replace("'FA'", $"'{sTipo}'").Replace("'100'", $"'{sNumero}'")))
     End Sub
 
     Private Shared Function Config(sPais As String, sFabricante As String) As cConfig
@@ -98,6 +98,130 @@ Public Class PipelineTests
         Assert.NotEmpty(lSent(0).oRespProv.Numero)
         Assert.Equal(lSent(0).oRespProv.Numero, Value("SELECT Notas7 FROM SAFACT WHERE NumeroD = '100'").ToString)
         Assert.Equal(1L, CLng(Value("SELECT COUNT(*) FROM TOTALAPP_IFTRANS")))
+    End Sub
+
+    ''' <summary>
+    ''' A pending Colombian document of type sTipo (already numbered SETP100 from the branch's correlatives), its
+    ''' client's Colombian data group (named by a hidden string: the program's own name for it, a placeholder here) and
+    ''' the config of e-invoice provider sFabricante.
+    ''' </summary>
+    Private Shared Function PendingColDocument(sTipo As String, sFabricante As String, ParamArray aCred As String()) As cConfig
+        PendingInvoice("COL", sTipo, "SETP100")
+        Assert.True(Sql("INSERT INTO CORRELSIS (CodSucu, TipoTR, Correl_Prefij, CorrelInt, Correl_Ultim, Correl_Final) VALUES ('00001', '', 'SETP', 0, 100, 5000);
+            UPDATE SAFACT SET ObjetoU = ''; UPDATE int_cliemae SET TipoID3 = 1;
+            INSERT INTO SAAGRUPOS (CodGrup, TitGrid, CRECOR) VALUES ('" & EmbeddedStrings.GetText(287483) & "', '" & EmbeddedStrings.GetText(287483) & "', 5);"))
+        Dim oConfig = Config("COL", sFabricante)
+        oConfig.idFiscal = "900123456-7"
+        oConfig.oFactElec = New cFacturacionElectronica With {.Testeo = True, .Credenciales = aCred.ToList}
+        Return oConfig
+    End Function
+
+    ''' <summary>
+    ''' Colombia, misFact (COL-MISF, the e-invoice label of EnviarDocFiscal.COL whose value is visible): the pending
+    ''' invoice is signed in, posted and its status read at the misFact stand-in; the CUFE and document id it answers
+    ''' are saved back to SAFACT.
+    ''' </summary>
+    <Fact>
+    Public Sub PendingInvoiceGoesToMisFactAndItsCufeIsSavedBack()
+        Dim oConfig = PendingColDocument("D", "COL-MISF", "usuario-mf", "clave-mf", "prov-mf", "18760000001")
+        Using s As New EInvoiceCOL2.MisFactStandIn("http://127.0.0.1:47621/", "usuario-mf", "clave-mf", "prov-mf")
+            Dim oTF = Assert.Single(TimerPass(oConfig, AddressOf EnviarDocFiscal.COL))
+
+            Assert.False(oTF.oRespProv.EsError, oTF.oRespProv.WSRespuesta)
+            Dim sId = Assert.Single(s.Documentos.Keys)
+            Assert.Equal(100L, CLng(s.Documentos(sId).SelectToken("InvoiceGeneralInformation.InvoiceNumber")))
+            Assert.Equal(96, oTF.oRespProv.HaciendaRespuesta.Length)
+            Assert.Equal(oTF.oRespProv.HaciendaRespuesta, Value("SELECT Notas8 FROM SAFACT WHERE NumeroD = 'SETP100'").ToString)
+            Assert.Equal(sId, Value("SELECT ProveedorRespuesta FROM SAFACT WHERE NumeroD = 'SETP100'").ToString)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Colombia, DispCol (its EnviarDocFiscal.COL label is a hidden string, so the send starts at its class): the
+    ''' pending invoice goes to the WsEnviarDocumento stand-in through the WCF client; the CUFE comes back with the
+    ''' QR text, and a document the service rejects returns its messages as an error.
+    ''' </summary>
+    <Fact>
+    Public Sub DispColSendsTheInvoiceAndReturnsTheCufeOrTheServiceMessages()
+        Dim oConfig = PendingColDocument("FAC", "", "usuario-dc", "clave-dc", "token-dc", "4711")
+        Using s As New EInvoiceCOL2.DispColStandIn("http://127.0.0.1:47622/", "usuario-dc", "clave-dc", "token-dc", 4711)
+            ' EnviarDocFiscal.COL reads the branch's correlatives before its dispatch.
+            Dim oTF = Assert.Single(TimerPass(oConfig, Function(o)
+                                                           o.oTransERP.oCorrelativos = SpoolerQueries.getSACORRELSIS(o)
+                                                           Return DispCol.putTransaccion(o)
+                                                       End Function))
+            oConfig.oFactElec.Credenciales(2) = "otro-token"
+            Dim oRechazo = DispCol.putTransaccion(oTF)
+
+            Assert.False(oTF.oRespProv.EsError, oTF.oRespProv.WSRespuesta & oTF.oRespProv.ExceptionMensaje)
+            Assert.Equal("SETP100", Assert.Single(s.Recibidos.Keys))
+            Assert.Contains("CUFE:" & oTF.oRespProv.HaciendaRespuesta, oTF.oRespProv.ProveedorRespuesta)
+            Assert.Equal(oTF.oRespProv.HaciendaRespuesta, Value("SELECT Notas8 FROM SAFACT WHERE NumeroD = 'SETP100'").ToString)
+            Assert.True(oRechazo.EsError)
+            Assert.Contains("Credenciales de la empresa no válidas", oRechazo.WSRespuesta)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A visible e-invoice label whose send the library refuses by the caller key (COL-CYTAVIA: the program's key is a
+    ''' hidden string, see the README): the refusal comes back as an error, is kept in the audit record, nothing is
+    ''' written back to SAFACT and the document stays pending for the next pass.
+    ''' </summary>
+    <Fact>
+    Public Sub RefusedSendIsAuditedAndTheDocumentStaysPending()
+        Dim oConfig = PendingColDocument("FA", "COL-CYTAVIA")
+
+        Dim oTF = Assert.Single(TimerPass(oConfig, AddressOf EnviarDocFiscal.COL))
+
+        Assert.True(oTF.oRespProv.EsError)
+        Assert.Contains("Clave no válida", oTF.oRespProv.ExceptionMensaje)
+        Assert.Equal(1L, CLng(Value("SELECT COUNT(*) FROM TOTALAPP_IFTRANS")))
+        Assert.Equal("", Value("SELECT Notas8 FROM SAFACT WHERE NumeroD = 'SETP100'").ToString)
+        Assert.Equal("SETP100", Assert.Single(ADHibrid.getHDoc(oConfig, New cTransaccion)).NumeroD)
+    End Sub
+
+    ''' <summary>
+    ''' One pass of the spooler's timer (FrmPpal.BGW_DoWork, what Timer_Tick starts) with the printer ready: the pending
+    ''' point-of-sale text is printed as a non-fiscal document and the station's X-report command is run and cleared.
+    ''' </summary>
+    <Fact>
+    Public Sub TimerPassPrintsPendingNonFiscalTextAndRunsTheStationsCommand()
+        Assert.True(Sql("INSERT INTO taVposAdmin (Id) VALUES (7);
+            INSERT INTO taVposAdminDET (Adm_IdReg, Adm_Id, Adm_Accion, Text) VALUES (7, 7, 'PAGO', 'PAGO TARJETA 4321');
+            INSERT INTO IFFACT (APP, Comando) VALUES ('EST1', 'FP');"))
+        Dim oConfig = Config(EmbeddedStrings.ReadString(109803), "TF")
+        oConfig.Estacion = "EST1"
+        PrinterDispatcher.OpenPrinter(oConfig)
+        Using f As New FrmPpal
+            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            GetType(FrmPpal).GetField("oConfig", flags).SetValue(f, oConfig)
+            GetType(FrmPpal).GetMethod("BGW_DoWork", flags).Invoke(f, {f, New ComponentModel.DoWorkEventArgs(Nothing)})
+        End Using
+
+        Dim sJournal = File.ReadAllText(Path.Combine(_dir, "fpsim", "journal.txt"))
+        ' The non-fiscal line command is a hidden string: the text goes in it as the driver formats it.
+        Assert.Contains("|Tfhka.VE|SendCmd|" & String.Format(EmbeddedStrings.ReadString(315068), "PAGO TARJETA 4321"), sJournal)
+        Assert.Contains("|Tfhka.VE|PrintXReport|", sJournal)
+        Assert.Equal(0L, CLng(Value("SELECT COUNT(*) FROM IFFACT")))
+    End Sub
+
+    ''' <summary>
+    ''' The graphic representation's print (App.ReportPrinter -> Conectar.ReportBuilder -> the ERP's report printer,
+    ''' prnReports.dll's stand-in in stubs/native): the document's report format goes to the configured Windows printer
+    ''' with the document's filter and the copies set.
+    ''' </summary>
+    <Fact>
+    Public Sub ReportPrintSendsTheDocumentsFormatToTheWindowsPrinter()
+        Assert.True(Sql("INSERT INTO SAASENTDIA (Formato, GuidD) VALUES ('FACTURA', '151')"))
+        Dim oTF As New cCydeTra With {.oConfig = Config("COL", ""), .oTransERP = New cTransERP With {.TipoFac = "FA", .NroUnico = 7}}
+        oTF.oConfig.oFactElec = New cFacturacionElectronica With {.ImpresoraWindows = "Caja 1"}
+        oTF.oConfig.NroCopias = 2
+
+        ReportPrinter.PrintReport(oTF)
+
+        Dim sJob = Assert.Single(File.ReadAllLines(Path.Combine(_dir, "prnreports.txt")))
+        Assert.Contains(vbTab & "Format=FACTURA" & vbTab & "Printer=Caja 1" & vbTab & "Copies=2" & vbTab, sJob)
+        Assert.Contains(vbTab & "Values=IdTransaccion='7'" & vbTab, sJob)
     End Sub
 
     ''' <summary>

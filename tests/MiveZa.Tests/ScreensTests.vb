@@ -10,8 +10,18 @@ Imports Xunit
 ''' SQLite ERP stand-in and the simulated printer, each driven through its main button.
 ''' </summary>
 Public Class ScreensTests
+    Implements IDisposable
     Private Shared ReadOnly Repo As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", ".."))
     Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "mzscreens-" & Guid.NewGuid().ToString("N"))
+
+    ' ConfigStore.LoadConfig leaves the stations in FiscalGlobals.ConfigPath (a filter of the document queries) and the forms
+    ' set the thread culture: other tests start without them.
+    Private ReadOnly _culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        FiscalGlobals.ConfigPath = Nothing
+        Threading.Thread.CurrentThread.CurrentCulture = _culture
+    End Sub
 
     ''' <summary>A working folder with the UDL file and a fresh ERP file, opened as FrmPpal_Load opens it, and the given config saved.</summary>
     Private Sub Setup(config As CydeTra.cConfig, ParamArray sql As String())
@@ -41,7 +51,11 @@ Public Class ScreensTests
                                If Not f.IsDisposed Then f.Close()
                            End Sub
         t.Start()
-        f.ShowDialog()
+        Try
+            f.ShowDialog()
+        Finally
+            t.Dispose()
+        End Try
         If err IsNot Nothing Then Throw New Exception(err.ToString())
     End Sub
 
@@ -52,7 +66,7 @@ Public Class ScreensTests
                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                                    If f.Visible AndAlso f.GetType().Name.Contains("MessageBox") Then
                                        f.DialogResult = answer
-                                   ElseIf f.Visible AndAlso TypeOf f Is T AndAlso f.Modal Then
+                                   ElseIf look IsNot Nothing AndAlso f.Visible AndAlso TypeOf f Is T AndAlso f.Modal Then
                                        look(DirectCast(f, T))
                                        f.Close()
                                    End If
@@ -65,6 +79,11 @@ Public Class ScreensTests
     Private Shared Sub Key(c As Control, k As Char)
         GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyPressEventArgs(k)})
     End Sub
+
+    ''' <summary>A control the form declares Private.</summary>
+    Private Shared Function Ctl(f As Form, name As String) As Object
+        Return f.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
+    End Function
 
     Private Shared Function Toasts(c As Control) As String
         Return String.Join("|", c.Controls.OfType(Of Label)().Where(Function(l) l.GetType() Is GetType(Label)).Select(Function(l) l.Text))
@@ -102,40 +121,55 @@ Public Class ScreensTests
     End Sub
 
     ''' <summary>
-    ''' FrmConf's side menu opens the panels (FrmPanelActualizacion's Load stops on the SQLite stand-in at getAppFE's
-    ''' T-SQL TOP, see the README); the settings panel saves the printer settings (ConfigStore) and shows
-    ''' them again when the settings are opened anew.
+    ''' FrmConf shows the settings panel, which saves the provider settings (ConfigStore) and shows them again when the
+    ''' settings are opened anew; its side menu opens the withholding-clients panel. (FrmPanelActualizacion and
+    ''' FrmPanelMetodosPagos stop in their Load on the SQLite stand-in: see the README.)
     ''' </summary>
     <Fact>
-    Public Sub SettingsOpenTheirPanelsAndSaveAndReloadThePrinterSettings()
+    Public Sub SettingsSaveAndReloadTheProviderSettingsAndOpenTheirPanels()
         Dim c = PrinterConfig()
+        c.CodFabricante = EmbeddedStrings.ReadString(13294)
+        c.oFactElec = New CydeTra.cFacturacionElectronica With {.Proveedor = c.CodFabricante, .Credenciales = New List(Of String)}
         c.ClietesReten = True
         Setup(c, "INSERT INTO APPSALTO (APP, LETRA, Codigo, ""Estación"", Act) VALUES ('SP', 'A', '001', 'Caja 1', 1)",
-              "INSERT INTO SASUCURSAL VALUES ('00001', 'Principal')")
-        Dim conf As FrmConf = MyProject.Forms.FrmConf
-        ShowDialogAnd(conf, Sub()
-                                Console.WriteLine("DBG " & conf.SideNavPanelConfiguracion.Controls.Count & " " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(x) x.Name & x.Parent?.Name)))
-                                For Each item In conf.SideNav1.Items.OfType(Of DevComponents.DotNetBar.Controls.SideNavItem)().Where(Function(i) i.Name <> "SideNavActualizacion")
-                                    conf.SideNav1.SelectedItem = item
-                                    Console.WriteLine("DBG " & item.Name & conf.SideNavPanelConfiguracion.Controls.Count)
-                                Next
-                                Assert.IsType(Of FrmPanelMetodosPagos)(conf.SideNavPanelMetodosPago.Controls(0))
-                                Assert.IsType(Of FrmPanelClientesTipoReten)(conf.SideNavPanelClientesRet.Controls(0))
-                                Dim p = DirectCast(conf.SideNavPanelConfiguracion.Controls(0), FrmPanelConfiguracion)
-                                Assert.Equal("COM1", p.cbPuertos.Text)
-                                p.cbPuertos.Text = "COM3"
-                                p.ckDocHoy.Checked = True
-                                p.btGuardar.PerformClick()
-                            End Sub)
-        Dim saved = ConfigStore.LoadConfig()
-        Assert.Equal("COM3", saved.Puerto)
-        Assert.True(saved.DocHoy)
-        Assert.Equal({"001"}, saved.CodEsta)
-        conf = MyProject.Forms.FrmConf
-        ShowDialogAnd(conf, Sub()
-                                Dim p = DirectCast(conf.SideNavPanelConfiguracion.Controls(0), FrmPanelConfiguracion)
-                                Assert.Equal("COM3", p.cbPuertos.Text)
-                                Assert.True(p.ckDocHoy.Checked)
-                            End Sub)
+              "INSERT INTO SASUCURSAL VALUES ('00001', 'Principal', NULL)", "INSERT INTO SACONF (CodSucu, Observa) VALUES ('00001', 'A')",
+              "INSERT INTO SAFACT (CodSucu, TipoFac, NumeroD, OrdenZ, codmodel) VALUES ('00001', 'A', '5', 'PRINT', '001')")
+        Using Watch(Of Form)(Nothing)
+            Dim conf As FrmConf = MyProject.Forms.FrmConf
+            ShowDialogAnd(conf, Sub()
+                                    Dim p = DirectCast(conf.SideNavPanelConfiguracion.Controls(0), FrmPanelConfiguracion)
+                                    Assert.Equal(c.CodFabricante, p.cbProveedorFiscal.SelectedValue)
+                                    p.iiNroCopiasFE.Value = 3
+                                    p.ckFacElecTesteo.Checked = True
+                                    p.btGuardar.PerformClick()
+                                End Sub)
+            Dim saved = ConfigStore.LoadConfig()
+            Assert.Equal(3, saved.NroCopias)
+            Assert.True(saved.oFactElec.Testeo)
+            Assert.Equal({"001"}, saved.CodEsta)
+            Assert.Equal("00001", saved.CodSucu)
+            conf = MyProject.Forms.FrmConf
+            ShowDialogAnd(conf, Sub()
+                                    Dim p = DirectCast(conf.SideNavPanelConfiguracion.Controls(0), FrmPanelConfiguracion)
+                                    Assert.Equal(3, p.iiNroCopiasFE.Value)
+                                    Assert.True(p.ckFacElecTesteo.Checked)
+                                    conf.SideNav1.SelectedItem = conf.SideNav1.Items.OfType(Of DevComponents.DotNetBar.Controls.SideNavItem)().Last()
+                                    Assert.IsType(Of FrmPanelClientesTipoReten)(conf.SideNavPanelClientesRet.Controls(0))
+                                End Sub)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The supervisor node's command screen (FrmControlSend, opened from a station tile of FrmControl) queues an X report
+    ''' for the station; the station's read (its code as APP, as FrmPpal's pass reads it) finds the "FP" command.
+    ''' </summary>
+    <Fact>
+    Public Sub SupervisorXRequestIsQueuedForTheStationToRead()
+        Setup(PrinterConfig(), "INSERT INTO SAFACT (CodSucu, TipoFac, NumeroD, Notas10, CodTUsua, OrdenZ, nume00) VALUES ('CAJA1', 'A', '9', 'N', '546', 'PRINT', -1)")
+        Dim f As FrmControlSend = MyProject.Forms.FrmControlSend
+        f.sEstaCmd = "CAJA1"
+        ShowDialogAnd(f, Sub() Ctl(f, "mtRptX").RaiseClick())
+        Dim cmd = SpoolerQueries.getControlIFPut("CAJA1").Single()
+        Assert.Equal("FP", cmd.Comando)
     End Sub
 End Class

@@ -150,6 +150,20 @@ namespace TalteRex.Tests
         }
 
         [Fact]
+        public void Report_request_reaches_the_report_printer()
+        {
+            Conectar oCnx = ErpSQLite();
+            string sDir = NuevaCarpeta(), sAntes = Directory.GetCurrentDirectory();
+            Directory.SetCurrentDirectory(sDir);
+            try
+            {
+                Assert.Equal(1, oCnx.ReportBuilder(new cReporte { Tipo = 2, Rtm = "LIBRO", Dispositivo = "PDF", Copias = 3, Campos = "Serial", Filtro = "Z1", Operador = "=", Salida = "Pantalla" }));
+            }
+            finally { Directory.SetCurrentDirectory(sAntes); }
+            Assert.Contains("\tType=2\tFormat=LIBRO\tPrinter=PDF\tCopies=3\tFields=Serial\tValues=Z1\tOperators==\tDevice=Pantalla\t", File.ReadAllLines(Path.Combine(sDir, "prnreports.txt")).Single());
+        }
+
+        [Fact]
         public void Licence_check_is_refused_by_the_client()
         {
             var oLic = new cLicDat { DatosProg = new cDatosPrograma { demo = false, Tipo_Licencia = 1, sApiKey = "KEY", sConexObnolia = new[] { "srv", "db", "user", "pwd" } } };
