@@ -54,5 +54,7 @@ namespace CydeTra
         public string Instrumento { get; set; }
         public bool Act { get; set; }
         public bool IGTF { get; set; }
+        /// <summary> The instrument under the name the ERP query gives it (getSATARJ: CRETAR_DESC as Descrip); also the payment grid's fifth column. </summary>
+        public string Descrip { get => Instrumento; set => Instrumento = value; }
     }
 }

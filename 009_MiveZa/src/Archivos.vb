@@ -76,7 +76,7 @@ Public Class Archivos
         Return Url
     End Function
     Private Shared Function ObtenerInfoHF() As cInfoHF
-        Dim sUrl As String = EmbeddedStrings.ReadString(3588)
+        Dim sUrl As String = If(System.Configuration.ConfigurationManager.AppSettings("infoURL_HF"), EmbeddedStrings.ReadString(3588))
         Dim retorno = TalteRex.Funciones.Url.Objeto(Of MiveZa.cInfoHF)(sUrl)
         Return retorno
     End Function

@@ -68,42 +68,42 @@ Public Class FrmClientes
         Call App.GridHelpers.BindNarrowGrid(dgvClientes, bsClientesCR)
 
         With cbTipIdentificacion
-            .ValueMember = "Value"
-            .DisplayMember = "Text"
+            .ValueMember = "cod"
+            .DisplayMember = "descrip"
             .DataSource = CatalogColumns.getColTipIdentificacion()
         End With
 
         With cbTipoCli
-            .ValueMember = "codigo"
-            .DisplayMember = "descrip"
+            .ValueMember = "i"
+            .DisplayMember = "s"
             .DataSource = FiscalCatalog.getLClientesTipo
         End With
         With cbTipoID3
-            .ValueMember = "codigo"
-            .DisplayMember = "descrip"
+            .ValueMember = "i"
+            .DisplayMember = "s"
             .DataSource = FiscalCatalog.getClientesTipoID3
         End With
         With cbEstados
-            .ValueMember = "Value"
-            .DisplayMember = "Text"
+            .ValueMember = "cod"
+            .DisplayMember = "descrip"
             .DataSource = GeoDataAccess.getEstados(oConfig.CodPais)
         End With
         With cbRegimen
-            .ValueMember = "Value"
-            .DisplayMember = "Text"
+            .ValueMember = "cod"
+            .DisplayMember = "descrip"
             .DataSource = CatalogColumns.getColRegimen()
         End With
         With cbResponsabilidades
-            .ValueMember = "Value"
-            .DisplayMember = "Text"
-            .DropDownColumns = "Text"
+            .ValueMember = "cod"
+            .DisplayMember = "descrip"
+            .DropDownColumns = "descrip"
             .DropDownColumnsHeaders = $"<b></b>"
             .DataSource = CatalogColumns.getColResponsabilidades
         End With
         With cbActEconomica
-            .ValueMember = "Value"
-            .DisplayMember = "Text"
-            .DropDownColumns = "Text"
+            .ValueMember = "cod"
+            .DisplayMember = "descrip"
+            .DropDownColumns = "descrip"
             .DropDownColumnsHeaders = $"<b></b>"
             .DataSource = CatalogColumns.getColActEconomica()
         End With
@@ -204,8 +204,8 @@ Public Class FrmClientes
     ''' </summary>
     Private Sub cbEstados_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbEstados.SelectedIndexChanged
         With cbCiudad
-            .ValueMember = "Value"
-            .DisplayMember = "Text"
+            .ValueMember = "cod"
+            .DisplayMember = "descrip"
             .DataSource = GeoDataAccess.getCiudades(oConfig.CodPais, CInt(cbEstados.SelectedValue))
         End With
 
@@ -213,8 +213,8 @@ Public Class FrmClientes
 
     Private Sub cbCiudad_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbCiudad.SelectedIndexChanged
         With cbMunicipio
-            .ValueMember = "Value"
-            .DisplayMember = "Text"
+            .ValueMember = "cod"
+            .DisplayMember = "descrip"
             .DataSource = GeoDataAccess.getMunicipios(oConfig.CodPais, CInt(cbCiudad.SelectedValue))
         End With
     End Sub

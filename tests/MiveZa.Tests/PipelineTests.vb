@@ -21,6 +21,8 @@ Public Class PipelineTests
         Environment.CurrentDirectory = _dir
         Environment.SetEnvironmentVariable("FPSIM_DIR", Path.Combine(_dir, "fpsim"))
         Directory.CreateDirectory(Path.Combine(_dir, "fpsim"))
+        ' No station filter (set when a saved config is loaded, e.g. by a screen test before this one).
+        FiscalGlobals.ConfigPath = Nothing
         File.WriteAllText(Path.Combine(_dir, TalteRex.Conectar.ArchivoUDL), "[oledb]" & vbCrLf & "Provider=SQLite;Data Source=erp.db;Initial Catalog=ERP" & vbCrLf)
         SharedServices.ConnectionParameters = SharedServices.ConnectorPrimary.Conexion(Path.Combine(_dir, TalteRex.Conectar.ArchivoUDL))
         Assert.True(Sql(File.ReadAllText(Path.Combine(Repo, "stubs", "ErpDatabase", "erp_schema.sql"))))
@@ -222,6 +224,29 @@ Public Class PipelineTests
         Dim sJob = Assert.Single(File.ReadAllLines(Path.Combine(_dir, "prnreports.txt")))
         Assert.Contains(vbTab & "Format=FACTURA" & vbTab & "Printer=Caja 1" & vbTab & "Copies=2" & vbTab, sJob)
         Assert.Contains(vbTab & "Values=IdTransaccion='7'" & vbTab, sJob)
+    End Sub
+
+    ''' <summary>
+    ''' The IF transaction audit screen (FrmIFTrans): the day's audit records are listed, and the selected one shows
+    ''' its amounts and the printer's or provider's answer in the labels named for them.
+    ''' </summary>
+    <Fact>
+    Public Sub AuditScreenListsTheDaysRecordAndShowsItsAnswer()
+        SQLlite.CrearBaseDeDatos()
+        Dim oRespProv = cRespProv.ctr("00000042", "Z1A000001", "7")
+        oRespProv.WSRespuesta = "ACEPTADO"
+        ADHibrid.putTotalApp_IFTrans(New cCydeTra With {.oConfig = Config("", "TF"), .oRespProv = oRespProv,
+            .oTransERP = New cTransERP With {.NumeroD = "100", .Descrip = "CLIENTE", .MtoTotal = 50, .TExento = 50, .FechaE = Now,
+            .lItemsTrans = New List(Of cItemTrans) From {New cItemTrans With {.CodItem = "P1", .Cantidad = 2, .TotalItem = 50}}}})
+
+        Using f As New FrmIFTrans
+            f.Show()
+            f.btVer.PerformClick()
+            System.Windows.Forms.Application.DoEvents()
+
+            Assert.Equal(1, f.dgvIFTransH.Rows.Count)
+            Assert.Equal({"00000042", "7", "ACEPTADO"}, {f.lbNumero.Text, f.lbNumeroZ.Text, f.lbWSRespuesta.Text})
+        End Using
     End Sub
 
     ''' <summary>

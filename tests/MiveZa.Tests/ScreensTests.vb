@@ -21,6 +21,9 @@ Public Class ScreensTests
     Public Sub Dispose() Implements IDisposable.Dispose
         FiscalGlobals.ConfigPath = Nothing
         Threading.Thread.CurrentThread.CurrentCulture = _culture
+        ' FrmConf and its settings panel are default instances (My.Forms) that keep the side-menu item and config they had.
+        MyProject.Forms.FrmConf = Nothing
+        MyProject.Forms.FrmPanelConfiguracion = Nothing
     End Sub
 
     ''' <summary>A working folder with the UDL file and a fresh ERP file, opened as FrmPpal_Load opens it, and the given config saved.</summary>
@@ -49,6 +52,9 @@ Public Class ScreensTests
                                    err = ex
                                End Try
                                If Not f.IsDisposed Then f.Close()
+                               ' Mono's Close validates every bound control (.NET the active one) and stays open when one refuses
+                               ' (FrmClientes' empty address combos): a dialog result closes it as a dialog button does.
+                               If Not f.IsDisposed AndAlso f.Visible Then f.DialogResult = DialogResult.Cancel
                            End Sub
         t.Start()
         Try
@@ -171,5 +177,53 @@ Public Class ScreensTests
         ShowDialogAnd(f, Sub() Ctl(f, "mtRptX").RaiseClick())
         Dim cmd = SpoolerQueries.getControlIFPut("CAJA1").Single()
         Assert.Equal("FP", cmd.Comando)
+    End Sub
+
+    ''' <summary>
+    ''' The payment-methods panel (FrmConf's side menu) lists the ERP's card instruments (SATARJ), those of the printer's
+    ''' saved set ticked, and its send button stores the ticked ones, numbered from 7, as the printer's payment set.
+    ''' Its Load enables it only for the model names it lists, none of them a maker code that SendCardPayment sends
+    ''' to a printer driver, so the printer itself is not reached.
+    ''' </summary>
+    <Fact>
+    Public Sub TickedPaymentMethodsAreStoredAsThePrintersSet()
+        Dim c = PrinterConfig()
+        c.CodFabricante = "TOTALFACVE"
+        Setup(c, "INSERT INTO SATARJ (CRETAR_CODI, CRETAR_DESC, CRETAR_ACTI) VALUES ('BICENTENARIO', 'Banco Bicentenario', 1), ('ZELLE', 'Pago Zelle', 1)")
+        Dim toast As String = ""
+        Using Watch(Of Form)(Nothing)
+            Dim conf As FrmConf = MyProject.Forms.FrmConf
+            ShowDialogAnd(conf, Sub()
+                                    conf.SideNav1.SelectedItem = conf.SideNav1.Items.OfType(Of DevComponents.DotNetBar.Controls.SideNavItem)().Single(Function(i) i.Name = "SideNavMetodosPagos")
+                                    Dim p = DirectCast(conf.SideNavPanelMetodosPago.Controls(0), FrmPanelMetodosPagos)
+                                    Assert.Equal({True, False}, p.dgTARJ.Rows.Cast(Of DataGridViewRow).Select(Function(r) CBool(r.Cells(2).Value)))
+                                    p.dgTARJ.Rows(1).Cells(2).Value = True
+                                    p.btSendTarj.PerformClick()
+                                    toast = Toasts(p)
+                                End Sub)
+        End Using
+        Assert.Equal("Instrumentos de Pagos Agregados Satisfactoriamente", toast)
+        Dim saved = Newtonsoft.Json.JsonConvert.DeserializeObject(Of CydeTra.cIntrPagoImpFiscal)(File.ReadAllText(ProgramSettings.ProgramInfo.Nombre_Programa & "_TarjetasPagoImprFisc"))
+        Assert.Equal({"7 BICENTENARIO Banco Bicentenario", "8 ZELLE Pago Zelle"}, saved.liPag.Select(Function(x) $"{x.Nro} {x.CodIP} {x.Descrip}"))
+    End Sub
+
+    ''' <summary>FrmClientes (Costa Rica) lists the client the caller names; the selected one, edited in its fields, is saved to SACLIE.</summary>
+    <Fact>
+    Public Sub ClientEditedInTheFormIsSaved()
+        Dim c = PrinterConfig()
+        c.CodPais = "CR"
+        Setup(c, "INSERT INTO SACLIE (CodClie, Descrip, Rif, TipoCli, Direc1) VALUES ('C1', 'CLIENTE UNO', 'J1', 0, 'CALLE 1')")
+        Dim f As FrmClientes = MyProject.Forms.FrmClientes
+        f.sCodClie = "C1"
+        Using Watch(Of Form)(Nothing)
+            ShowDialogAnd(f, Sub()
+                                 Assert.Equal(1, f.dgvClientes.RowCount)
+                                 f.dgvClientes.Rows(0).Selected = True
+                                 f.txDirec1.Text = "CALLE 2"
+                                 f.txDirec1.DataBindings("Text").WriteValue()
+                                 Ctl(f, "btActualizarCliente").PerformClick()
+                             End Sub)
+        End Using
+        Assert.Equal("CALLE 2", SharedServices.ConnectorPrimary.Tabla("SELECT Direc1 FROM SACLIE WHERE CodClie = 'C1'").Rows(0)(0))
     End Sub
 End Class

@@ -3,6 +3,8 @@ Namespace Global.App
 ''' <summary>
 ''' Shared grid layouts for the spooler screens. Every Bind routine indexes columns by position, so
 ''' the data source must have at least as many columns as the highest index the routine uses.
+''' A hidden column's width 0 is given as the column's minimum width: .NET raises a smaller width to the minimum,
+''' Mono throws.
 ''' </summary>
 Module GridHelpers
     Public HeaderBackColor As Color = Color.FromArgb(2, 70, 135)
@@ -17,7 +19,7 @@ Module GridHelpers
     Private Sub ConfigureColumn(ByVal column As DataGridViewColumn, ByVal headerText As String, ByVal width As Integer, Optional ByVal format As String = "")
         With column
             .HeaderText = headerText
-            .Width = width
+            .Width = Math.Max(width, .MinimumWidth)
             If Not String.IsNullOrEmpty(format) Then
                 .DefaultCellStyle.Format = format
                 .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
@@ -183,7 +185,7 @@ Module GridHelpers
             For i1 As Integer = 5 To .ColumnCount - 1
                 With .Columns(i1)
                     .HeaderText = ""
-                    .Width = 0
+                    .Width = .MinimumWidth
                     .Visible = False
                     .ReadOnly = True
                 End With
@@ -237,7 +239,7 @@ Module GridHelpers
             For i1 As Integer = 3 To .ColumnCount - 1
                 With .Columns(i1)
                     .HeaderText = ""
-                    .Width = 0
+                    .Width = .MinimumWidth
                     .Visible = False
                 End With
             Next
@@ -306,7 +308,7 @@ Module GridHelpers
                 .Width = 19
             End With
             For i1 As Integer = 7 To .ColumnCount - 1
-                .Columns(i1).Width = 0
+                .Columns(i1).Width = .Columns(i1).MinimumWidth
                 .Columns(i1).Visible = False
             Next
             With grid
