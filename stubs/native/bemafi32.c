@@ -3,84 +3,17 @@
  * (the same state.txt / zreports.txt / journal.txt under $FPSIM_DIR, default ./fpsim). Returns 1 when the command
  * was done, 0 when nothing answered (printer off line); the status bytes tell a refused command. Outputs are
  * written into the caller's string buffers (VB passes ByVal String as a buffer), never past their length. */
-#include <stdio.h>
-#include <stdlib.h>
-#include <string.h>
-#include <time.h>
-#include <sys/stat.h>
-#include <unistd.h>
+#define FPSIM_DRIVER "BemaFI32"
+#include "fpsim.h"
 
-#define MAXK 96
-static char keys[MAXK][48], vals[MAXK][96];
-static int nk, refused;
-static const char *fields[] = { "FreeSalesTax", "GeneralRate1Sale", "GeneralRate1Tax", "ReducedRate2Sale", "ReducedRate2Tax",
-    "AdditionalRate3Sale", "AdditionalRate3Tax", "FreeTaxDevolution", "GeneralRateDevolution", "GeneralRateTaxDevolution",
-    "ReducedRateDevolution", "ReducedRateTaxDevolution", "AdditionalRateDevolution", "AdditionalRateTaxDevolution",
-    "IgtfRateTaxSales", "IgtfRateTaxDevolution" };
-#define NF (sizeof fields / sizeof *fields)
+static int refused;
 
-static void path(char *out, const char *file) {
-    const char *d = getenv("FPSIM_DIR");
-    char cwd[400];
-    if (!d || !*d) { if (!getcwd(cwd, sizeof cwd)) strcpy(cwd, "."); strcat(cwd, "/fpsim"); d = cwd; }
-    mkdir(d, 0777);
-    snprintf(out, 512, "%s/%s", d, file);
-}
-
-static const char *get(const char *k) {
-    for (int i = 0; i < nk; i++) if (!strcmp(keys[i], k)) return vals[i];
-    return "0";
-}
-
-static void set(const char *k, const char *v) {
-    int i;
-    for (i = 0; i < nk && strcmp(keys[i], k); i++) ;
-    if (i == nk) { if (nk == MAXK) return; strncpy(keys[nk++], k, 47); }
-    strncpy(vals[i], v, 95);
-}
-
-static double num(const char *k) { return atof(get(k)); }
-static void setnum(const char *k, double v) { char b[64]; snprintf(b, sizeof b, "%.2f", v); set(k, b); }
 static void bump(const char *k) { char b[32]; snprintf(b, sizeof b, "%d", atoi(get(k)) + 1); set(k, b); }
 
-static void load(void) {
-    static const char *defaults[][2] = { {"Online","1"}, {"Serial","SIM0000001"}, {"RIF","J000000001"}, {"Firmware","1.0"},
+static const char *defaults[][2] = { {"Online","1"}, {"Serial","SIM0000001"}, {"RIF","J000000001"}, {"Firmware","1.0"},
         {"ZCounter","0"}, {"LastInvoice","0"}, {"LastCreditNote","0"}, {"LastNonFiscal","0"}, {"Tax1","16.00"}, {"Tax2","8.00"},
         {"Tax3","31.00"}, {"Error","0"}, {"DocOpen","0"}, {"DocAmount","0"}, {"DocIsCredit","0"}, {"Drawer","0"} };
-    char p[512], line[200];
-    nk = 0;
-    for (size_t i = 0; i < sizeof defaults / sizeof *defaults; i++) set(defaults[i][0], defaults[i][1]);
-    path(p, "state.txt");
-    FILE *f = fopen(p, "r");
-    if (!f) return;
-    while (fgets(line, sizeof line, f)) {
-        char *eq = strchr(line, '=');
-        if (!eq) continue;
-        *eq = 0; eq[1 + strcspn(eq + 1, "\r\n")] = 0;
-        set(line, eq + 1);
-    }
-    fclose(f);
-}
-
-static void save(void) {
-    char p[512];
-    path(p, "state.txt");
-    FILE *f = fopen(p, "w");
-    if (!f) return;
-    for (int i = 0; i < nk; i++) fprintf(f, "%s=%s\n", keys[i], vals[i]);
-    fclose(f);
-}
-
-static void journal(const char *op, const char *args) {
-    char p[512], ts[32];
-    time_t t = time(NULL);
-    strftime(ts, sizeof ts, "%Y-%m-%d %H:%M:%S", localtime(&t));
-    path(p, "journal.txt");
-    FILE *f = fopen(p, "a");
-    if (!f) return;
-    fprintf(f, "%s|BemaFI32|%s|%s\n", ts, op, args ? args : "");
-    fclose(f);
-}
+static void load(void) { load_state(defaults, sizeof defaults / sizeof *defaults); }
 
 /* Common start of a command: 0 when the printer is off line. */
 static int ready(const char *op, const char *args) {
