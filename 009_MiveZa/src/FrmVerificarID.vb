@@ -15,7 +15,7 @@ Public Class FrmVerificarID
         lbInfo.Text = ""
         With oAConf
             Select Case .oFactElec.Proveedor
-                Case "TOTALAPP", "VENEZUELA"
+                Case "TOTALAPP", "VENEZUELA", "CYTAVIA-PAN", "CYTAVIA-PAN-CTE"
 
                 Case Else
                     ' Disabling the text box also blocks the Enter and F1 path.

@@ -226,4 +226,51 @@ Public Class ScreensTests
         End Using
         Assert.Equal("CALLE 2", SharedServices.ConnectorPrimary.Tabla("SELECT Direc1 FROM SACLIE WHERE CodClie = 'C1'").Rows(0)(0))
     End Sub
+
+    ''' <summary>
+    ''' FrmVerificarID (key V / button of FrmPpal) looks the RUC up at the Panamanian provider (WS.getDatosFiscales -> 008's
+    ''' HKAFEL on stubs/EInvoicePA) and shows the taxpayer, or the provider's message for an unknown RUC.
+    ''' </summary>
+    <Fact>
+    Public Sub VerifyIdShowsTheTaxpayerTheProviderFindsOrItsMessage()
+        Using srv As New EInvoicePA.EInvoicePAServer(47623)
+            srv.Registry("155596713-2-2015") = New EInvoicePA.RucInfo With {.Ruc = "155596713-2-2015", .Dv = "59", .RazonSocial = "COMERCIAL ISTMO"}
+            Dim f As FrmVerificarID = MyProject.Forms.FrmVerificarID
+            f.oAConf = New CydeTra.cConfig With {.oFactElec = New CydeTra.cFacturacionElectronica With {.Proveedor = "CYTAVIA-PAN", .Testeo = True, .Credenciales = New List(Of String) From {"tok", "clave"}}}
+            Dim shown As New List(Of String)
+            ShowDialogAnd(f, Sub()
+                                 For Each sRuc In {"155596713-2-2015", "8-888-8"}
+                                     f.IdTextBox.Text = sRuc
+                                     f.btBus.PerformClick()
+                                     shown.Add($"{f.lbDescrip.Text}|{f.IdValueLabel.Text}|{f.lbInfo.Text}")
+                                 Next
+                             End Sub)
+            Assert.Equal({"COMERCIAL ISTMO|155596713-2-2015|Afiliado FE SI Consulta realizada", "error||RUC 8-888-8 no existe"}, shown)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A format package dropped on the settings opens FrmCargarFormato (FormatName, oRTMInfo), whose invoice button stores the
+    ''' template beside it in SBMREP (ADRTM.putFormatos); a package without its template is reported as missing.
+    ''' </summary>
+    <Fact>
+    Public Sub DroppedFormatIsStoredAsTheInvoiceTemplateOrReportedMissing()
+        Setup(PrinterConfig())
+        File.WriteAllText(Path.Combine(_dir, "Factura.rtm"), "RTM-FACTURA")
+        Dim shown As New List(Of String)
+        For Each sPaquete In {"Factura.msix", "Nota.msix"}
+            Dim x As New FileInfo(Path.Combine(_dir, sPaquete))
+            File.WriteAllText(x.FullName, "")
+            Dim f As FrmCargarFormato = MyProject.Forms.FrmCargarFormato
+            f.FormatName = x.FullName
+            f.oRTMInfo = x
+            ShowDialogAnd(f, Sub()
+                                 f.btProbarFactura.PerformClick()
+                                 shown.Add(Toasts(f).Split("|"c)(0))
+                             End Sub)
+        Next
+        Assert.EndsWith("RTM 0Cargue del archivo en memori RTM exitosa.", shown(0))
+        Assert.EndsWith("RTM 2El archivo RTM especificado no existe en el directorio, reverifíquelo.", shown(1))
+        Assert.Equal("RTM-FACTURA", Text.Encoding.ASCII.GetString(SharedServices.ConnectorPrimary.Tabla("SELECT Template FROM SBMREP WHERE Codigo = '9000603'").Rows(0)(0)))
+    End Sub
 End Class

@@ -405,13 +405,16 @@ namespace TalteRex
 
         /// <summary>
         /// Stores the report template sPath\sNomRepo.rtm under the report code in SBMREP (adding
-        /// the row when bCrear). Returns the rows written.
+        /// the row when bCrear). Returns what its caller (009 FrmCargarFormato) reads: 0 stored, 1 not
+        /// stored, 2 the template file is missing.
         /// </summary>
         public long putReportBuilder(string sPath, string sNomRepo, bool bCrear, int iCodigo)
         {
             try
             {
-                byte[] aPlantilla = File.ReadAllBytes(Path.Combine(sPath, sNomRepo + ".rtm"));
+                string sArchivo = Path.Combine(sPath, sNomRepo + ".rtm");
+                if (!File.Exists(sArchivo)) return 2;
+                byte[] aPlantilla = File.ReadAllBytes(sArchivo);
                 using (DbConnection oCnx = Abrir())
                 {
                     int iFilas;
@@ -420,13 +423,13 @@ namespace TalteRex
                     if (iFilas == 0 && bCrear)
                         using (DbCommand oCmd = Comando(oCnx, "INSERT INTO SBMREP (Codigo, Descrip, Template) VALUES (@Codigo, @Descrip, @Template)", null, "@Codigo", iCodigo.ToString(), "@Descrip", sNomRepo, "@Template", aPlantilla))
                             iFilas = oCmd.ExecuteNonQuery();
-                    return iFilas;
+                    return iFilas > 0 ? 0 : 1;
                 }
             }
             catch (Exception ex)
             {
                 oLog.TXTLogJson($"Conectar.putReportBuilder {sNomRepo}: {ex.Message}");
-                return 0;
+                return 1;
             }
         }
 
