@@ -113,3 +113,6 @@ CREATE TABLE IF NOT EXISTS taVposAdminDET (Adm_IdReg INTEGER, Adm_Id INTEGER, Ad
 CREATE TABLE IF NOT EXISTS saspvpos (CodSucu TEXT, TipoFac TEXT, DocOrigen TEXT, DllPosfis TEXT);
 -- Report formats by code (SpoolerQueries.getRpt: the first column is the format ReportPrinter prints).
 CREATE TABLE IF NOT EXISTS SAASENTDIA (Formato TEXT, GuidD TEXT);
+-- Audit copy of each Sage 50 document read by the SAGE_ODBC source (SageOdbcGateway put/getGarnoVio_SAGE50Audit):
+-- Datos is the header as Base64 of its JSON, FechaTick the ticks also written into the document's Notas10.
+CREATE TABLE IF NOT EXISTS GarnoVio_SAGE50Audit (PostOrder INTEGER, FechaTick INTEGER, Fecha DATETIME, Datos TEXT);

@@ -154,4 +154,54 @@ Public Class SourcesTests
             End Try
         End Using
     End Sub
+
+    ''' <summary>
+    ''' SAGE_ODBC: the Sage 50 database (stubs/ErpDatabase/sage50_schema.sql) as a SQLite file behind the DSN of an odbc.ini
+    ''' (unixODBC, SQLite3 driver); the spooler's own database (erp_schema.sql) gives the last number and keeps the audit copy.
+    ''' </summary>
+    <Fact>
+    Public Sub SageOdbcReadsThePendingInvoiceAndWritesItsAnswer()
+        Dim repo = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", ".."))
+        File.WriteAllText(Path.Combine(_dir, TalteRex.Conectar.ArchivoUDL), "[oledb]" & vbCrLf & "Provider=SQLite;Data Source=erp.db" & vbCrLf)
+        App.SharedServices.ConnectionParameters = App.SharedServices.ConnectorPrimary.Conexion(Path.Combine(_dir, TalteRex.Conectar.ArchivoUDL))
+        Assert.True(App.SharedServices.ConnectorPrimary.Ejecutar(File.ReadAllText(Path.Combine(repo, "stubs", "ErpDatabase", "erp_schema.sql")) &
+            "INSERT INTO SAFACT (NroUnico, CodSucu, TipoFac, NumeroD) VALUES (1, '00001', 'FA', '41');"))
+        File.WriteAllText(Path.Combine(_dir, "SAGE.UDL"), "[oledb]" & vbCrLf & "Provider=SQLite;Data Source=sage.db" & vbCrLf)
+        Dim sage As New TalteRex.Conectar
+        sage.Conexion(Path.Combine(_dir, "SAGE.UDL"))
+        Assert.True(sage.Ejecutar(File.ReadAllText(Path.Combine(repo, "stubs", "ErpDatabase", "sage50_schema.sql")) &
+            "INSERT INTO JrnlHdr (PostOrder, JournalEx, CustVendId, Reference, TransactionDate, MainAmount) VALUES (41, 8, 1, 'FA0041', date('now'), 5);
+             INSERT INTO JrnlHdr (PostOrder, JournalEx, CustVendId, Reference, SalesTaxCode, TransactionDate, DateDue, EmpRecordNumber, ShipToName, ShipToAddress1, MainAmount)
+               VALUES (42, 8, 1, 'FA0042', 'IVA16', date('now'), date('now'), 3, 'CLIENTE SAGE', 'AV LARA', 34.5);
+             INSERT INTO JrnlHdr (PostOrder, JournalEx, CustVendId, Reference, TransactionDate, MainAmount, PaymentMethod) VALUES (43, 1, 1, 'R43', date('now'), 34.5, 'EFECTIVO');
+             INSERT INTO JrnlRow (PostOrder, RowNumber, ItemRecordNumber, RowDescription, Quantity, UnitCost, Amount, RowType, DistNumber, LinkToAnotherTrx) VALUES
+               (42, 1, 7, 'TORNILLO', 3, 10, -30, 0, 1, 0), (42, 2, 0, 'IVA', 0, 0, -4.5, 5, 2, 0), (43, 1, 0, 'PAGO', 0, 0, 34.5, 0, 1, 42);
+             INSERT INTO Customers (CustomerRecordNumber, CustomerID, Customer_Bill_Name, CustomField1, CustomField2, CustomField3) VALUES (1, 'C001', 'CLIENTE SAGE SA', 'J', '12345678', '9');
+             INSERT INTO LineItem (ItemRecordNumber, ItemID, CustomField4, StockingUM) VALUES (7, 'TOR-7', 'LOTE 9', 'UND');
+             INSERT INTO Employee VALUES (3, 'V01', 'VENDEDOR UNO');"))
+        File.WriteAllText(Path.Combine(_dir, "odbc.ini"), $"[SAGE50]{vbLf}Driver=SQLite3{vbLf}Database={Path.Combine(_dir, "sage.db")}{vbLf}")
+        Environment.SetEnvironmentVariable("ODBCINI", Path.Combine(_dir, "odbc.ini"))
+        Dim baseDir = App.FiscalGlobals.BaseDirectory
+        App.FiscalGlobals.BaseDirectory = _dir
+        Try
+            ' Credenciales: DSN, ODBC user, client/item custom-field positions, invoice prefix, number from the reference.
+            Dim c = Config("SAGE_ODBC", "SAGE50", "", "123400", "", "N")
+            c.CodSucu = "00001"
+            Dim listed As List(Of cTransERP) = Nothing
+            Dim oTF = ReadFirst(c, listed)
+            Assert.Equal(("42", "FA0042"), (Assert.Single(listed).ONumero, listed(0).NumeroD))
+            Dim tr = oTF.oTransERP
+            Assert.Equal(("FA", "12345678", 3, 4.5D, 34.5D), (tr.TipoFac, tr.oClient.ID3, tr.oClient.TipoCli, tr.MontoImp, tr.CancelT))
+            Dim item = Assert.Single(tr.lItemsTrans)
+            Assert.Equal(("TOR-7", 3D, 10D, "LOTE 9"), (item.CodItem, item.Cantidad, item.Precio, item.Descrip10))
+            Assert.Equal(15D, Assert.Single(tr.lItemsTax).MtoTax)
+
+            ' The audit copy of the document, keyed by the ticks written into Notas10.
+            Dim audit = Assert.Single(SageOdbcGateway.getGarnoVio_SAGE50Audit(42))
+            Assert.Equal($"FA0042|42|{audit.FechaTick}", tr.Notas10)
+            Assert.Equal("FA0042", audit.Trans.Reference)
+        Finally
+            App.FiscalGlobals.BaseDirectory = baseDir
+        End Try
+    End Sub
 End Class
