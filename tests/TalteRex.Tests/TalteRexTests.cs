@@ -192,5 +192,43 @@ namespace TalteRex.Tests
             finally { oHilo.Join(5000); oListener.Stop(); }
             Assert.Equal("", TalteRex.Funciones.Url.json($"http://127.0.0.1:{iPuerto}/"));
         }
+    
+
+        [Fact]
+        public void Ftp_upload_reaches_the_server_or_reports_the_failure()
+        {
+            string sLocal = NuevaCarpeta(), sServidor = NuevaCarpeta();
+            File.WriteAllText(Path.Combine(sLocal, "error.log"), "E1");
+            // The FTP server (pyftpdlib) takes the user and password the upload sends: here the hidden strings' stand-in ids.
+            var oServidor = System.Diagnostics.Process.Start(new System.Diagnostics.ProcessStartInfo("/usr/bin/python3",
+                $"-m pyftpdlib -i 127.0.0.1 -p 47625 -w -d {sServidor} -u 31828 -P 31889") { UseShellExecute = false, RedirectStandardError = true });
+            var lMensajes = new System.Collections.Generic.List<string>();
+            var oCerrar = new System.Windows.Forms.Timer { Interval = 100 };
+            oCerrar.Tick += (s, e) =>
+            {
+                foreach (Form f in Application.OpenForms.Cast<Form>().Where(f => f.GetType().Name == "MessageBoxForm").ToList())
+                {
+                    lMensajes.Add((string)f.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(f));
+                    f.Close();
+                }
+            };
+            try
+            {
+                for (int i = 0; i < 50 && !Puerto(47625); i++) Thread.Sleep(100);
+                oCerrar.Start();
+                new TalteRex.Funciones.FTP().upFTP("error.log", sLocal);
+                new TalteRex.Funciones.FTP().upFTP("noexiste.log", sLocal);
+            }
+            finally { oCerrar.Dispose(); oServidor.Kill(); }
+            Assert.Equal("E1", File.ReadAllText(Path.Combine(sServidor, "error.log")));
+            Assert.Contains("Archivo error.log se envio correctamente", lMensajes[0]);
+            Assert.Contains("Archivo noexiste.log problemas al envio", lMensajes[1]);
+        }
+
+        static bool Puerto(int iPuerto)
+        {
+            try { using (new System.Net.Sockets.TcpClient("127.0.0.1", iPuerto)) return true; }
+            catch (System.Net.Sockets.SocketException) { return false; }
+        }
     }
 }
