@@ -142,20 +142,7 @@ int Bematech_FI_CierraInformeGerencial(void) {
 int Bematech_FI_ReduccionZ(const char *fecha, const char *hora) {
     char a[100]; snprintf(a, sizeof a, "%s;%s", fecha, hora);
     if (!ready("ReduccionZ", a)) return 0;
-    char p[512], ts[32], n[16];
-    time_t t = time(NULL);
-    int z = atoi(get("ZCounter")) + 1;
-    strftime(ts, sizeof ts, "%Y-%m-%d %H:%M:%S", localtime(&t));
-    path(p, "zreports.txt");
-    FILE *f = fopen(p, "a");
-    if (f) {
-        fprintf(f, "%d|%s", z, ts);
-        for (size_t i = 0; i < NF; i++) { char k[64]; snprintf(k, sizeof k, "Acc.%s", fields[i]); fprintf(f, "|%.2f", num(k)); setnum(k, 0); }
-        fprintf(f, "\n");
-        fclose(f);
-    }
-    snprintf(n, sizeof n, "%d", z); set("ZCounter", n);
-    journal("ZStored", n);
+    store_z();
     return done(1);
 }
 

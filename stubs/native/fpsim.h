@@ -75,3 +75,21 @@ static void journal(const char *op, const char *args) {
     fprintf(f, "%s|" FPSIM_DRIVER "|%s|%s\n", ts, op, args ? args : "");
     fclose(f);
 }
+
+/* Daily closure: stores the period's accumulators as the next Z (zreports.txt) and clears them. */
+static void store_z(void) {
+    char p[512], ts[32], n[16];
+    time_t t = time(NULL);
+    int z = atoi(get("ZCounter")) + 1;
+    strftime(ts, sizeof ts, "%Y-%m-%d %H:%M:%S", localtime(&t));
+    path(p, "zreports.txt");
+    FILE *f = fopen(p, "a");
+    if (f) {
+        fprintf(f, "%d|%s", z, ts);
+        for (size_t i = 0; i < NF; i++) { char k[64]; snprintf(k, sizeof k, "Acc.%s", fields[i]); fprintf(f, "|%.2f", num(k)); setnum(k, 0); }
+        fprintf(f, "\n");
+        fclose(f);
+    }
+    snprintf(n, sizeof n, "%d", z); set("ZCounter", n);
+    journal("ZStored", n);
+}

@@ -99,20 +99,7 @@ char *PFrepx(void) { if (!ready("PFrepx", "")) return reply("TO"); return done(1
 
 char *PFrepz(void) {
     if (!ready("PFrepz", "")) return reply("TO");
-    char p[512], ts[32], n[16];
-    time_t t = time(NULL);
-    int z = atoi(get("ZCounter")) + 1;
-    strftime(ts, sizeof ts, "%Y-%m-%d %H:%M:%S", localtime(&t));
-    path(p, "zreports.txt");
-    FILE *f = fopen(p, "a");
-    if (f) {
-        fprintf(f, "%d|%s", z, ts);
-        for (size_t i = 0; i < NF; i++) { char k[64]; snprintf(k, sizeof k, "Acc.%s", fields[i]); fprintf(f, "|%.2f", num(k)); setnum(k, 0); }
-        fprintf(f, "\n");
-        fclose(f);
-    }
-    snprintf(n, sizeof n, "%d", z); set("ZCounter", n);
-    journal("ZStored", n);
+    store_z();
     return done(1);
 }
 
