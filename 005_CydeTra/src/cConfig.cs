@@ -12,17 +12,21 @@ namespace CydeTra
     {
         public bool Save { get; set; }
         public string BaseDatos { get; set; } = "";
-        public string CodPais { get; set; } = "";
-        public string CodFabricante { get; set; } = "";
-        public string CodSucu { get; set; } = "";
+        /// <summary>
+        /// Country, maker/provider, branch, stations and port stay Nothing until settings are saved: the settings
+        /// panel (FrmPanelConfiguracion) tests IsNothing on them to tell a first start.
+        /// </summary>
+        public string CodPais { get; set; }
+        public string CodFabricante { get; set; }
+        public string CodSucu { get; set; }
         /// <summary> Station codes (codmodel) this spooler serves. </summary>
-        public List<string> CodEsta { get; set; } = new List<string>();
+        public List<string> CodEsta { get; set; }
         /// <summary>
         /// The station codes joined for the SQL text: "A" for one, "A','B" for several, so that
-        /// '{CodEstaSQL}' quotes each code and deleteQuotes() leaves "A,B".
+        /// '{CodEstaSQL}' quotes each code and deleteQuotes() leaves "A,B"; empty while there are none.
         /// </summary>
-        public string CodEstaSQL => string.Join("','", CodEsta);
-        public string Puerto { get; set; } = "";
+        public string CodEstaSQL => CodEsta == null ? "" : string.Join("','", CodEsta);
+        public string Puerto { get; set; }
         public string Estacion { get; set; } = "";
         public string PrefijoPVenta { get; set; } = "";
         public List<string> lPrefijoFEL { get; set; } = new List<string>();

@@ -201,12 +201,12 @@ Public Class trans
             ' The return type is not declared, so callers receive an Object holding a list of
             ' anonymous rows sorted by FechaE.
             Return (From oT In lTrans
-                    Select oT.TipoDesc, oT.NumeroD, oT.FechaE, oT.ID3, oT.Descrip, oT.MtoTotal, oT.V, oT.TipoFac, oT.NroUnico, oT.CodClie, oT.CodSucu, oT.ONumero, oT.RespuestaError) _
+                    Select oT.TipoDesc, Numero = oT.NumeroD, oT.FechaE, oT.ID3, oT.Descrip, oT.MtoTotal, oT.V, Tipo = oT.TipoFac, nroInterno = oT.NroUnico, CodCliente = oT.CodClie, oT.CodSucu, oT.ONumero, Intentos = "", mensaje = oT.RespuestaError) _
                    .OrderBy(Function(c) c.FechaE) _
                    .ToList
         Else
             Return (From oT In lTrans
-                    Select oT.TipoDesc, oT.NumeroD, oT.FechaE, oT.Notas10, oT.Descrip, oT.MtoTotal, oT.V, oT.TipoFac, oT.NroUnico, oT.CodClie, oT.CodSucu, oT.ONumero, oT.RespuestaError) _
+                    Select oT.TipoDesc, Numero = oT.NumeroD, oT.FechaE, oT.Notas10, oT.Descrip, oT.MtoTotal, oT.V, Tipo = oT.TipoFac, nroInterno = oT.NroUnico, CodCliente = oT.CodClie, oT.CodSucu, oT.ONumero, Intentos = "", mensaje = oT.RespuestaError) _
                    .OrderBy(Function(c) c.FechaE) _
                    .ToList
         End If

@@ -7,8 +7,8 @@ Public Class FrmPanelClientesTipoReten
     Private Sub FrmPanelClientes_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         With cbClientesTipos
-            .ValueMember = "ID"
-            .DisplayMember = "Clientes_Tipos"
+            .ValueMember = "i"
+            .DisplayMember = "s"
             .DataSource = FiscalCatalog.getLClientesTipo()
 
         End With

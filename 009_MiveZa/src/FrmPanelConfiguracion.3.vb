@@ -149,10 +149,10 @@ Partial Public Class FrmPanelConfiguracion
 
 
         ' The handler is reattached before SelectedValue is set, so picking the saved branch
-        ' refreshes the numbering.
+        ' refreshes the numbering. With no branch saved yet, the first one bound stays selected.
         AddHandler Me.cbSASUCURSAL.SelectedIndexChanged, AddressOf cbSASUCURSAL_SelectedIndexChanged
 
-        cbSASUCURSAL.SelectedValue = SoloupdateSuc
+        If Not (IsNothing(SoloupdateSuc)) Then cbSASUCURSAL.SelectedValue = SoloupdateSuc
 
 
         ' Also called directly, because setting SelectedValue to the branch already selected

@@ -456,7 +456,7 @@ Public Class SpoolerQueries
         Dim pfPv As String = ""
         If Not IsNothing(oConfig.oFactElec) Then pfPv = $" OR CodTUsua LIKE '2{oConfig.CodSucu}%'"
         Dim sPagos As String = ""
-        Dim sSIFW As String = ""
+        Dim sSIFW As String = "0=0"
         Dim sEsta As String = ""
         Dim sSIF As String = "0"
         Dim sPagosT As String = ""

@@ -52,6 +52,8 @@ Public Class FrmConf
             ' TopLevel must be False before the Add below, or WinForms rejects adding a top-level
             ' form to a panel.
             Formulario.TopLevel = False  'Asignamos que sera un formulario hijo
+            ' At the panel's corner, as .NET places a child form (Mono would still centre it on the screen).
+            Formulario.StartPosition = FormStartPosition.Manual
             Panel2.Controls.Add(Formulario)  'Agregamos el nuevo formulario al PAnel
             Formulario.Show()         'Arrancamos
         Catch ex As Exception

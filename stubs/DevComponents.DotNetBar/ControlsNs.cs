@@ -32,6 +32,14 @@ namespace DevComponents.DotNetBar.Controls
         public string DropDownColumnsHeaders { get; set; } = "";
         public bool EnablePopupResize { get; set; }
         public eDotNetBarStyle Style { get; set; }
+
+        /// <summary>Owner-drawn (the designer files set DrawMode OwnerDrawFixed), each item shows its text.</summary>
+        protected override void OnDrawItem(DrawItemEventArgs e)
+        {
+            e.DrawBackground();
+            if (e.Index >= 0) TextRenderer.DrawText(e.Graphics, GetItemText(Items[e.Index]), e.Font, e.Bounds, e.ForeColor, TextFormatFlags.VerticalCenter);
+            base.OnDrawItem(e);
+        }
     }
 
     /// <summary>Side navigation: a column of item buttons; clicking one selects it and shows its panel.</summary>
@@ -42,12 +50,11 @@ namespace DevComponents.DotNetBar.Controls
 
         public SideNav()
         {
-            Items = new SubItemsCollection(strip);
             Controls.Add(strip);
         }
 
         public event EventHandler SelectedItemChanged;
-        public SubItemsCollection Items { get; }
+        public SubItemsCollection Items { get { return strip.Items; } }
         public bool EnableClose { get; set; }
         public bool EnableMaximize { get; set; }
         public bool EnableSplitter { get; set; }
@@ -76,7 +83,8 @@ namespace DevComponents.DotNetBar.Controls
         protected override void OnControlAdded(ControlEventArgs e)
         {
             base.OnControlAdded(e);
-            if (e.Control is SideNavPanel) e.Control.Dock = DockStyle.Fill;
+            // In front of the strip, a panel fills the room the strip leaves.
+            if (e.Control is SideNavPanel) { e.Control.Dock = DockStyle.Fill; e.Control.BringToFront(); }
         }
     }
 

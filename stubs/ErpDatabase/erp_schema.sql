@@ -25,18 +25,20 @@ CREATE TABLE IF NOT EXISTS SAFACT (NroUnico INTEGER PRIMARY KEY, CodSucu TEXT, T
   Notas6 TEXT, Notas7 TEXT, Notas8 TEXT, Notas9 TEXT, Notas10 TEXT, RespuestaError TEXT, FELSucursal TEXT, NumeroRef TEXT,
   Moneda TEXT, Pais TEXT, ProveedorRespuesta TEXT, HaciendaRespuesta TEXT, Factor NUMERIC, ReEnvio INTEGER, FechaV DATETIME,
   OrdenC TEXT, OrdenZ TEXT DEFAULT '     ', OrdenL TEXT, EsPuntoVentas INTEGER, ImprimirMerchant TEXT, InfoAdd TEXT,
-  codmodel TEXT, EmailFEL TEXT, CodTUsua TEXT, REFERE TEXT, ObjetoU TEXT, ObjetoR TEXT, EsMonedaTran INTEGER, nume00 INTEGER);
+  codmodel TEXT, EmailFEL TEXT, CodTUsua TEXT, REFERE TEXT, ObjetoU TEXT, ObjetoR TEXT, EsMonedaTran INTEGER, nume00 INTEGER,
+  Referen TEXT);
 CREATE TABLE IF NOT EXISTS SAITEMFAC (CodSucu TEXT, TipoFac TEXT, NumeroD TEXT, CodItem TEXT, Descrip1 TEXT, Descrip2 TEXT,
   Descrip3 TEXT, Descrip4 TEXT, Descrip5 TEXT, Descrip6 TEXT, Descrip7 TEXT, Descrip8 TEXT, Descrip9 TEXT, Descrip10 TEXT,
   Refere TEXT, NroLote TEXT, PuestoI TEXT, Cantidad NUMERIC, Precio NUMERIC, DescuentoPorc NUMERIC, Descuento NUMERIC,
   PriceO NUMERIC, TotalItem NUMERIC, MtoTax NUMERIC, CodTaxs TEXT, TGravable NUMERIC, MontoImp NUMERIC, Existen NUMERIC,
   TipoIVA INTEGER, EsServ INTEGER, EsExento INTEGER, DEsSeri INTEGER, NroLinea INTEGER, MecaCod TEXT, MecaDescrip TEXT,
-  Unidad TEXT, FechaV DATETIME, InfoAdd TEXT);
-CREATE TABLE IF NOT EXISTS SATAXVTA (CodSucu TEXT, TipoFac TEXT, NumeroD TEXT, CodTaxs TEXT, Monto NUMERIC, MontoOri NUMERIC,
-  MtoTax NUMERIC, MtoTasa NUMERIC, TGravable NUMERIC, TGravableOri NUMERIC, EsReten INTEGER, EsPorct INTEGER, TipoIVA INTEGER);
-CREATE TABLE IF NOT EXISTS SATAXITF (CodSucu TEXT, TipoFac TEXT, NumeroD TEXT, CodItem TEXT, NroLinea INTEGER, CodTaxs TEXT,
-  Monto NUMERIC, MontoOri NUMERIC, MtoTax NUMERIC, MtoTasa NUMERIC, TGravable NUMERIC, TGravableOri NUMERIC, EsReten INTEGER,
-  EsPorct INTEGER, TipoIVA INTEGER);
+  Unidad TEXT, FechaV DATETIME, InfoAdd TEXT, RENGL_ITEM INTEGER);
+-- Taxes of the document and of its lines (SpoolerQueries.getSATAXVTA / getSATAXITF, read by code, description, rate,
+-- base, amount and line number).
+CREATE TABLE IF NOT EXISTS SATAXVTA (CodSucu TEXT, TipoFac TEXT, NumeroD TEXT, TAXVTA_CODI TEXT, TAXVTA_DESC TEXT,
+  TAXVTA_PORC NUMERIC, TAXVTA_BASE NUMERIC, TAXVTA_MONT NUMERIC, TAXVTA_NUME INTEGER);
+CREATE TABLE IF NOT EXISTS SATAXITF (CodSucu TEXT, TipoFac TEXT, NumeroD TEXT, TAX_CODI TEXT, TAX_DESC TEXT, TAX_PORC NUMERIC,
+  TAX_BASE NUMERIC, TAX_MONT NUMERIC, TAX_NUME INTEGER);
 CREATE TABLE IF NOT EXISTS SAIPAVTA (CodSucu TEXT, TipoFac TEXT, NumeroD TEXT, PagoNro INTEGER, PagoCod TEXT, PagoDescrip TEXT,
   PagoMonto NUMERIC, IGTF INTEGER, Factor NUMERIC, MontoMEx NUMERIC, IntPDescrip TEXT, TipoIns INTEGER);
 CREATE TABLE IF NOT EXISTS SASERIALES (CodSucu TEXT, TipoFac TEXT, NumeroD TEXT, NroLinea INTEGER, NroSerial TEXT, CodItem TEXT,
@@ -86,7 +88,8 @@ CREATE TABLE IF NOT EXISTS FPZRP (Serial TEXT, NroZ INTEGER, FechaZ DATETIME, Fr
 CREATE TABLE IF NOT EXISTS STOCALDE (CodCalDe TEXT);
 CREATE TABLE IF NOT EXISTS int_cliemae (CodClie TEXT PRIMARY KEY, Descrip TEXT, TipoID INTEGER, ID3 TEXT, TipoID3 INTEGER,
   TipoCli INTEGER, DescripExt TEXT, Clase TEXT, Direc1 TEXT, Direc2 TEXT, Direc3 TEXT, Email TEXT, ZipCode TEXT, Telef TEXT,
-  Fax TEXT, EstadoCod INTEGER, CiudadCod INTEGER, MunicipioCod INTEGER, DigitoVerificador INTEGER, EsMoneda INTEGER);
+  Fax TEXT, EstadoCod INTEGER, CiudadCod INTEGER, MunicipioCod INTEGER, DigitoVerificador INTEGER, EsMoneda INTEGER,
+  CodClieAlt TEXT);
 CREATE TABLE IF NOT EXISTS ITEMFAC (CodSucu TEXT, TipoFac TEXT, NumeroD TEXT, NroLinea INTEGER, CodItem TEXT, Descrip1 TEXT,
   GRAVADO INTEGER, Cantidad NUMERIC, Precio NUMERIC, PriceO NUMERIC, Descuento NUMERIC, TotalItem NUMERIC, MtoTax NUMERIC,
   TipoIVA INTEGER, EsServ INTEGER, Unidad TEXT);
@@ -97,6 +100,11 @@ CREATE TABLE IF NOT EXISTS FACAFO (IDREFER TEXT, IDPAGO TEXT, FC_CODI TEXT, FC_N
 CREATE TABLE IF NOT EXISTS FACAVT (FCAVT_CODS TEXT, FCAV_TIPOC TEXT, FCAVTA_CODI TEXT, FCAVTA_NUME TEXT, FCAVT_DESC TEXT,
   FCAVT_MONT NUMERIC, FCAVT_FCPI TEXT, FCAVT_INST INTEGER, FCAVT_FCTC NUMERIC, FCAVT_FCMX NUMERIC);
 CREATE TABLE IF NOT EXISTS TOTALAPP_IFTRANS (FECHATICKS INTEGER, ESTACION TEXT, DATOS TEXT);
+-- The documents' application records (Apps, keyed by nrounico: the pending screen's void putAnularTransaccion, FrmPpal's
+-- putResetNoEnviada, the QR image putTotalApp_SAFACT_Imagen) and the pending screen's amounts update (amerga,
+-- putSafactMontoActualizar).
+CREATE TABLE IF NOT EXISTS Apps (nrounico INTEGER, codsucu TEXT, update03 TEXT, Num01 INTEGER, Image04 BLOB);
+CREATE TABLE IF NOT EXISTS amerga (formato TEXT, numeroD1 TEXT, nume00 INTEGER);
 -- Supervisor node commands to the stations (SpoolerQueries putCmdControl / getControlIF / getControlIFPut, cControlIF).
 CREATE TABLE IF NOT EXISTS IFFACT (APP TEXT, Comando TEXT, NumeroD TEXT, CodSucu TEXT, codTUsua TEXT, numero TEXT,
   orden INTEGER, orden2 INTEGER, FechaE DATETIME, Estacion TEXT, Tipo TEXT, Fecha DATETIME, NFact INTEGER, NNC INTEGER,
@@ -104,6 +112,12 @@ CREATE TABLE IF NOT EXISTS IFFACT (APP TEXT, Comando TEXT, NumeroD TEXT, CodSucu
 -- Payment instruments and taxes (SpoolerQueries getSATARJ / getTaxes / getSATAXES: FrmPanelMetodosPagos, FrmAjusteIF).
 CREATE TABLE IF NOT EXISTS SATARJ (CODCLIE TEXT, CRETAR_CODI TEXT, CRETAR_NUME TEXT, CRETAR_DESC TEXT, CRETAR_ACTI INTEGER);
 CREATE TABLE IF NOT EXISTS SATAXES (CodTaxs TEXT, Descrip TEXT, Descri TEXT, MtoTax NUMERIC);
+-- Withholding taxes per client (SpoolerQueries get/putClientesRetenciones: FrmColClientesRetenciones) and per client type
+-- (get/putClientesTipoReten, read as cClientesReten: FrmPanelClientesTipoReten); the saves insert only the ticked taxes
+-- and name no Activo, so a stored row reads back active. The Colombian document's withholdings (getRetenciones).
+CREATE TABLE IF NOT EXISTS CLIENTAX (CodClie TEXT, CodTaxs TEXT, Activo INTEGER DEFAULT 1);
+CREATE TABLE IF NOT EXISTS CLITIPTAX (TipoCli INTEGER, CodTaxs TEXT, Descrip TEXT, Activo INTEGER DEFAULT 1, Extra TEXT);
+CREATE TABLE IF NOT EXISTS SARETIVA (REFERE TEXT, NOMBRE TEXT, NUMERO TEXT, RET_BASE NUMERIC, RET_POR1 NUMERIC, RET_MONT NUMERIC);
 -- Point-of-sale prefix (SpoolerQueries.getPrefijoFacturaPuntoVentas: the settings panel's save).
 CREATE TABLE IF NOT EXISTS SACENTROS (CodSucu TEXT, Observa TEXT);
 CREATE TABLE IF NOT EXISTS SACONTABLES (NOMBRE TEXT, COMENTARIO TEXT);

@@ -71,17 +71,24 @@ Public Class PipelineTests
     End Function
 
     ''' <summary>
-    ''' Per country branch with a printer maker code: the pending invoice is printed on the maker's simulated printer
-    ''' (the driver's commands reach the journal), the printer's numbers are written back to SAFACT and the
+    ''' Per country branch with a printer maker code: the pending invoice, whose line is taxed at the general rate, is
+    ''' loaded with its document's and line's tax rows (SATAXVTA, SATAXITF) and printed on the maker's simulated printer
+    ''' (the driver's commands reach the journal, the line under the driver's general-rate code: the hidden string
+    ''' idGravado, or the PA driver's visible text), the printer's numbers are written back to SAFACT and the
     ''' transaction is recorded in the ERP's audit table.
     ''' </summary>
     <Theory>
-    <InlineData(109803, "TF", "Tfhka.VE")>
-    <InlineData(61951, "TP", "Tfhka.DO")>
-    <InlineData(74762, "TU", "Tfhka.PA")>
-    Public Sub PendingInvoicePrintsOnTheCountrysPrinterAndTheResultIsSavedBack(idPais As Integer, sFabricante As String, sDevice As String)
+    <InlineData(109803, "TF", "Tfhka.VE", 313525)>
+    <InlineData(61951, "TP", "Tfhka.DO", 313530)>
+    <InlineData(74762, "TU", "Tfhka.PA", 0)>
+    Public Sub PendingInvoicePrintsOnTheCountrysPrinterAndTheResultIsSavedBack(idPais As Integer, sFabricante As String, sDevice As String, idGravado As Integer)
         Dim sPais As String = EmbeddedStrings.ReadString(idPais)
         PendingInvoice(sPais)
+        ' Its line is taxed at the general rate (TipoIVA 1, 16 %): the document's and the line's tax rows.
+        Assert.True(Sql("UPDATE ITEMFAC SET GRAVADO = 0, MtoTax = 16, TipoIVA = 1;
+            UPDATE SAFACT SET TExento = 0, TGravable = 50, MontoImp = 8, MtoTotal = 58, CancelE = 58, Contado = 58; UPDATE FACAVT SET FCAVT_MONT = 58;
+            INSERT INTO SATAXVTA VALUES ('00001', 'FA', '100', 'IVA', 'IVA 16%', 16, 50, 8, 1);
+            INSERT INTO SATAXITF VALUES ('00001', 'FA', '100', 'IVA', 'IVA 16%', 16, 50, 8, 1);"))
         ' The TfhkaNet VE/DO drivers read the printer as ready when it answers the error code a hidden string names
         ' (the PA driver tests a visible "0"): the simulated printer answers that code.
         If sFabricante <> "TU" Then File.WriteAllText(Path.Combine(_dir, "fpsim", "state.txt"), "Error=" & CInt(CDbl(EmbeddedStrings.ReadString(110776))))
@@ -94,9 +101,11 @@ Public Class PipelineTests
 
         Dim lSent = TimerPass(oConfig, dispatch)
 
-        Assert.Single(lSent)
+        Dim oTrans = Assert.Single(lSent).oTransERP
         Assert.False(lSent(0).oRespProv.EsError, lSent(0).oRespProv.ExceptionMensaje)
-        Assert.Contains($"|{sDevice}|SendCmd|", File.ReadAllText(Path.Combine(_dir, "fpsim", "journal.txt")))
+        Assert.Equal({"IVA 8", "IVA 8"}, oTrans.lTAXES.Concat(oTrans.lItemsTax).Select(Function(t) $"{t.CodTaxs} {t.Monto:0.##}"))
+        Dim sGravado As String = If(idGravado = 0, "7%N GRAVADO ¡", EmbeddedStrings.ReadString(idGravado))
+        Assert.Matches($"\|{sDevice}\|SendCmd\|{Text.RegularExpressions.Regex.Escape(sGravado)}\d+PRODUCTO", File.ReadAllText(Path.Combine(_dir, "fpsim", "journal.txt")))
         Assert.NotEmpty(lSent(0).oRespProv.Numero)
         Assert.Equal(lSent(0).oRespProv.Numero, Value("SELECT Notas7 FROM SAFACT WHERE NumeroD = '100'").ToString)
         Assert.Equal(1L, CLng(Value("SELECT COUNT(*) FROM TOTALAPP_IFTRANS")))

@@ -26,7 +26,7 @@ Public Class ScreensTests
         MyProject.Forms.FrmPanelConfiguracion = Nothing
     End Sub
 
-    ''' <summary>A working folder with the UDL file and a fresh ERP file, opened as FrmPpal_Load opens it, and the given config saved.</summary>
+    ''' <summary>A working folder with the UDL file and a fresh ERP file, opened as FrmPpal_Load opens it, and the given config saved (none: a first start).</summary>
     Private Sub Setup(config As CydeTra.cConfig, ParamArray sql As String())
         Directory.CreateDirectory(_dir)
         Environment.CurrentDirectory = _dir
@@ -37,7 +37,7 @@ Public Class ScreensTests
         For Each s In sql
             Assert.True(SharedServices.ConnectorPrimary.Ejecutar(s), s)
         Next
-        ConfigStore.SaveConfig(config)
+        If config IsNot Nothing Then ConfigStore.SaveConfig(config)
     End Sub
 
     ''' <summary>Shows the form modally; steps run once it is up (nested dialogs included), then what is still open is closed.</summary>
@@ -86,6 +86,12 @@ Public Class ScreensTests
         GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyPressEventArgs(k)})
     End Sub
 
+    ''' <summary>Picks an entry of a combo box as the user does (SelectedIndexChanged, then SelectionChangeCommitted).</summary>
+    Private Shared Sub Choose(cb As ComboBox, index As Integer)
+        cb.SelectedIndex = index
+        GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(cb, {EventArgs.Empty})
+    End Sub
+
     ''' <summary>A control the form declares Private.</summary>
     Private Shared Function Ctl(f As Form, name As String) As Object
         Return f.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
@@ -128,8 +134,8 @@ Public Class ScreensTests
 
     ''' <summary>
     ''' FrmConf shows the settings panel, which saves the provider settings (ConfigStore) and shows them again when the
-    ''' settings are opened anew; its side menu opens the withholding-clients panel. (FrmPanelActualizacion and
-    ''' FrmPanelMetodosPagos stop in their Load on the SQLite stand-in: see the README.)
+    ''' settings are opened anew; its side menu's entries open the payment-methods and withholding-clients panels.
+    ''' (FrmPanelActualizacion stops in its Load on the SQLite stand-in: see the README.)
     ''' </summary>
     <Fact>
     Public Sub SettingsSaveAndReloadTheProviderSettingsAndOpenTheirPanels()
@@ -145,6 +151,8 @@ Public Class ScreensTests
             ShowDialogAnd(conf, Sub()
                                     Dim p = DirectCast(conf.SideNavPanelConfiguracion.Controls(0), FrmPanelConfiguracion)
                                     Assert.Equal(c.CodFabricante, p.cbProveedorFiscal.SelectedValue)
+                                    ' At the corner of its side-menu panel, as .NET places it, so its Guardar is in view.
+                                    Assert.Equal(Drawing.Point.Empty, p.Location)
                                     p.iiNroCopiasFE.Value = 3
                                     p.ckFacElecTesteo.Checked = True
                                     p.btGuardar.PerformClick()
@@ -159,7 +167,12 @@ Public Class ScreensTests
                                     Dim p = DirectCast(conf.SideNavPanelConfiguracion.Controls(0), FrmPanelConfiguracion)
                                     Assert.Equal(3, p.iiNroCopiasFE.Value)
                                     Assert.True(p.ckFacElecTesteo.Checked)
-                                    conf.SideNav1.SelectedItem = conf.SideNav1.Items.OfType(Of DevComponents.DotNetBar.Controls.SideNavItem)().Last()
+                                    ' The side menu's entries, clicked as the user does, open their panels.
+                                    Dim entries = conf.SideNav1.Controls.OfType(Of DevComponents.DotNetBar.ItemPanel)().Single().Controls.OfType(Of Button)()
+                                    For Each sEntry In {"Metodos de Pago", "Clientes (Ret)"}
+                                        entries.Single(Function(b) b.Text = sEntry).PerformClick()
+                                    Next
+                                    Assert.IsType(Of FrmPanelMetodosPagos)(conf.SideNavPanelMetodosPago.Controls(0))
                                     Assert.IsType(Of FrmPanelClientesTipoReten)(conf.SideNavPanelClientesRet.Controls(0))
                                 End Sub)
         End Using
@@ -228,6 +241,42 @@ Public Class ScreensTests
     End Sub
 
     ''' <summary>
+    ''' A first start (no saved settings) opens FrmConf: the settings panel starts on the default station, whose query lists
+    ''' the ERP's stations (APPSALTO, its station active), and Guardar after choosing country, maker, branch and port stores
+    ''' settings that ConfigStore loads back. The maker's serial is not read (its code is a placeholder: no driver), so the
+    ''' port check asks for the serial; the pending-documents question is answered Yes (keep them).
+    ''' </summary>
+    <Fact>
+    Public Sub FirstStartSettingsChosenInTheDialogAreSavedAndLoadBack()
+        Setup(Nothing, "INSERT INTO SACONF (CodSucu, Descrip, idFiscal) VALUES ('Configuracion', 'EMPRESA', 'J000000001')",
+              "INSERT INTO SASUCURSAL VALUES ('00001', 'Principal', NULL), ('00002', 'Norte', NULL)",
+              "INSERT INTO APPSALTO (APP, LETRA, Codigo, ""Estación"", Act) VALUES ('SP', 'A', '001', 'Caja 1', 1)",
+              "INSERT INTO SAFACT (CodSucu, TipoFac, NumeroD, OrdenZ, codmodel) VALUES ('00002', 'A', '5', 'PRINT', '001')")
+        Dim chosen As String() = Nothing
+        Using Watch(Of Form)(Nothing)
+            Dim conf As FrmConf = MyProject.Forms.FrmConf
+            ShowDialogAnd(conf, Sub()
+                                    Dim p = DirectCast(conf.SideNavPanelConfiguracion.Controls(0), FrmPanelConfiguracion)
+                                    Assert.Equal({"001"}, p.dgEstaciones.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value))
+                                    Choose(p.cbPais, 0)
+                                    Choose(p.cbProveedorFiscal, 0)
+                                    Choose(p.cbSASUCURSAL, 1)
+                                    ' The port list holds the machine's serial ports (none on some machines); Ctrl + double click on its label
+                                    ' (PuertosMouseDown) puts "NET" there instead, as here.
+                                    p.cbPuertos.DataSource = New List(Of String) From {"NET"}
+                                    Choose(p.cbPuertos, 0)
+                                    chosen = {CStr(p.cbPais.SelectedValue), CStr(p.cbProveedorFiscal.SelectedValue), p.cbPuertos.Text}
+                                    p.btGuardar.PerformClick()
+                                End Sub)
+        End Using
+        Dim saved = ConfigStore.LoadConfig()
+        Assert.True(saved.Save)
+        Assert.Equal(chosen, {saved.CodPais, saved.CodFabricante, saved.Puerto})
+        Assert.Equal("00002", saved.CodSucu)
+        Assert.Equal({"001"}, saved.CodEsta)
+    End Sub
+
+    ''' <summary>
     ''' FrmVerificarID (key V / button of FrmPpal) looks the RUC up at the Panamanian provider (WS.getDatosFiscales -> 008's
     ''' HKAFEL on stubs/EInvoicePA) and shows the taxpayer, or the provider's message for an unknown RUC.
     ''' </summary>
@@ -272,5 +321,37 @@ Public Class ScreensTests
         Assert.EndsWith("RTM 0Cargue del archivo en memori RTM exitosa.", shown(0))
         Assert.EndsWith("RTM 2El archivo RTM especificado no existe en el directorio, reverifíquelo.", shown(1))
         Assert.Equal("RTM-FACTURA", Text.Encoding.ASCII.GetString(SharedServices.ConnectorPrimary.Tabla("SELECT Template FROM SBMREP WHERE Codigo = '9000603'").Rows(0)(0)))
+    End Sub
+
+    ''' <summary>
+    ''' The pending documents screen (FrmTransPendientes, opened by FrmPpal with its loaded config) lists the ERP's pending
+    ''' documents, not the printed one; the void of its row menu (offered for maker TF) reads the selected row and marks
+    ''' that document's application record (Apps) inactive.
+    ''' </summary>
+    <Fact>
+    Public Sub PendingScreenListsThePendingDocumentsAndVoidsTheSelectedOne()
+        Dim c = PrinterConfig()
+        c.CodFabricante = "TF"
+        Setup(c, "INSERT INTO SAFACT (NroUnico, CodSucu, TipoFac, CodTUsua, NumeroD, FechaE, Descrip, MtoTotal, REFERE, ORDENL, OrdenZ, codmodel) VALUES
+                  (7, '00001', 'FA', 'FA', '100', date('now'), 'CLIENTE UNO', 50, '" & c.CodPais & "', '', '     ', '001'),
+                  (8, '00001', 'FA', 'FA', '101', date('now'), 'CLIENTE DOS', 70, '" & c.CodPais & "', '', '     ', '001'),
+                  (9, '00001', 'FA', 'FA', '99', date('now'), 'CLIENTE UNO', 30, '" & c.CodPais & "', '', 'PRINT', '001')",
+              "INSERT INTO Apps (nrounico, codsucu) VALUES (7, '00001'), (8, '00001')")
+        ' FrmPpal_Load creates the error-log folder that the screen's Load empties.
+        Directory.CreateDirectory(FiscalGlobals.ErrorLogPath)
+        Dim f As FrmTransPendientes = MyProject.Forms.FrmTransPendientes
+        f.oaConfig = ConfigStore.LoadConfig()
+        Dim listed As String() = Nothing
+        Using Watch(Of Form)(Nothing)
+            ShowDialogAnd(f, Sub()
+                                 listed = f.dgBus.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Numero").Value)).ToArray()
+                                 ' A right click selects the row under the cursor only and shows its menu, whose Anular runs this.
+                                 f.dgBus.ClearSelection()
+                                 f.dgBus.Rows(1).Selected = True
+                                 f.GetType().GetMethod("oMenuItemAnular_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Nothing, EventArgs.Empty})
+                             End Sub)
+        End Using
+        Assert.Equal({"100", "101"}, listed)
+        Assert.Equal({"", "SERIAL_INACTIVO"}, SharedServices.ConnectorPrimary.Tabla("SELECT update03 FROM Apps ORDER BY nrounico").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()))
     End Sub
 End Class

@@ -141,6 +141,11 @@ Public Class SourcesTests
         Using p = Process.Start(New ProcessStartInfo("isql-fb", "-q -i mk.sql") With {.WorkingDirectory = _dir, .UseShellExecute = False})
             Assert.True(p.WaitForExit(30000) AndAlso p.ExitCode = 0)
         End Using
+        ' The Firebird client looks up System.Web's HostingEnvironment, which under Mono swaps the process's configuration system
+        ' for the web one (no appSettings): the client one is put back for the tests that run after this one.
+        Dim cm = Type.GetType("System.Configuration.ConfigurationManager, System.Configuration, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a")
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+        Dim clientConfig = cm.GetProperty("ConfigurationSystem", flags).GetValue(Nothing)
         Using server = Process.Start(New ProcessStartInfo("/usr/sbin/firebird", "-p 3051") With {.UseShellExecute = False})
             Try
                 Threading.Thread.Sleep(1500)
@@ -151,6 +156,7 @@ Public Class SourcesTests
                 Assert.Equal(("FAC0001", "MC1", 118D, "CLIENTE MC", "AV 1"), (tr.NumeroD, tr.CodClie, tr.MtoTotal, tr.oClient.Descrip, tr.oClient.Direc1))
             Finally
                 server.Kill()
+                cm.GetMethod("ChangeConfigurationSystem", flags).Invoke(Nothing, {clientConfig})
             End Try
         End Using
     End Sub
