@@ -4,10 +4,8 @@
 # Build first: dotnet build 001_TotalAppHFSetup/src/TotalAppHFSetup.vbproj && dotnet build stubs/UpdateServer/UpdateServer.csproj
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
-# Windows time-zone ids resolve through TZDIR: the system zones plus "Venezuela Standard Time".
-export TZDIR="$(mktemp -d)"
-for z in /usr/share/zoneinfo/*; do ln -s "$z" "$TZDIR/"; done
-ln -s /usr/share/zoneinfo/America/Caracas "$TZDIR/Venezuela Standard Time"
+# Windows time-zone ids resolve through TZDIR.
+. stubs/tzdir.sh
 app="$(mktemp -d)"; files="$(mktemp -d)"
 cp -r 001_TotalAppHFSetup/src/bin/Debug/net48/. "$app/"
 echo "installed TotalAppHF.exe (placeholder)" > "$app/TotalAppHF.exe"; touch -d "2020-01-01" "$app/TotalAppHF.exe"

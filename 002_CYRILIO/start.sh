@@ -5,10 +5,8 @@
 # Build first: dotnet build 002_CYRILIO/src/App.vbproj
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
-# Windows time-zone ids resolve through TZDIR: the system zones plus "Venezuela Standard Time".
-export TZDIR="$(mktemp -d)"
-for z in /usr/share/zoneinfo/*; do ln -s "$z" "$TZDIR/"; done
-ln -s /usr/share/zoneinfo/America/Caracas "$TZDIR/Venezuela Standard Time"
+# Windows time-zone ids resolve through TZDIR.
+. stubs/tzdir.sh
 app="$(mktemp -d)"
 cp -r 002_CYRILIO/src/bin/Debug/net48/. "$app/"
 printf '[oledb]\r\n; Everything after this line is an OLE DB initstring\r\nProvider=SQLite;Data Source=erp.db\r\n' > "$app/CNXEvrara.UDL"

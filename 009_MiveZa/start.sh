@@ -10,10 +10,8 @@
 # Build first: dotnet build 009_MiveZa/src/MiveZa.vbproj
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
-# Windows time-zone ids resolve through TZDIR: the system zones plus "Venezuela Standard Time".
-export TZDIR="$(mktemp -d)"
-for z in /usr/share/zoneinfo/*; do ln -s "$z" "$TZDIR/"; done
-ln -s /usr/share/zoneinfo/America/Caracas "$TZDIR/Venezuela Standard Time"
+# Windows time-zone ids resolve through TZDIR.
+. stubs/tzdir.sh
 app="$1"
 if [ -z "$app" ]; then
   app="$(mktemp -d)"
