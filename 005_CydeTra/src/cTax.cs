@@ -24,5 +24,9 @@ namespace CydeTra
         public int EsReten { get; set; }
         public int EsPorct { get; set; }
         public int TipoIVA { get; set; }
+        /// <summary> The rate, the base and the line under the names 009's tax queries select (getSATAXVTA, getSATAXITF). </summary>
+        public decimal Porcentaje { get => MtoTax; set => MtoTax = value; }
+        public decimal BaseImpo { get => TGravable; set => TGravable = value; }
+        public int Renglon { get => NroLinea; set => NroLinea = value; }
     }
 }

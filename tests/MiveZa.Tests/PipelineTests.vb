@@ -103,7 +103,7 @@ Public Class PipelineTests
 
         Dim oTrans = Assert.Single(lSent).oTransERP
         Assert.False(lSent(0).oRespProv.EsError, lSent(0).oRespProv.ExceptionMensaje)
-        Assert.Equal({"IVA 8", "IVA 8"}, oTrans.lTAXES.Concat(oTrans.lItemsTax).Select(Function(t) $"{t.CodTaxs} {t.Monto:0.##}"))
+        Assert.Equal({"IVA 16 50 8", "IVA 16 50 8"}, oTrans.lTAXES.Concat(oTrans.lItemsTax).Select(Function(t) $"{t.CodTaxs} {t.MtoTax:0.##} {t.TGravable:0.##} {t.Monto:0.##}"))
         Dim sGravado As String = If(idGravado = 0, "7%N GRAVADO ¡", EmbeddedStrings.ReadString(idGravado))
         Assert.Matches($"\|{sDevice}\|SendCmd\|{Text.RegularExpressions.Regex.Escape(sGravado)}\d+PRODUCTO", File.ReadAllText(Path.Combine(_dir, "fpsim", "journal.txt")))
         Assert.NotEmpty(lSent(0).oRespProv.Numero)
