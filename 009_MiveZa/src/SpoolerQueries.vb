@@ -362,7 +362,6 @@ Public Class SpoolerQueries
 
     Public Shared Function putMigrarDatos(oAppFE As cAppFE) As Int32
         ConnectionString = $"UPDATE sassegval set CRECOR = {oAppFE.Fiscasl} where CRECOR    = {oAppFE.ElectronicInvoiceId}
-        GO
         UPDATE sassegval set REGISTRO = {oAppFE.Fiscasl} where REGISTRO = {oAppFE.ElectronicInvoiceId} "
         Return ConnectorPrimary.Ejecutar(ConnectionString)
     End Function
@@ -380,7 +379,7 @@ Public Class SpoolerQueries
         Next
         ConnectionString = $"BEGIN TRANSACTION [T1]
         DELETE FROM CLIENTAX WHERE CodClie = '{sCodClie}';
-        INSERT INTO CLIENTAX (CodClie, CodTaxs) VALUES {sValues};
+        INSERT INTO CLIENTAX (CodClie, CodTaxs) VALUES {sValues.TrimEnd(","c)};
         COMMIT TRANSACTION[T1]  "
         Return ConnectorPrimary.Ejecutar(ConnectionString)
     End Function
@@ -398,7 +397,7 @@ Public Class SpoolerQueries
         Next
         ConnectionString = $"BEGIN TRANSACTION [T1]
         DELETE FROM CLITIPTAX WHERE TipoCli = {iTipoCli};
-        INSERT INTO CLITIPTAX (TipoCli, CodTaxs) VALUES {sValues};
+        INSERT INTO CLITIPTAX (TipoCli, CodTaxs) VALUES {sValues.TrimEnd(","c)};
         COMMIT TRANSACTION[T1]  "
         Return ConnectorPrimary.Ejecutar(ConnectionString)
     End Function

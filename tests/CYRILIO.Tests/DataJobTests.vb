@@ -22,7 +22,7 @@ Public Class DataJobTests
         AppState.Port = "COM1"
         File.WriteAllText(Path.Combine(_dir, TalteRex.Conectar.ArchivoUDL), "[oledb]" & vbCrLf & "Provider=SQLite;Data Source=erp.db" & vbCrLf)
         SharedResources.Connection.Conexion(Path.Combine(_dir, TalteRex.Conectar.ArchivoUDL))
-        Assert.True(SharedResources.Connection.Ejecutar(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "erp_schema.sql"))))
+        Assert.True(SharedResources.Connection.Ejecutar(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "erp_schema.sql"))) >= 0)
         Assert.True(Database.LoadConnectionSettings())
         _closer.Start()
     End Sub
@@ -51,7 +51,7 @@ Public Class DataJobTests
 
     <Fact>
     Public Sub DatabaseStatementsGoToTheConnectorAndAFailureTakesTheProgramsErrorPath()
-        Assert.True(SharedResources.Connection.Ejecutar("INSERT INTO TALICT3 (Id, Descrip) VALUES (@Id, @Descrip)", "@Id", "7", "@Descrip", "EMPRESA"))
+        Assert.True(SharedResources.Connection.Ejecutar("INSERT INTO TALICT3 (Id, Descrip) VALUES (@Id, @Descrip)", "@Id", "7", "@Descrip", "EMPRESA") >= 0)
         Assert.Equal("EMPRESA", Database.QuerySingleObject(Of CYRILIO.LicenseType)("SELECT Id, Descrip FROM TALICT3").Descrip)
         Assert.Equal(1, Database.ExecuteCommand("DELETE FROM TALICT3", False))
         Assert.Empty(Database.QueryTable("SELECT Id FROM TALICT3", False).Rows)

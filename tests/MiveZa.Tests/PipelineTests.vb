@@ -29,7 +29,7 @@ Public Class PipelineTests
     End Sub
 
     Private Shared Function Sql(s As String) As Boolean
-        Return SharedServices.ConnectorPrimary.Ejecutar(s)
+        Return SharedServices.ConnectorPrimary.Ejecutar(s) >= 0
     End Function
 
     Private Shared Function Value(s As String) As Object

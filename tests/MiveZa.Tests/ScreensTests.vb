@@ -33,9 +33,9 @@ Public Class ScreensTests
         Environment.SetEnvironmentVariable("FPSIM_DIR", Path.Combine(_dir, "fpsim"))
         File.WriteAllText(Path.Combine(_dir, TalteRex.Conectar.ArchivoUDL), "[oledb]" & vbCrLf & "; Everything after this line is an OLE DB initstring" & vbCrLf & "Provider=SQLite;Data Source=erp.db;Initial Catalog=ERP" & vbCrLf)
         SharedServices.ConnectionParameters = SharedServices.ConnectorPrimary.Conexion(Path.Combine(_dir, TalteRex.Conectar.ArchivoUDL))
-        Assert.True(SharedServices.ConnectorPrimary.Ejecutar(File.ReadAllText(Path.Combine(Repo, "stubs", "ErpDatabase", "erp_schema.sql"))))
+        Assert.True(SharedServices.ConnectorPrimary.Ejecutar(File.ReadAllText(Path.Combine(Repo, "stubs", "ErpDatabase", "erp_schema.sql"))) >= 0)
         For Each s In sql
-            Assert.True(SharedServices.ConnectorPrimary.Ejecutar(s), s)
+            Assert.True(SharedServices.ConnectorPrimary.Ejecutar(s) >= 0, s)
         Next
         If config IsNot Nothing Then ConfigStore.SaveConfig(config)
     End Sub
@@ -325,8 +325,8 @@ Public Class ScreensTests
 
     ''' <summary>
     ''' The pending documents screen (FrmTransPendientes, opened by FrmPpal with its loaded config) lists the ERP's pending
-    ''' documents, not the printed one; the void of its row menu (offered for maker TF) reads the selected row and marks
-    ''' that document's application record (Apps) inactive.
+    ''' documents, not the printed one; the void of its row menu (offered for maker TF) reads the selected row, marks
+    ''' that document's application record (Apps) inactive and says so.
     ''' </summary>
     <Fact>
     Public Sub PendingScreenListsThePendingDocumentsAndVoidsTheSelectedOne()
@@ -341,7 +341,7 @@ Public Class ScreensTests
         Directory.CreateDirectory(FiscalGlobals.ErrorLogPath)
         Dim f As FrmTransPendientes = MyProject.Forms.FrmTransPendientes
         f.oaConfig = ConfigStore.LoadConfig()
-        Dim listed As String() = Nothing
+        Dim listed As String() = Nothing, toast As String = Nothing
         Using Watch(Of Form)(Nothing)
             ShowDialogAnd(f, Sub()
                                  listed = f.dgBus.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Numero").Value)).ToArray()
@@ -349,9 +349,11 @@ Public Class ScreensTests
                                  f.dgBus.ClearSelection()
                                  f.dgBus.Rows(1).Selected = True
                                  f.GetType().GetMethod("oMenuItemAnular_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Nothing, EventArgs.Empty})
+                                 toast = Toasts(f)
                              End Sub)
         End Using
         Assert.Equal({"100", "101"}, listed)
+        Assert.Equal("Anulacion realizada con exito", toast)
         Assert.Equal({"", "SERIAL_INACTIVO"}, SharedServices.ConnectorPrimary.Tabla("SELECT update03 FROM Apps ORDER BY nrounico").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()))
     End Sub
 End Class

@@ -91,7 +91,7 @@ Public Class SourcesTests
             "INSERT INTO DACABE (NroUnico, CodUsua, TipoFac, NumeroD, FechaE, CodClie, MtoTotal, Contado, CancelE, FechaRespDoc) VALUES
                (4, 'CAJA1', 'F', 'F4', '2026-12-13', 'C1', 1, 1, 1, '2026-12-13'), (5, 'CAJA1', 'F', 'F5', '2026-12-14', 'C1', 31.7, 31.7, 31.7, NULL);
              INSERT INTO DADETA VALUES (5, 'CAJA1', 1, 'A1', 'ARTICULO', 2, 10, 20, 'S', 0), (5, 'CAJA1', 2, 'A2', 'EXENTO', 1, 9.7, 9.7, '', 1);
-             INSERT INTO DACLIE VALUES ('C1', 'GOBIERNO', '8-1-2', 4, 'CALLE', 'CIUDAD', '555', 'g@x.pa');"))
+             INSERT INTO DACLIE VALUES ('C1', 'GOBIERNO', '8-1-2', 4, 'CALLE', 'CIUDAD', '555', 'g@x.pa');") >= 0)
         Dim baseDir = App.FiscalGlobals.BaseDirectory
         App.FiscalGlobals.BaseDirectory = _dir
         Try
@@ -171,7 +171,7 @@ Public Class SourcesTests
         File.WriteAllText(Path.Combine(_dir, TalteRex.Conectar.ArchivoUDL), "[oledb]" & vbCrLf & "Provider=SQLite;Data Source=erp.db" & vbCrLf)
         App.SharedServices.ConnectionParameters = App.SharedServices.ConnectorPrimary.Conexion(Path.Combine(_dir, TalteRex.Conectar.ArchivoUDL))
         Assert.True(App.SharedServices.ConnectorPrimary.Ejecutar(File.ReadAllText(Path.Combine(repo, "stubs", "ErpDatabase", "erp_schema.sql")) &
-            "INSERT INTO SAFACT (NroUnico, CodSucu, TipoFac, NumeroD) VALUES (1, '00001', 'FA', '41');"))
+            "INSERT INTO SAFACT (NroUnico, CodSucu, TipoFac, NumeroD) VALUES (1, '00001', 'FA', '41');") >= 0)
         File.WriteAllText(Path.Combine(_dir, "SAGE.UDL"), "[oledb]" & vbCrLf & "Provider=SQLite;Data Source=sage.db" & vbCrLf)
         Dim sage As New TalteRex.Conectar
         sage.Conexion(Path.Combine(_dir, "SAGE.UDL"))
@@ -184,7 +184,7 @@ Public Class SourcesTests
                (42, 1, 7, 'TORNILLO', 3, 10, -30, 0, 1, 0), (42, 2, 0, 'IVA', 0, 0, -4.5, 5, 2, 0), (43, 1, 0, 'PAGO', 0, 0, 34.5, 0, 1, 42);
              INSERT INTO Customers (CustomerRecordNumber, CustomerID, Customer_Bill_Name, CustomField1, CustomField2, CustomField3) VALUES (1, 'C001', 'CLIENTE SAGE SA', 'J', '12345678', '9');
              INSERT INTO LineItem (ItemRecordNumber, ItemID, CustomField4, StockingUM) VALUES (7, 'TOR-7', 'LOTE 9', 'UND');
-             INSERT INTO Employee VALUES (3, 'V01', 'VENDEDOR UNO');"))
+             INSERT INTO Employee VALUES (3, 'V01', 'VENDEDOR UNO');") >= 0)
         File.WriteAllText(Path.Combine(_dir, "odbc.ini"), $"[SAGE50]{vbLf}Driver=SQLite3{vbLf}Database={Path.Combine(_dir, "sage.db")}{vbLf}")
         Environment.SetEnvironmentVariable("ODBCINI", Path.Combine(_dir, "odbc.ini"))
         Dim baseDir = App.FiscalGlobals.BaseDirectory

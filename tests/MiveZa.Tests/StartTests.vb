@@ -27,8 +27,8 @@ Public Class StartTests
         File.WriteAllText(Path.Combine(dir, TalteRex.Conectar.ArchivoUDL), "[oledb]" & vbCrLf & "; Everything after this line is an OLE DB initstring" & vbCrLf & "Provider=SQLite;Data Source=erp.db;Initial Catalog=ERP" & vbCrLf)
         Dim cnx As New TalteRex.Conectar
         cnx.Conexion(Path.Combine(dir, TalteRex.Conectar.ArchivoUDL))
-        Assert.True(cnx.Ejecutar(File.ReadAllText(Path.Combine(Repo, "stubs", "ErpDatabase", "erp_schema.sql"))))
-        Assert.True(cnx.Ejecutar("INSERT INTO SACONF (CodSucu, Descrip, idVersion, idFiscal) VALUES ('EXEDFS', 'EMPRESA', 70000, 'J000000001')"))
+        Assert.True(cnx.Ejecutar(File.ReadAllText(Path.Combine(Repo, "stubs", "ErpDatabase", "erp_schema.sql"))) >= 0)
+        Assert.True(cnx.Ejecutar("INSERT INTO SACONF (CodSucu, Descrip, idVersion, idFiscal) VALUES ('EXEDFS', 'EMPRESA', 70000, 'J000000001')") >= 0)
         ' The saved config lives where FiscalGlobals.ProgramLogPath names it (a hidden-string path: its placeholder).
         If config IsNot Nothing Then File.WriteAllText(Path.Combine(dir, EmbeddedStrings.ReadString(335319)), config)
         Return dir

@@ -39,7 +39,7 @@ namespace TalteRex.Tests
             Assert.True(oCnx.Conectado);
             Assert.Equal(Conectar.SQLITE, oP.tipoDB);
             Assert.Equal(Path.Combine(sDir, "erp.db"), oP.server);
-            Assert.True(oCnx.Ejecutar(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "erp_schema.sql"))));
+            Assert.True(oCnx.Ejecutar(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "erp_schema.sql"))) >= 0);
             return oCnx;
         }
 
@@ -49,8 +49,9 @@ namespace TalteRex.Tests
             Conectar oCnx = ErpSQLite();
             Assert.True(oCnx.ExisteTabla("SAFACT"));
             Assert.False(oCnx.ExisteTabla("NOEXISTE"));
-            Assert.True(oCnx.Ejecutar("INSERT INTO SAFACT (NroUnico, CodSucu, TipoFac, NumeroD, Monto, FechaE, Notas1) VALUES (7, '00000', 'A', '0001', 12.5, '2024-03-05 10:00:00', 'n1')"));
-            Assert.False(oCnx.Ejecutar("INSERT INTO NOEXISTE VALUES (1)"));
+            Assert.Equal(1, oCnx.Ejecutar("INSERT INTO SAFACT (NroUnico, CodSucu, TipoFac, NumeroD, Monto, FechaE, Notas1) VALUES (7, '00000', 'A', '0001', 12.5, '2024-03-05 10:00:00', 'n0')"));
+            Assert.Equal(1, oCnx.Ejecutar("UPDATE SAFACT SET Notas1 = @Notas WHERE NroUnico = 7 OR NroUnico = 8", "@Notas", "n1"));
+            Assert.True(oCnx.Ejecutar("INSERT INTO NOEXISTE VALUES (1)") < 0);
 
             DataTable oTabla = oCnx.Tabla("SELECT NumeroD, Monto FROM SAFACT");
             Assert.Equal("0001", oTabla.Rows.Cast<DataRow>().Single()["NumeroD"]);

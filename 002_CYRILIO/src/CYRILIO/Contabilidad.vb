@@ -165,8 +165,8 @@ Public Class DataAccess
     ''' </summary>
     Private Shared Function ExecuteWithParameters(sql As String, values As Dictionary(Of String, Object)) As Integer
         Dim pairs As Object() = values.SelectMany(Function(kv) New Object() {kv.Key, kv.Value}).ToArray()
-        ' Conectar.Ejecutar(sql, name, value, ...) runs the statement with its parameters; 1 when done.
-        Return If(SharedResources.Connection.Ejecutar(sql, pairs), 1, 0)
+        ' Conectar.Ejecutar(sql, name, value, ...) runs the statement with its parameters: the rows it changed, -1 when it fails.
+        Return SharedResources.Connection.Ejecutar(sql, pairs)
     End Function
 End Class
 Public Class cTransacionesLibrosAgrupadas

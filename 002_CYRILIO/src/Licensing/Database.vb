@@ -49,12 +49,12 @@ Module Database
     End Function
 
     ''' <summary>
-    ''' Runs a statement on Conectar; a failure is raised as in ConectarTable. Conectar does not count the
-    ''' rows a statement changes: 1 stands for done.
+    ''' Runs a statement on Conectar: the rows it changed; a failure (negative) is raised as in ConectarTable.
     ''' </summary>
     Private Function ConectarExecute(ByVal query As String) As Integer
-        If Not SharedResources.Connection.Ejecutar(query) Then Throw New DataException(query)
-        Return 1
+        Dim affected As Integer = SharedResources.Connection.Ejecutar(query)
+        If affected < 0 Then Throw New DataException(query)
+        Return affected
     End Function
 
     Public Function VerifyDatabase(Optional reload As Boolean = False) As Boolean
@@ -377,7 +377,7 @@ Module Database
     Public Function TryRunStatement(ByVal objectName As String, ByVal fileName As String, Optional ByVal writeMode As Boolean = True) As Boolean
         Try
             Dim affected As Integer : Dim statement As String = If(writeMode, String.Format(StringTable.GetString(8478), objectName, fileName), String.Format(StringTable.GetString(8365), objectName, fileName))
-            If OnConectar Then Return ConectarExecute(statement) > 0
+            If OnConectar Then Return ConectarExecute(statement) >= 0
             _command = New System.Data.OleDb.OleDbCommand(statement, Connection) With {.CommandTimeout = 6000}
             affected = _command.ExecuteNonQuery()
             Return True
@@ -456,7 +456,7 @@ Module Database
     Public Function TryDropTable(ByVal tableName As String) As Boolean
         Try
             Dim affected As Integer
-            If OnConectar Then Return ConectarExecute(StringTable.GetString(10214) & tableName & StringTable.GetString(10265)) > 0
+            If OnConectar Then Return ConectarExecute(StringTable.GetString(10214) & tableName & StringTable.GetString(10265)) >= 0
             _command = New System.Data.OleDb.OleDbCommand(StringTable.GetString(10214) & tableName & StringTable.GetString(10265), Connection) With {.CommandTimeout = 6000}
             affected = _command.ExecuteNonQuery()
             Return True

@@ -140,23 +140,25 @@ namespace TalteRex
         #endregion
 
         #region Consultas
-        /// <summary> Runs a statement (or batch); false when it fails. </summary>
-        public bool Ejecutar(string sSql) => Ejecutar(sSql, new object[0]);
+        /// <summary> Runs a statement (or batch): the rows it changed; -1 when it fails. </summary>
+        public int Ejecutar(string sSql) => Ejecutar(sSql, new object[0]);
 
-        /// <summary> Runs a statement with its values as parameters (name, value, name, value...); false when it fails. </summary>
-        public bool Ejecutar(string sSql, params object[] aParams)
+        /// <summary>
+        /// Runs a statement with its values as parameters (name, value, name, value...): the rows it changed
+        /// (0 for statements the server counts no rows of, which SQL Server answers with -1); -1 when it fails.
+        /// </summary>
+        public int Ejecutar(string sSql, params object[] aParams)
         {
             try
             {
                 using (DbConnection oCnx = Abrir())
                 using (DbCommand oCmd = Comando(oCnx, sSql, null, aParams))
-                    oCmd.ExecuteNonQuery();
-                return true;
+                    return Math.Max(oCmd.ExecuteNonQuery(), 0);
             }
             catch (Exception ex)
             {
                 oLog.TXTLogJson($"Conectar.Ejecutar: {ex.Message} SQL: {sSql}");
-                return false;
+                return -1;
             }
         }
 
@@ -287,8 +289,8 @@ namespace TalteRex
         {
             string sObjeto = "[" + sNombre.Replace("]", "]]") + "]";
             return EsSQLite
-                ? Ejecutar($"DROP {sClase} IF EXISTS {sObjeto}")
-                : Ejecutar($"IF OBJECT_ID(@Nombre, '{sTipo}') IS NOT NULL DROP {sClase} {sObjeto}", "@Nombre", sNombre);
+                ? Ejecutar($"DROP {sClase} IF EXISTS {sObjeto}") >= 0
+                : Ejecutar($"IF OBJECT_ID(@Nombre, '{sTipo}') IS NOT NULL DROP {sClase} {sObjeto}", "@Nombre", sNombre) >= 0;
         }
 
         /// <summary>
@@ -375,9 +377,9 @@ namespace TalteRex
         /// <summary> Stores the program's version with today's date. </summary>
         public bool putVersionPrograma(cDatosPrograma oProg)
         {
-            return Ejecutar("DELETE FROM TAVERSIONPROG WHERE IdPrograma = @Id", "@Id", oProg.ID_Programa)
+            return Ejecutar("DELETE FROM TAVERSIONPROG WHERE IdPrograma = @Id", "@Id", oProg.ID_Programa) >= 0
                 && Ejecutar("INSERT INTO TAVERSIONPROG (IdPrograma, Version, FechaUp) VALUES (@Id, @Version, @Fecha)",
-                    "@Id", oProg.ID_Programa, "@Version", Convert.ToInt32(Convert.ToDouble(oProg.Version)), "@Fecha", DateTime.Now);
+                    "@Id", oProg.ID_Programa, "@Version", Convert.ToInt32(Convert.ToDouble(oProg.Version)), "@Fecha", DateTime.Now) > 0;
         }
 
         /// <summary> "Name version (stored version of date)" for the title bars. </summary>
@@ -395,11 +397,11 @@ namespace TalteRex
         /// </summary>
         public bool putRBDiccionario(string sTabla, string sAlias, bool bCampos)
         {
-            bool bOk = Ejecutar("DELETE FROM rbTable WHERE TableName = @Tabla", "@Tabla", sTabla)
-                && Ejecutar("INSERT INTO rbTable (TableName, TableAlias) VALUES (@Tabla, @Alias)", "@Tabla", sTabla, "@Alias", sAlias);
+            bool bOk = Ejecutar("DELETE FROM rbTable WHERE TableName = @Tabla", "@Tabla", sTabla) >= 0
+                && Ejecutar("INSERT INTO rbTable (TableName, TableAlias) VALUES (@Tabla, @Alias)", "@Tabla", sTabla, "@Alias", sAlias) > 0;
             if (bOk && bCampos)
                 foreach (DataColumn c in Tabla($"SELECT * FROM [{sTabla.Replace("]", "]]")}] WHERE 1 = 0").Columns)
-                    bOk &= Ejecutar("INSERT INTO rbField (TableName, FieldName, FieldAlias) VALUES (@Tabla, @Campo, @Campo)", "@Tabla", sTabla, "@Campo", c.ColumnName);
+                    bOk &= Ejecutar("INSERT INTO rbField (TableName, FieldName, FieldAlias) VALUES (@Tabla, @Campo, @Campo)", "@Tabla", sTabla, "@Campo", c.ColumnName) > 0;
             return bOk;
         }
 
