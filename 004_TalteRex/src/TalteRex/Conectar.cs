@@ -288,9 +288,9 @@ namespace TalteRex
         bool Eliminar(string sClase, string sTipo, string sNombre)
         {
             string sObjeto = "[" + sNombre.Replace("]", "]]") + "]";
-            return EsSQLite
-                ? Ejecutar($"DROP {sClase} IF EXISTS {sObjeto}") >= 0
-                : Ejecutar($"IF OBJECT_ID(@Nombre, '{sTipo}') IS NOT NULL DROP {sClase} {sObjeto}", "@Nombre", sNombre) >= 0;
+            return (EsSQLite
+                ? Ejecutar($"DROP {sClase} IF EXISTS {sObjeto}")
+                : Ejecutar($"IF OBJECT_ID(@Nombre, '{sTipo}') IS NOT NULL DROP {sClase} {sObjeto}", "@Nombre", sNombre)) >= 0;
         }
 
         /// <summary>
