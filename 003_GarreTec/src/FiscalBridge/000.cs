@@ -464,8 +464,9 @@ namespace FiscalBridge
                     impuestoBUSD = ((tGravableBUSD > decimal.Zero) ? (ivaB.MtoTax * tGravableBUSD / new decimal(100)) : decimal.Zero);
                     tGravableCUSD /= factor;
                     impuestoCUSD = ((tGravableCUSD > decimal.Zero) ? (ivaC.MtoTax * tGravableCUSD / new decimal(100)) : decimal.Zero);
-                    // Unlike the other dollar bases, tGravableIGTFUSD keeps the value copied from
-                    // the transaction, and the 3 percent levy is taken on that value.
+                    tGravableIGTFUSD /= factor;
+                    // Like the other dollar bases, tGravableIGTFUSD is divided by the factor, and
+                    // the 3 percent levy is taken on that value.
                     mtoIGTFUSD = ((tGravableIGTFUSD > decimal.Zero) ? (new decimal(3) * tGravableIGTFUSD / new decimal(100)) : decimal.Zero);
                     mtoTotalUSD = tExentoUSD + tGravableAUSD + impuestoAUSD + tGravableBUSD + impuestoBUSD + tGravableCUSD + impuestoCUSD + mtoIGTFUSD;
                 }
