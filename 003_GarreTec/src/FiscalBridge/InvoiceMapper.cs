@@ -236,7 +236,7 @@ namespace FiscalBridge
                 alicuotaImp = tax.MtoTax.stDO(),
                 baseImponibleImp = (tax.TGravable * exchangeRate).stDO(),
                 valorTotalImp = (tax.TGravable * exchangeRate * tax.MtoTax / 100).stDO()
-            }).ToList();
+            }).ToList() ?? new List<TFVeImpD.cImpuestossubtotal>();
 
             // Solo para el exonerado
             if (trans.TExento > 0)
