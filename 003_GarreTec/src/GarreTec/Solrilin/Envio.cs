@@ -12,8 +12,8 @@ namespace GarreTec.Solrilin
 
 {
     /// <summary>
-    /// oFactElec and objUser are static and shared by every call. The login token is kept for the
-    /// life of the process.
+    /// oFactElec and objUser are static and shared by every call. The login token is kept until
+    /// the service rejects it.
     /// </summary>
     public static class Envio
     {
@@ -95,6 +95,12 @@ namespace GarreTec.Solrilin
             
             var dStart = DateTime.Now;
             var oRES = putPeticion("putInvoice", objProv, objConfig, Token);
+            if (oRES.StatusCode == HttpStatusCode.Unauthorized.ToString())
+            {
+                objUser = getUser(oTF);
+                Token = objUser.accessToken;
+                oRES = putPeticion("putInvoice", objProv, objConfig, Token);
+            }
             objRPT.WSRespuestaOri = oRES.Content;
             
             var obj = oRES.Content.toObj<cRespEnviar>();
