@@ -78,10 +78,10 @@ namespace GarreTec.TFVeImpD
         private static cRespWSAutenticacion GetAuthentication(cCydeTra oTF)
         {
             ElectronicInvoiceCredentials _oTransFDEmisor = ElectronicInvoiceCredentials.FromConfig(oTF);
-            // The cached token is reused only if it is non-empty, its expiracion is no more than
-            // ten minutes before now, and the stored user and password match the current config.
+            // The cached token is reused only if it is non-empty, its expiracion is more than
+            // ten minutes after now, and the stored user and password match the current config.
             // Changing the credentials forces a new login.
-            if (!string.IsNullOrWhiteSpace(oResAuth?.token) && oResAuth.expiracion >= DateTime.Now.AddMinutes(-10) && oResAuth?.usuario == _oTransFDEmisor.usuario && oResAuth?.clave == _oTransFDEmisor.clave)
+            if (!string.IsNullOrWhiteSpace(oResAuth?.token) && oResAuth.expiracion > DateTime.Now.AddMinutes(10) && oResAuth?.usuario == _oTransFDEmisor.usuario && oResAuth?.clave == _oTransFDEmisor.clave)
             {
                 return oResAuth;
             }
@@ -93,6 +93,10 @@ namespace GarreTec.TFVeImpD
                 ""
                 );
             var response = respAuth.Content.toObj<cRespWSAutenticacion>();
+            if (response == null)
+            {
+                response = new cRespWSAutenticacion { mensaje = respAuth.StatusDescription };
+            }
             // The credentials are kept on the result so that the next call can compare them with
             // the config.
             response.usuario = _oTransFDCredenciales.usuario;
@@ -114,7 +118,7 @@ namespace GarreTec.TFVeImpD
                     oResAuth = GetAuthentication(oTF);
                     if (oResAuth == null || string.IsNullOrWhiteSpace(oResAuth.token))
                     {
-                        oRP.WSRespuesta = "ERROR: Autenticación falló: " + ((oTF.oConfig.oFactElec.Testeo) ? "TEST" : "PROD") + " - " + oResAuth.mensaje;
+                        oRP.WSRespuesta = "ERROR: Autenticación falló: " + ((oTF.oConfig.oFactElec.Testeo) ? "TEST" : "PROD") + " - " + oResAuth?.mensaje;
                         return oRP;
                     }
                     // PREPARAR OBJ
@@ -151,7 +155,7 @@ namespace GarreTec.TFVeImpD
                     var _rfe = oResFiscal.Content.toObj<cRespWS>();
                     // The TimeSpan's .Seconds is only the seconds component (0–59). For example,
                     // an elapsed time of 75 s prints 15.
-                    Debug.WriteLine(String.Format("codigo_fe: {0} - {1} - {2} - {3}", _rfe.resultado?.numeroControl, _dt, DateTime.Now, (DateTime.Now - _dt).Seconds));
+                    Debug.WriteLine(String.Format("codigo_fe: {0} - {1} - {2} - {3}", _rfe?.resultado?.numeroControl, _dt, DateTime.Now, (DateTime.Now - _dt).Seconds));
                     // Success needs HTTP 200 and a body codigo of either "201" or "202".
                     if (oResFiscal.StatusCode == "200" & (_rfe?.codigo == "201" || _rfe?.codigo == "202"))
                     {
@@ -181,7 +185,7 @@ namespace GarreTec.TFVeImpD
                         if (oRepFiscal.StatusCode == "200")
                         {
                             var _oResRep = oRepFiscal.Content.toObj<FileResponse>();
-                            if (_oResRep.codigo == "201")
+                            if (_oResRep?.codigo == "201")
                             {
                                 oRP.TransBase64Bytes = _oResRep.archivo;
                             }
@@ -192,13 +196,13 @@ namespace GarreTec.TFVeImpD
                         //RESPUESTA CON FALLA
                         oRP.EsError = true;
                         String _sResponseValidaciones = "";
-                        if (_rfe.validaciones != null)
+                        if (_rfe?.validaciones != null)
                         {
                             // Validations are joined with "<br>" so the message displays as HTML
                             // lines.
                             _sResponseValidaciones = String.Join("<br>", _rfe.validaciones?.ToArray());
                         }
-                        oRP.WSRespuesta = _rfe.mensaje + "<br>" + _sResponseValidaciones;
+                        oRP.WSRespuesta = (_rfe?.mensaje ?? oResFiscal.StatusDescription) + "<br>" + _sResponseValidaciones;
                     }
                     break;
                 default:
