@@ -46,55 +46,62 @@ namespace TalteRex.Excel
             var wb = new XLWorkbook();
             // When the file already exists it is reopened so other sheets are kept; only a sheet
             // with the same name as the table is replaced.
-            if(File.Exists(sExcelName))
+            try
             {
-                wb = new XLWorkbook(sExcelName);
-                // Worksheets.Add fails on a duplicate sheet name, so an existing sheet named after
-                // TableName is deleted first.
-                if (wb.Worksheets.Where(sh => sh.Name == sTBVenta.TableName).Count() > 0)
+                if(File.Exists(sExcelName))
                 {
-                    wb.Worksheets.Delete(sTBVenta.TableName);
+                    wb = new XLWorkbook(sExcelName);
+                    // Worksheets.Add fails on a duplicate sheet name, so an existing sheet named after
+                    // TableName is deleted first.
+                    if (wb.Worksheets.Where(sh => sh.Name == sTBVenta.TableName).Count() > 0)
+                    {
+                        wb.Worksheets.Delete(sTBVenta.TableName);
+                    }
+                }
+
+                var ws = wb.Worksheets.Add(sTBVenta);
+                // Add(DataTable) inserts the data as an Excel table with a filter row; that filter is
+                // switched off here.
+                ws.Tables.FirstOrDefault().ShowAutoFilter = false;
+                int iGloColumns = 0;
+                while(iGloColumns < sTBVenta.Columns.Count)
+                {
+                    // Column indexes are 0-based in the DataTable but letters start at A for column 1,
+                    // hence the +1.
+                    string col = _NombreColumna((iGloColumns + 1));
+
+                    // Formats are chosen by the CLR type name; any other type (string, bool, etc.)
+                    // keeps the default style and width.
+                    switch (sTBVenta.Columns[iGloColumns].DataType.Name)
+                    {
+                        case "Decimal":
+                        case "Double":
+                            ws.Columns(col).Style.NumberFormat.Format = "#,##0.00";
+                            ws.Column(col).Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Right;
+                            var col3 = ws.Columns(col).AdjustToContents();
+                            break;
+                        case "Int64":
+                        case "Int32":
+                            // Integer columns use the same two-decimal pattern as Decimal and Double,
+                            // so 1200 is shown as 1,200.00.
+                            ws.Columns(col).Style.NumberFormat.Format = "#,##0.00";
+                            ws.Column(col).Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Right;
+                            var col1 = ws.Columns(col).AdjustToContents();
+                            break;
+                        case "DateTime":
+                            // Dates are displayed day-first, e.g. 2024-03-05 appears as 05/03/2024.
+                            ws.Columns(col).Style.NumberFormat.Format = "dd/MM/yyyy";
+                            ws.Column(col).Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Right;
+                            var col2 = ws.Columns(col).AdjustToContents();
+                            break;
+
+                    }
+                    iGloColumns += 1;
                 }
             }
-
-            var ws = wb.Worksheets.Add(sTBVenta);
-            // Add(DataTable) inserts the data as an Excel table with a filter row; that filter is
-            // switched off here.
-            ws.Tables.FirstOrDefault().ShowAutoFilter = false;
-            int iGloColumns = 0;
-            while(iGloColumns < sTBVenta.Columns.Count)
+            catch (Exception ex)
             {
-                // Column indexes are 0-based in the DataTable but letters start at A for column 1,
-                // hence the +1.
-                string col = _NombreColumna((iGloColumns + 1));
-
-                // Formats are chosen by the CLR type name; any other type (string, bool, etc.)
-                // keeps the default style and width.
-                switch (sTBVenta.Columns[iGloColumns].DataType.Name)
-                {
-                    case "Decimal":
-                    case "Double":
-                        ws.Columns(col).Style.NumberFormat.Format = "#,##0.00";
-                        ws.Column(col).Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Right;
-                        var col3 = ws.Columns(col).AdjustToContents();
-                        break;
-                    case "Int64":
-                    case "Int32":
-                        // Integer columns use the same two-decimal pattern as Decimal and Double,
-                        // so 1200 is shown as 1,200.00.
-                        ws.Columns(col).Style.NumberFormat.Format = "#,##0.00";
-                        ws.Column(col).Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Right;
-                        var col1 = ws.Columns(col).AdjustToContents();
-                        break;
-                    case "DateTime":
-                        // Dates are displayed day-first, e.g. 2024-03-05 appears as 05/03/2024.
-                        ws.Columns(col).Style.NumberFormat.Format = "dd/MM/yyyy";
-                        ws.Column(col).Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Right;
-                        var col2 = ws.Columns(col).AdjustToContents();
-                        break;
-
-                }
-                iGloColumns += 1;
+                return Tuple.Create(true, ex.Message);
             }
             try
             {
@@ -259,7 +266,7 @@ namespace TalteRex.Excel
             DataTable sTab = new DataTable();
             try
             {
-                string sAMPDS = $"Provider=Microsoft.ACE.OLEDB.12.0;Data Source={RutaExcel}";
+                string sAMPDS = $"Provider=Microsoft.ACE.OLEDB.12.0;Data Source={RutaExcel};Extended Properties='Excel 12.0;HDR=YES'";
                 string sHoja = (Hoja ?? "").Replace("]", "");
                 string sTop = iTop <= 0 ? "" :  $"Top {iTop}";
                 string sSQL = $"SELECT {sTop} * FROM [{sHoja}$]";
@@ -318,8 +325,8 @@ namespace TalteRex.Excel
             }
             catch (Exception ex)
             {
-                // This check matches the provider's English error text; with any other wording
-                // only the empty table is returned and no message is shown.
+                // This check matches the provider's English error text; any other error is shown
+                // as a plain message before the empty table is returned.
                 if (ex.Message.Contains("External table is not in the expected format"))
                 {
                     DialogResult result= MessageBox.Show("External table is not in the expected format" + Environment.NewLine + "¿Abrir el archivo excel?",
@@ -338,6 +345,10 @@ namespace TalteRex.Excel
                     {
                         result = MessageBox.Show(ex.Message, "TalteRex: Error al cargar Datos...", MessageBoxButtons.OK);
                     }
+                }
+                else
+                {
+                    MessageBox.Show(ex.Message, "TalteRex: Error al cargar Datos...", MessageBoxButtons.OK);
                 }
                 return new DataTable("NoTablas");
             }
