@@ -189,15 +189,14 @@ namespace TalteRex.Extensiones
 
         public static decimal dIsNullValue(this decimal dValor)
         {
-            return dValor != decimal.Zero ? decimal.Zero : decimal.Zero;
+            return dValor != decimal.Zero ? dValor : decimal.Zero;
         }
 
         public static long iIsNullValue(this object dValor)
         {
 
-            // Throws unless ToString() of the value is an integer text; DBNull gives an empty
-            // string and fails.
-            return dValor != null ? long.Parse(dValor.ToString()) : 0;
+            // Throws unless ToString() of the value is an integer text; null and DBNull give 0.
+            return dValor != null && !(dValor is DBNull) ? long.Parse(dValor.ToString()) : 0;
         }
 
         /// <summary>
@@ -282,7 +281,7 @@ namespace TalteRex.Extensiones
         /// Validad si en listado es nulo o vacio retorna un nulo
         /// </summary>
         public static IEnumerable<T> IsNullOrEmpty<T>(this IEnumerable<T> oList)
-            => oList.Count() > 0 ? oList : null;
+            => oList != null && oList.Count() > 0 ? oList : null;
 
 
 
