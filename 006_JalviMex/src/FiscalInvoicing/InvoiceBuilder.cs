@@ -18,8 +18,7 @@ namespace FiscalInvoicing
         private static Customer BuildCustomer(cTransERP transaction)
         {
             Customer customer = new Customer();
-            // Any failure while reading client data is only printed, and the partly filled
-            // customer is still returned.
+            // Any failure while reading client data is printed and then passed on to the caller.
             try
             {
                 int? noDigit = null;
@@ -47,6 +46,7 @@ namespace FiscalInvoicing
             catch (Exception e)
             {
                 Debug.Print(e.Message);
+                throw;
             }
             return customer;
         }
