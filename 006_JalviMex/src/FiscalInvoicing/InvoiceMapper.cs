@@ -107,7 +107,7 @@ namespace FiscalInvoicing
                     taxable_amount = null;
                     percent = null;
                     tax_amount = new decimal?(item2.Monto);
-                    base_unit_measure = new decimal?(item2.MtoTax);
+                    base_unit_measure = new decimal?(item2.MtoTax != 0m ? item2.Monto / item2.MtoTax : 0m);
                     per_unit_amount = new decimal?(item2.MtoTax);
                 }
 
