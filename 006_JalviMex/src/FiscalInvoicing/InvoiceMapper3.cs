@@ -165,7 +165,7 @@ namespace FiscalInvoicing
             {
                 codigo = "03",
                 descripcion = "Servicios",
-                indicador = "0",
+                indicador = "true",
                 monto = Doc.Fletes.stDO(),
                 montoBase = Doc.MontoItems.stDO(),
                 porcentaje = (Doc.Fletes * 100 / Doc.MontoItems).stDO(),
@@ -677,7 +677,7 @@ namespace FiscalInvoicing
                     vDetalle.codigoTipoPrecio = "06";
                     vDetalle.cantidadPorEmpaque = "0";
                     vDetalle.cantidadReal = "0.00";
-                    vDetalle.muestraGratis = "0";
+                    vDetalle.muestraGratis = "true";
                     vDetalle.precioReferencia = "0.00";
                     vDetalle.precioVentaUnitario = "0.00";
                     vDetalle.precioTotal = "0";
@@ -693,8 +693,8 @@ namespace FiscalInvoicing
         }
 
         /// <summary>
-        /// Any exception while building the client is written to the console and an empty client is
-        /// returned, so the invoice is still built.
+        /// Any exception while building the client is written to the console and rethrown, so no
+        /// invoice is built without a client.
         /// </summary>
         static Cliente GetCliente(cTransERP Doc)
         {
@@ -815,7 +815,7 @@ namespace FiscalInvoicing
             catch (Exception ex)
             {
                 Console.WriteLine(ex);
-                return new Cliente();
+                throw;
             }
         }
     }
