@@ -98,6 +98,7 @@ namespace JalviMex.Propio
                     break;
                 case 5:
                     sUriFacCred = "debit-note";
+                    sTipoDoc = "ND";
                     break;
             }
 
