@@ -126,10 +126,10 @@ namespace A
             cDGen.iTipoTranVenta = c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(610);
             cDGen.gEmis = GetEmis(oCydeTra);
             cDGen.gDatRec = GetDatRec(oCydeTra);
-            // Unlike the iDoc choice above, this reads HaciendaRespuesta.Length with no null
-            // check, so a reference whose HaciendaRespuesta is null throws here. The
+            // Like the iDoc choice above, this treats a null HaciendaRespuesta as empty, so such
+            // a reference gets no gDFRef. The
             // non-short-circuit & also evaluates the TipoFac comparison every time.
-            cDGen.gDFRef = ((trans.TipoFac == c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(3263)) & (trans.oReferencia != null && trans.oReferencia.HaciendaRespuesta.Length > 0)) ? GetDFRef(trans) : null;
+            cDGen.gDFRef = ((trans.TipoFac == c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(3263)) & (trans.oReferencia != null && !string.IsNullOrEmpty(trans.oReferencia.HaciendaRespuesta))) ? GetDFRef(trans) : null;
             // Export data is attached only when the document type chosen above is the one set for
             // the class tested first in the first TipoFac branch; every other document has no
             // gFExp.
