@@ -15,6 +15,8 @@ namespace PellaRa.DigiFact
         private static readonly string CSP_DIGIFACT_BASE_URI_TEST = System.Configuration.ConfigurationManager.AppSettings["PellaRa.DigiFact.BASE_URI_TEST"] ?? "https://test.api.example/";
         private static readonly string CSP_DIGIFACT_BASE_URI_PRO = System.Configuration.ConfigurationManager.AppSettings["PellaRa.DigiFact.BASE_URI_PRO"] ?? "https://api.example/";
         private static cToken oToken = new cToken();
+        private static string sTokenCredencial;
+        private static readonly object oLockEnvio = new object();
 
         /// <summary>
         /// Obtiene la respuesta de la peticion del WebService de DigiFact segun el SP
@@ -111,10 +113,15 @@ namespace PellaRa.DigiFact
             // back.
             if (bValidar && sClave == CSP_CLAVE)
             {
-                //Hacer a cEnvioDoc -> cTransFel "Es un adaptador de transacciones"
-                cTransFEL oTransaccionEnviarFEL = DigiFactTranslator.cCydeTraToInterfaceFEL(oTF);
-                //Enviar cEnvioDoc por Ws
-                return EnviarWS(oTF, oTransaccionEnviarFEL);
+                // One send at a time: the translator's issuer, the credential and the token are
+                // static and shared by every call.
+                lock (oLockEnvio)
+                {
+                    //Hacer a cEnvioDoc -> cTransFel "Es un adaptador de transacciones"
+                    cTransFEL oTransaccionEnviarFEL = DigiFactTranslator.cCydeTraToInterfaceFEL(oTF);
+                    //Enviar cEnvioDoc por Ws
+                    return EnviarWS(oTF, oTransaccionEnviarFEL);
+                }
 
             }
             else
@@ -153,10 +160,15 @@ namespace PellaRa.DigiFact
             var sRespValida = "";
             try
             {
-                // The token is kept in a static field across calls and is requested only when none
-                // is held. A failed login leaves Token null, so the next call tries again.
-                if (oToken?.Token == null)
+                // The token is kept in a static field across calls and is requested when none is
+                // held or when it belongs to another credential. A failed login leaves Token null,
+                // so the next call tries again.
+                var sCredencialActual = credencialDigiFact.TaxID + "|" + credencialDigiFact.USERNAME;
+                if (oToken?.Token == null || sTokenCredencial != sCredencialActual)
+                {
                     oToken = getToken(oTF);
+                    sTokenCredencial = sCredencialActual;
+                }
                 SYRERA.cRespREST oResponse = oResponseWS(CSP_DIGIFACT_ENVIAR_DOCUMENTO, oDocEnvio, oTF, oToken?.Token);
                 oRespProv.WSRespuestaOri = oResponse.Content;
                 // The cleaned body is saved in sRespValida before parsing, so the catch block can
