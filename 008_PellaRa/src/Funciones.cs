@@ -18,9 +18,9 @@ namespace PellaRa
             var oTransERP = oCydeTra.oTransERP;
             var oConfig = oCydeTra.oConfig;
             var text = "1";
-            // Destination is domestic ("1") only for class "FE". Every other class, including
-            // blanks, is treated as foreign ("2").
-            var text2 = ((oTransERP.oClient.Clase != "FE") ? "2" : "1");
+            // Destination is foreign ("2") only for export class "EX". Every other class, including
+            // blanks, is treated as domestic ("1").
+            var text2 = ((oTransERP.oClient.Clase == "EX") ? "2" : "1");
             switch (oTransERP.TipoFac)
             {
                 case "FA":
