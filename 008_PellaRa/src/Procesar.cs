@@ -68,11 +68,11 @@ namespace PellaRa
                     {
                         case "E":
                             strTipoReceptor = "03";
-                            // Same "country:address" layout that getReceptor parses, but without
-                            // the ';' split, so dest_country can keep a ";..." suffix that the
-                            // receptor country drops.
+                            // Same "country;...:address" layout that getReceptor parses, with
+                            // the ';' split, so dest_country drops the ";..." suffix just as the
+                            // receptor country does.
                             string[] arrClie = cFactura.oClient.DirecCompleta.Split(':');
-                            oCodPais = arrClie.Length == 0 ? "PA" : arrClie[0];
+                            oCodPais = arrClie.Length == 0 ? "PA" : arrClie[0].Split(';')[0];
                             oInfoExport = getInfoExport(cFactura);
                             break;
                         case "F":
