@@ -165,6 +165,8 @@ namespace App.Extensions
 		/// <param name="Storedproc">Testo del comando da eseguire</param>
 		public IDataReader ExecuteReader(string commandText, CommandType commandType)
 		{
+			Error																= 0;
+			Exception															= null;
 			try
 			{
 				dbCommand					= DbFactory.CreateCommand(dbLevel);
@@ -203,6 +205,8 @@ namespace App.Extensions
 		public int ExecuteNonQuery(CommandType commandType, string commandText)
 		{
 			int												result				= 0;	
+			Error																= 0;
+			Exception															= null;
 			
 			try
 			{
@@ -241,6 +245,8 @@ namespace App.Extensions
 		{
 			object											result				= null;
 
+			Error																= 0;
+			Exception															= null;
 			try
 			{
 				dbCommand = DbFactory.CreateCommand(dbLevel);
@@ -279,6 +285,8 @@ namespace App.Extensions
 		{
 			DataSet											result				= new DataSet();
 
+			Error																= 0;
+			Exception															= null;
 			try
 			{
 				dbCommand = DbFactory.CreateCommand(dbLevel);
@@ -319,6 +327,8 @@ namespace App.Extensions
 			List<T>											result				= new List<T>();
 			DataSet											dataSet				= new DataSet();
 
+			Error																= 0;
+			Exception															= null;
 			try
 			{
 				dbCommand = DbFactory.CreateCommand(dbLevel);
@@ -372,6 +382,8 @@ namespace App.Extensions
 			result											= null;
 			DataSet											dataSet				= new DataSet();
 
+			Error																= 0;
+			Exception															= null;
 			try
 			{
 				dbCommand = DbFactory.CreateCommand(dbLevel);
