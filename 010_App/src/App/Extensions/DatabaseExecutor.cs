@@ -373,7 +373,7 @@ namespace App.Extensions
                     TBase_Conecta_DAL.SetIsolationLevel(EmbeddedDataReader.ReadInt32(8298));
                     try
                     {
-                        Retorno = TBase_Conecta_DAL.ExecuteNonQuery((CommandType)EmbeddedDataReader.ReadInt32(8302), pComamndText);
+                        Retorno = Convert.ToInt32(TBase_Conecta_DAL.ExecuteScalar((CommandType)EmbeddedDataReader.ReadInt32(8302), pComamndText));
 
                         if ((uint)TBase_Conecta_DAL.Error > (uint)EmbeddedDataReader.ReadInt32(8306))
                         {
@@ -423,6 +423,15 @@ namespace App.Extensions
                 {
                     Retorno = EmbeddedDataReader.ReadInt32(8334) != 0;
                     SetErrorMsgRetorno(TBase_Conecta_DAL.Error, EmbeddedStringReader.ReadString(30360) + TBase_Conecta_DAL.Exception);
+                }
+                else
+                {
+                    TBase_Conecta_DAL.ExecuteNonQuery(CommandType.Text, pComamndText);
+                    if ((uint)TBase_Conecta_DAL.Error > (uint)EmbeddedDataReader.ReadInt32(8330))
+                    {
+                        Retorno = EmbeddedDataReader.ReadInt32(8334) != 0;
+                        SetErrorMsgRetorno(TBase_Conecta_DAL.Error, TBase_Conecta_DAL.Exception);
+                    }
                 }
             }
             catch (Exception ex)
