@@ -15,7 +15,7 @@ namespace App.Extensions
             if (source == null)
                 throw ExceptionFactory.ArgumentNullError(nameof(source));
 
-            long? value = 0;
+            long? value = null;
             using (IEnumerator<long?> e = source.GetEnumerator())
             {
                 // Skips leading nulls so the running minimum starts at the first real value. Once
@@ -56,7 +56,7 @@ namespace App.Extensions
             if (source == null)
                 throw ExceptionFactory.ArgumentNullError(nameof(source));
 
-            float? value = 0.0f;
+            float? value = null;
             using (IEnumerator<float?> e = source.GetEnumerator())
             {
                 while (true)
@@ -92,7 +92,7 @@ namespace App.Extensions
             if (source == null)
                 throw ExceptionFactory.ArgumentNullError(nameof(source));
 
-            decimal? value = 0m;
+            decimal? value = null;
             using (IEnumerator<decimal?> e = source.GetEnumerator())
             {
                 while (true)
@@ -126,7 +126,7 @@ namespace App.Extensions
             if (source == null)
                 throw ExceptionFactory.ArgumentNullError(nameof(source));
 
-            double? value = 0.0;
+            double? value = null;
             using (IEnumerator<double?> e = source.GetEnumerator())
             {
                 while (true)
@@ -161,7 +161,7 @@ namespace App.Extensions
             if (source == null)
                 throw ExceptionFactory.ArgumentNullError(nameof(source));
 
-            long? value = 0;
+            long? value = null;
             using (IEnumerator<T> e = source.GetEnumerator())
             {
                 while (true)
@@ -197,7 +197,7 @@ namespace App.Extensions
             if (source == null)
                 throw ExceptionFactory.ArgumentNullError(nameof(source));
 
-            float? value = 0.0f;
+            float? value = null;
             using (IEnumerator<T> e = source.GetEnumerator())
             {
                 while (true)
@@ -228,7 +228,7 @@ namespace App.Extensions
             if (source == null)
                 throw ExceptionFactory.ArgumentNullError(nameof(source));
 
-            decimal? value = 0m;
+            decimal? value = null;
             using (IEnumerator<T> e = source.GetEnumerator())
             {
                 while (true)
@@ -259,7 +259,7 @@ namespace App.Extensions
             if (source == null)
                 throw ExceptionFactory.ArgumentNullError(nameof(source));
 
-            double? value = 0.0;
+            double? value = null;
             using (IEnumerator<T> e = source.GetEnumerator())
             {
                 while (true)
