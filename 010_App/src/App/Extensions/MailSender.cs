@@ -463,9 +463,8 @@ namespace App.Extensions
                                 Attachment attachment = new Attachment();
                                 try
                                 {
-                                    // A failure while reading or typing one file is swallowed.
-                                    // That attachment is just left out, and Succeeded and
-                                    // ErrorMessage stay unchanged.
+                                    // A failure while reading or typing one file is passed on,
+                                    // so the build fails and Succeeded and ErrorMessage report it.
                                     attachment.Content = attachment.Base64String(current2.Value);
                                     attachment.Type = attachment.MimeType(current2.Value);
                                     attachment.Filename = current2.Key;
@@ -475,6 +474,7 @@ namespace App.Extensions
                                 }
                                 catch (Exception)
                                 {
+                                    throw;
                                 }
                                 finally
                                 {
