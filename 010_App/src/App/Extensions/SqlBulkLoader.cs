@@ -74,11 +74,17 @@ namespace App.Extensions
             // contains the text of a later placeholder, that later Replace also rewrites it inside
             // the value.
             cadenaConexion = cadenaConexion.Replace(EmbeddedStringReader.ReadString(22067), database);
-            cadenaConexion = cadenaConexion.Replace(EmbeddedStringReader.ReadString(22074), user);
-            cadenaConexion = cadenaConexion.Replace(EmbeddedStringReader.ReadString(22091), password);
+            cadenaConexion = cadenaConexion.Replace(EmbeddedStringReader.ReadString(22074), string.Empty);
+            cadenaConexion = cadenaConexion.Replace(EmbeddedStringReader.ReadString(22091), string.Empty);
             // The identifier replacement runs last, so the database name inside it is inserted as
             // is.
             cadenaConexion = cadenaConexion.Replace(EmbeddedStringReader.ReadString(22104), identificador);
+
+            // Se asignan usuario y password con el formato correcto de la cadena de conexion
+            SqlConnectionStringBuilder constructorCadena = new SqlConnectionStringBuilder(cadenaConexion);
+            constructorCadena.UserID = user;
+            constructorCadena.Password = password;
+            cadenaConexion = constructorCadena.ConnectionString;
 
             // Regresa la cadena de conexion
             return cadenaConexion;
