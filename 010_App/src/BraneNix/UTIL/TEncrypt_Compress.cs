@@ -38,11 +38,13 @@ namespace BraneNix.UTIL
         {
             _sEncryptDecORG = "";
 
-            if (ClearToDecompress)
-                Text = Decompress(cDataString);
+            Text = cDataString;
 
             if (ClearToDecrypt)
-                Text = Decrypt(cDataString);
+                Text = Decrypt(Text);
+
+            if (ClearToDecompress)
+                Text = Decompress(Text);
         }
 
         /// <summary>
