@@ -393,9 +393,9 @@ namespace FiscalBridge
             // FirstOrDefault takes the first tax of each VAT type, so later duplicates of that
             // type are ignored. A missing type yields null, and its base and tax below become
             // zero.
-            cTax ivaA = transaction.lTAXES.Where((cTax tax) => tax.TipoIVA == 1).FirstOrDefault();
-            cTax ivaB = transaction.lTAXES.Where((cTax tax) => tax.TipoIVA == 2).FirstOrDefault();
-            cTax ivaC = transaction.lTAXES.Where((cTax tax) => tax.TipoIVA == 3).FirstOrDefault();
+            cTax ivaA = transaction.lTAXES?.Where((cTax tax) => tax.TipoIVA == 1).FirstOrDefault();
+            cTax ivaB = transaction.lTAXES?.Where((cTax tax) => tax.TipoIVA == 2).FirstOrDefault();
+            cTax ivaC = transaction.lTAXES?.Where((cTax tax) => tax.TipoIVA == 3).FirstOrDefault();
             decimal factor = transaction.Factor;
             decimal monto = transaction.Monto;
             decimal descuentos = transaction.Descuentos;

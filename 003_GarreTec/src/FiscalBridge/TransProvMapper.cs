@@ -57,9 +57,9 @@ namespace FiscalBridge
 
             // Each rate comes from the first document tax of type 1, 2 or 3. The stored credential
             // percentage is used only when the document has no tax of that type.
-            decimal TaxPercent = trans.lTAXES.Where(tax => tax.TipoIVA == 1)?.FirstOrDefault()?.MtoTax ?? credentials.MontoImpG;
-            decimal TaxPercentReduced = trans.lTAXES.Where(tax => tax.TipoIVA == 2)?.FirstOrDefault()?.MtoTax ?? credentials.MontoImpR;
-            decimal TaxPercentAdditional = trans.lTAXES.Where(tax => tax.TipoIVA == 3)?.FirstOrDefault()?.MtoTax ?? credentials.MontoImpA;
+            decimal TaxPercent = trans.lTAXES?.Where(tax => tax.TipoIVA == 1)?.FirstOrDefault()?.MtoTax ?? credentials.MontoImpG;
+            decimal TaxPercentReduced = trans.lTAXES?.Where(tax => tax.TipoIVA == 2)?.FirstOrDefault()?.MtoTax ?? credentials.MontoImpR;
+            decimal TaxPercentAdditional = trans.lTAXES?.Where(tax => tax.TipoIVA == 3)?.FirstOrDefault()?.MtoTax ?? credentials.MontoImpA;
             decimal AmountTotal = trans.TExento + trans.TGravable + trans.MontoImp;
 
 
