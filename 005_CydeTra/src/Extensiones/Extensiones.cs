@@ -101,10 +101,10 @@ namespace CydeTra.Extensiones
         public static List<T> toLista<T>(this DataTable DTA) => JsonConvert.DeserializeObject<List<T>>(JsonConvert.SerializeObject(DTA));
 
         /// <summary>
-        /// Despite the name, returns null for an empty sequence and the sequence otherwise; Count()
+        /// Despite the name, returns null for a null or empty sequence and the sequence otherwise; Count()
         /// may enumerate it fully.
         /// </summary>
-        public static IEnumerable<T> IsNullOrEmpty<T>(this IEnumerable<T> oList) => oList.Count() > 0 ? oList : null;
+        public static IEnumerable<T> IsNullOrEmpty<T>(this IEnumerable<T> oList) => oList != null && oList.Count() > 0 ? oList : null;
 
         public static string stDO(this decimal Num)
         {
