@@ -128,9 +128,9 @@ namespace FiscalInvoicing
                         taxableAmount = null;
                         percent = null;
                         taxAmount = tax.Monto;
-                        // MtoTax carries the fixed amount in this case, so it fills both the base
-                        // unit measure and the per-unit amount.
-                        baseUnitMeasure = tax.MtoTax;
+                        // MtoTax carries the fixed amount per unit in this case; the base unit
+                        // measure is the number of units it was charged on.
+                        baseUnitMeasure = tax.MtoTax != 0m ? tax.Monto / tax.MtoTax : 0m;
                         perUnitAmount = tax.MtoTax;
                     }
                     subtotal = new TaxSubtotal();
@@ -224,7 +224,7 @@ namespace FiscalInvoicing
                     taxableAmount = null;
                     percent = null;
                     perUnitAmount = tax.MtoTax;
-                    baseUnitMeasure = tax.MtoTax;
+                    baseUnitMeasure = tax.MtoTax != 0m ? tax.Monto / tax.MtoTax : 0m;
                 }
                 subtotal.tax_code = taxCode;
                 subtotal.percent = percent;
