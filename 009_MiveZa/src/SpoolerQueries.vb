@@ -832,7 +832,7 @@ Public Class SpoolerQueries
         TextLogger.TXTLogJson($"putTotalApp_SAFACT_Imagen: El Valor de Apps Numero{oVn.NroUnico} SE GRABARA EN Apps ")
         ConnectionString = $"Update Apps set Image04 = null where nrounico = {oVn.NroUnico} "
         ConnectorPrimary.Ejecutar(ConnectionString)
-        Using oSQLCon As New SqlClient.SqlConnection(String.Format(DB.ConexionNW, ConnectionParameters.server, ConnectionParameters.db, ConnectionParameters.pass, ConnectionParameters.user))
+        Using oSQLCon As New SqlClient.SqlConnection((New SqlClient.SqlConnectionStringBuilder With {.DataSource = ConnectionParameters.server, .InitialCatalog = ConnectionParameters.db, .Password = ConnectionParameters.pass, .UserID = ConnectionParameters.user}).ConnectionString)
             Dim oSQLCmd As SqlClient.SqlCommand
             If oVn.NroUnico = 0 Then
                 ConnectionString = $"select * from safact where codsucu = '{oVn.CodSucu}' and tipoFac = '{oVn.TipoFac}' and numerod = '{oVn.NumeroD}' "
