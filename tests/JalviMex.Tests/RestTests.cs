@@ -87,6 +87,16 @@ namespace JalviMexTests
             Assert.Contains("FAU04", r.WSRespuesta);
             Assert.False(s.Propio.Cufes.ContainsKey("SETT2"));
         }
+
+        [Fact]
+        public void ImpuestoFijoEnviaLasUnidadesComoBase()
+        {
+            var oTF = Doc(3);
+            oTF.oTransERP.lTAXES = new System.Collections.Generic.List<CydeTra.cTax> { new CydeTra.cTax { CodTaxs = "ICUI", Monto = 19000, MtoTax = 9500, EsPorct = 0, TipoIVA = 1 } };
+            JalviMex.Propio.Envio.putTransaccion(Prueba.Clave, oTF);
+
+            Assert.Equal(2m, (decimal)s.Propio.Recibidos["SETT3"].SelectToken("tax_totals[0].base_unit_measure"));
+        }
     }
 
     public class DatosTests

@@ -78,6 +78,7 @@ namespace PellaRa.Tests
             var tf = NewTF("CYTAVIA-PAN", "FA", "H100", CredHKA);
             var r = HKAFEL.Envio.putTransaccion(Secur.sClave(), tf);
             Assert.Equal("H100", Soap("Enviar", "numeroDocumentoFiscal"));
+            Assert.Equal("1", Soap("Enviar", "destinoOperacion"));   // a client of no class is domestic
             Assert.False(r.EsError, r.WSRespuesta + r.ExceptionMensaje);
             Assert.StartsWith("FE", r.HaciendaRespuesta);
             Assert.StartsWith("%PDF", Text(r.TransBase64Bytes));

@@ -44,7 +44,7 @@ namespace Senders.VEDO.Tests
         }
 
         [Fact]
-        public void ReusesTokenUntilCredentialsChange()
+        public void ReusesTokenUntilItExpiresOrCredentialsChange()
         {
             int logins = server.On("autenticacion").Count;
             GarreTec.TFVeImpD.Envio.putTransaccion(DefaultText.LookupText(), Data.Transaction("00002001", "J-12345678-9", 1, Cred("clave-ve")));
@@ -55,6 +55,12 @@ namespace Senders.VEDO.Tests
             var refused = GarreTec.TFVeImpD.Envio.putTransaccion(DefaultText.LookupText(), Data.Transaction("00002003", "J-12345678-9", 1, Cred("otra-clave")));
             Assert.Equal(logins + 2, server.On("autenticacion").Count);
             Assert.Equal("ERROR: Autenticación falló: TEST - Usuario o clave inválidos", refused.WSRespuesta);
+
+            // A cached token that has expired is not sent: the sender logs in again.
+            Data.ResetStatic(typeof(GarreTec.TFVeImpD.Envio), "oResAuth", new GarreTec.TFVeImpD.cRespWSAutenticacion { codigo = 200, token = "vencido", expiracion = DateTime.Now.AddMinutes(-5), usuario = "usuario-ve", clave = "clave-ve" });
+            var expired = GarreTec.TFVeImpD.Envio.putTransaccion(DefaultText.LookupText(), Data.Transaction("00002004", "J-12345678-9", 1, Cred("clave-ve")));
+            Assert.False(expired.EsError, expired.WSRespuesta);
+            Assert.Equal(logins + 3, server.On("autenticacion").Count);
         }
 
         [Fact]
@@ -101,6 +107,28 @@ namespace Senders.VEDO.Tests
             Assert.Matches(@"^\d+$", oRP.HaciendaRespuesta);
             Assert.Equal(server.BaseUrl + "pdf/" + oRP.ProveedorRespuesta + ".pdf", oRP.URLPDF);
             Assert.Contains("Control " + oRP.HaciendaRespuesta, Encoding.ASCII.GetString(Convert.FromBase64String(oRP.TransBase64Bytes)));
+        }
+
+        [Fact]
+        public void DollarTotalsDivideTheLevyBaseByTheFactor()
+        {
+            var cred = Cred("clave-sol");
+            cred[5] = StringTable.ReadPackedString(450);
+            GarreTec.Solrilin.Envio.putTransaccion(DefaultText.LookupText(), Data.Transaction("F-0000701", "J123456789", 40, cred));
+
+            var sent = server.On("Factura/Send").Last().Json;
+            Assert.Equal(0.25m, (decimal)sent["IGTFBaseAmount"]);
+            Assert.Equal(0.0075m, (decimal)sent["IGTFAmount"]);
+        }
+
+        [Fact]
+        public void LogsInAgainWhenTheCachedTokenIsRefused()
+        {
+            Data.ResetStatic(typeof(GarreTec.Solrilin.Envio), "objUser", new GarreTec.Solrilin.cUser { accessToken = "vencido", series = new List<GarreTec.Solrilin.cSeries> { new GarreTec.Solrilin.cSeries { name = "A", strongId = server.SeriesStrongId } } });
+            int logins = server.On("account/login").Count;
+            var oRP = GarreTec.Solrilin.Envio.putTransaccion(DefaultText.LookupText(), Data.Transaction("F-0000801", "J123456789", 40, Cred("clave-sol")));
+            Assert.False(oRP.EsError, oRP.WSRespuesta);
+            Assert.Equal(logins + 1, server.On("account/login").Count);
         }
 
         [Fact]
