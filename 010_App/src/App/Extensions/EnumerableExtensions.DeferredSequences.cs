@@ -7,7 +7,7 @@ namespace App.Extensions
     internal static partial class EnumerableExtensions
     {
         /// <summary>
-        /// The other half of ActionIterator (EnumerableExtensions.5.cs): runs the action on each
+        /// The other half of ActionIterator (EnumerableExtensions.ZipAndIterators.cs): runs the action on each
         /// item of the source as it is handed on. States: -2 not yet enumerated, 0 handed out,
         /// -3 inside the source loop, 1 item yielded, -1 finished.
         /// </summary>
