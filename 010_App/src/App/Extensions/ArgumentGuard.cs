@@ -11,9 +11,6 @@ namespace App.Extensions
     {
         public static bool IsNull(object value) => value == null;
 
-        /// <summary>The same null test under the name PivotExtensions calls.</summary>
-        public static bool c694a17fb6961858a21a873219bce92cd(object value) => IsNull(value);
-
         public static bool IsEmpty(string value) => string.IsNullOrEmpty(value);
 
         public static bool IsEmpty(DataTable table) => table == null || table.Rows.Count == 0;

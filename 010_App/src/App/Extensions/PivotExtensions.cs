@@ -10,7 +10,7 @@ namespace App.Extensions
     {
         public static DataTable ToPivotTable<T, TColumn, TRow, TData>(this IEnumerable<T> source, Func<T, TColumn> columnSelector, Expression<Func<T, TRow>> valueExpression, Func<IEnumerable<T>, TData> rowAggregator)
         {
-            if (ArgumentGuard.c694a17fb6961858a21a873219bce92cd(source))
+            if (ArgumentGuard.IsNull(source))
             {
                 Exception sourceError = ExceptionFactory.ArgumentNullError(EmbeddedStringReader.ReadString(18598));
             }
