@@ -95,7 +95,7 @@ namespace PellaRa.SYRERA
             // cRespProv without contacting the service.
             if (sClave == "RUT de Prueba")
             {
-                cTransProv oCFEProducto = A.TransProvBuilder.GetTransProv(oTF);
+                cTransProv oCFEProducto = TransProvBuilder.GetTransProv(oTF);
                 return EnviarWS(oTF, oCFEProducto);
             }
             return oResp;

@@ -3,7 +3,7 @@ using System.Collections.Generic;
 namespace PellaRa.SYRERA
 {
     /// <summary>
-    /// Pieces of the SYRERA document (cTransProv) that A.TransProvBuilder fills; property names
+    /// Pieces of the SYRERA document (cTransProv) that TransProvBuilder fills; property names
     /// are the JSON keys the service reads.
     /// </summary>
     public class cGItem

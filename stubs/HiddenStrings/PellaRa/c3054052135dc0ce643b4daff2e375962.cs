@@ -1,4 +1,4 @@
-// Stand-in for the hashed-name hidden-string class that 008_PellaRa's A/TransProvBuilder.cs reads
+// Stand-in for the hashed-name hidden-string class that 008_PellaRa's SYRERA/TransProvBuilder.cs reads
 // (its table is not in the sources). PLACEHOLDER: for every id it returns the id's number as text
 // (distinct per id); it is plainly not the hidden text and decodes nothing.
 namespace A

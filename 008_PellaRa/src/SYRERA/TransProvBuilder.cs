@@ -1,9 +1,9 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using SYRERA = PellaRa.SYRERA;
+using A;
 
-namespace A
+namespace PellaRa.SYRERA
 {
     internal class TransProvBuilder
     {
