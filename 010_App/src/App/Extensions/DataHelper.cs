@@ -174,7 +174,7 @@ namespace App.Extensions
 
 				PrepareCommand(dbCommand, Connection, Transaction, commandType, commandText, Parameters);
 				// The reader stays open on the shared connection; it must be closed through
-				// OpenConnection before another command is run on the same connection.
+				// CloseDataReader before another command is run on the same connection.
 				Reader					= dbCommand.ExecuteReader();
 
 				// Parameters are cleared after execution so the same parameter objects can be
@@ -427,7 +427,7 @@ namespace App.Extensions
 		/// <summary>
 		/// Apre una connessione su database
 		/// </summary>
-		public void BeginTransaction()
+		public void Open()
 		{
 			dbConnection											= null;
 
@@ -542,7 +542,7 @@ namespace App.Extensions
 		/// <summary>
 		/// chiude il datareader e ne permette la riconnessione per il successivo uso.
 		/// </summary>
-		public void OpenConnection()
+		public void CloseDataReader()
 		{
 			try
 			{
@@ -566,7 +566,7 @@ namespace App.Extensions
 		/// Crea  l'array di dimensione indicata di parametri di connessione al db.
 		/// </summary>
 		/// <param name="nParams">Numero di parametri a disposizione</param>
-		public void SetIsolationLevel(int parameterCount)
+		public void CreateParameters(int parameterCount)
 		{
 			try
 			{
@@ -765,7 +765,7 @@ namespace App.Extensions
 		/// inizializza l'oggetto transazione e setta l'oggetto comando SQL sulla transazione corrente.
 		/// La transazione dovra' essere poi chiusa o con Commit() o con Rollback()
 		/// </summary>
-		public void CommitTransaction()
+		public void TransactionBegin()
 		{
 			try
 			{
@@ -795,7 +795,7 @@ namespace App.Extensions
 		/// Commit su una transazione aperta. 
 		/// Se la transazione non era stata settata automaticamente restituisce l'errore 8.
 		/// </summary>
-		public void RollbackTransaction()
+		public void TransactionCommit()
 		{
 			try
 			{

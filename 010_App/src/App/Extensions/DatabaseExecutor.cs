@@ -82,10 +82,10 @@ namespace App.Extensions
             try
             {
                 Conecta.ConnectionString  = pCONNECTION_STRING ;
-                Conecta.BeginTransaction();
+                Conecta.Open();
                 if (Conecta.Error == EmbeddedDataReader.ReadInt32(8118))
                 {
-                     Conecta.SetIsolationLevel(EmbeddedDataReader.ReadInt32(8122));
+                     Conecta.CreateParameters(EmbeddedDataReader.ReadInt32(8122));
                          DS = Conecta.ExecuteDataSet((CommandType)EmbeddedDataReader.ReadInt32(8126), pComndText);
                         if ((uint)Conecta.Error > (uint)EmbeddedDataReader.ReadInt32(8130))
                         {
@@ -122,10 +122,10 @@ namespace App.Extensions
             {
                 TBase_Conecta_DAL.ConnectionString = pCONNECTION_STRING;
 
-                TBase_Conecta_DAL.BeginTransaction();
+                TBase_Conecta_DAL.Open();
                 if (TBase_Conecta_DAL.Error == EmbeddedDataReader.ReadInt32(8146))
                 {
-                    TBase_Conecta_DAL.SetIsolationLevel(EmbeddedDataReader.ReadInt32(8150));
+                    TBase_Conecta_DAL.CreateParameters(EmbeddedDataReader.ReadInt32(8150));
                     
                     // passa o resultado para lista generica List<T>
                     Lista = TBase_Conecta_DAL.ExecuteList<T>((CommandType)EmbeddedDataReader.ReadInt32(8154), pComamndText);
@@ -175,10 +175,10 @@ namespace App.Extensions
 
                 TBase_Conecta_DAL.ConnectionString = pCONNECTION_STRING;
 
-                TBase_Conecta_DAL.BeginTransaction();
+                TBase_Conecta_DAL.Open();
                 if (TBase_Conecta_DAL.Error == EmbeddedDataReader.ReadInt32(8174))
                 {
-                    TBase_Conecta_DAL.SetIsolationLevel(EmbeddedDataReader.ReadInt32(8178));
+                    TBase_Conecta_DAL.CreateParameters(EmbeddedDataReader.ReadInt32(8178));
                     // passa o resultado para lista generica List<T>
                     Lista = TBase_Conecta_DAL.ExecuteList<T>((CommandType)EmbeddedDataReader.ReadInt32(8182), pComamndText);
                     //VERIFICA POSSIVEL ERRO NA FUNÇÃO GENERICA
@@ -222,10 +222,10 @@ namespace App.Extensions
 
                 TBase_Conecta_DAL.ConnectionString = pCONNECTION_STRING;
 
-                TBase_Conecta_DAL.BeginTransaction();
+                TBase_Conecta_DAL.Open();
                 if (TBase_Conecta_DAL.Error == EmbeddedDataReader.ReadInt32(8202))
                 {
-                    TBase_Conecta_DAL.SetIsolationLevel(EmbeddedDataReader.ReadInt32(8206));
+                    TBase_Conecta_DAL.CreateParameters(EmbeddedDataReader.ReadInt32(8206));
                     Obj = TBase_Conecta_DAL.ExecuteSingle<T>((CommandType)EmbeddedDataReader.ReadInt32(8210), pComamndText);
 
 
@@ -268,10 +268,10 @@ namespace App.Extensions
 
                 TBase_Conecta_DAL.ConnectionString = pCONNECTION_STRING;
 
-                TBase_Conecta_DAL.BeginTransaction();
+                TBase_Conecta_DAL.Open();
                 if (TBase_Conecta_DAL.Error == EmbeddedDataReader.ReadInt32(8230))
                 {
-                    TBase_Conecta_DAL.SetIsolationLevel(EmbeddedDataReader.ReadInt32(8234));
+                    TBase_Conecta_DAL.CreateParameters(EmbeddedDataReader.ReadInt32(8234));
                     DS = TBase_Conecta_DAL.ExecuteDataSet((CommandType)EmbeddedDataReader.ReadInt32(8238), pComamndText);
 
                     if ((uint)TBase_Conecta_DAL.Error > (uint)EmbeddedDataReader.ReadInt32(8242))
@@ -316,10 +316,10 @@ namespace App.Extensions
 
                 TBase_Conecta_DAL.ConnectionString = pCONNECTION_STRING;
 
-                TBase_Conecta_DAL.BeginTransaction();
+                TBase_Conecta_DAL.Open();
                 if (TBase_Conecta_DAL.Error == EmbeddedDataReader.ReadInt32(8258))
                 {
-                    TBase_Conecta_DAL.SetIsolationLevel(EmbeddedDataReader.ReadInt32(8262));
+                    TBase_Conecta_DAL.CreateParameters(EmbeddedDataReader.ReadInt32(8262));
                     try
                     {
                         Retorno = (String)TBase_Conecta_DAL.ExecuteScalar((CommandType)EmbeddedDataReader.ReadInt32(8266), pComamndText);
@@ -367,10 +367,10 @@ namespace App.Extensions
 
                 TBase_Conecta_DAL.ConnectionString = pCONNECTION_STRING;
 
-                TBase_Conecta_DAL.BeginTransaction();
+                TBase_Conecta_DAL.Open();
                 if (TBase_Conecta_DAL.Error == EmbeddedDataReader.ReadInt32(8294))
                 {
-                    TBase_Conecta_DAL.SetIsolationLevel(EmbeddedDataReader.ReadInt32(8298));
+                    TBase_Conecta_DAL.CreateParameters(EmbeddedDataReader.ReadInt32(8298));
                     try
                     {
                         Retorno = Convert.ToInt32(TBase_Conecta_DAL.ExecuteScalar((CommandType)EmbeddedDataReader.ReadInt32(8302), pComamndText));
@@ -418,7 +418,7 @@ namespace App.Extensions
 
                 TBase_Conecta_DAL.ConnectionString = pCONNECTION_STRING;
 
-                TBase_Conecta_DAL.BeginTransaction();
+                TBase_Conecta_DAL.Open();
                 if ((uint)TBase_Conecta_DAL.Error > (uint)EmbeddedDataReader.ReadInt32(8330))
                 {
                     Retorno = EmbeddedDataReader.ReadInt32(8334) != 0;

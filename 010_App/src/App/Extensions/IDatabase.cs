@@ -29,15 +29,15 @@ namespace App.Extensions
         T ExecuteSingle<T>(CommandType type, string query) where T : class;
         object ExecuteScalar(CommandType type, string query);
         int ExecuteNonQuery(CommandType type, string query);
-        void OpenConnection();
+        void CloseDataReader();
         /// <summary>
-        /// Transaction calls assume an open connection, so OpenConnection comes first and Commit or
-        /// Rollback ends the transaction.
+        /// Transaction calls assume an open connection, so Open comes first and TransactionCommit
+        /// ends the transaction.
         /// </summary>
-        void BeginTransaction();
-        void CommitTransaction();
-        void RollbackTransaction();
-        void SetIsolationLevel(int level);
+        void Open();
+        void TransactionBegin();
+        void TransactionCommit();
+        void CreateParameters(int parameterCount);
         /// <summary>
         /// Overloads add direction, length, type, scale and precision; the index places the
         /// parameter in the Parameters array.

@@ -152,10 +152,10 @@ namespace BraneNix.DAL {
             try {
                 try {
                     QueryClass.ConnectionString = ConectionStringServer;
-                    QueryClass.BeginTransaction();
+                    QueryClass.Open();
 
                     // Here a non-zero helper error means failure, the reverse test of the other
-                    // methods. exec keeps its initial value only when the transaction opens
+                    // methods. exec keeps its initial value only when the connection opens
                     // cleanly.
                     if (QueryClass.Error != EmbeddedDataReader.ReadInt32(7822)) {
                         exec = EmbeddedDataReader.ReadInt32(7826) != 0;
@@ -205,12 +205,12 @@ namespace BraneNix.DAL {
             try {
                 try {
                     QueryClass.ConnectionString = ConectionStringServer;
-                    QueryClass.BeginTransaction();
+                    QueryClass.Open();
 
-                    // The isolation level is applied only after the transaction opened without an
+                    // The parameters are created only after the connection opened without an
                     // error code.
                     if (QueryClass.Error == EmbeddedDataReader.ReadInt32(7842)) {
-                        QueryClass.SetIsolationLevel(EmbeddedDataReader.ReadInt32(7846));
+                        QueryClass.CreateParameters(EmbeddedDataReader.ReadInt32(7846));
 
                         try {
                             retorno = QueryClass.ExecuteNonQuery((CommandType)EmbeddedDataReader.ReadInt32(7850), strScriptSQL);
@@ -301,10 +301,10 @@ namespace BraneNix.DAL {
             try {
                 try {
                     QueryClass.ConnectionString = ConectionStringServer;
-                    QueryClass.BeginTransaction();
+                    QueryClass.Open();
 
                     if (QueryClass.Error == EmbeddedDataReader.ReadInt32(7866)) {
-                        QueryClass.SetIsolationLevel(EmbeddedDataReader.ReadInt32(7870));
+                        QueryClass.CreateParameters(EmbeddedDataReader.ReadInt32(7870));
 
                         // ds is replaced by the helper's result. If the helper returns null, the
                         // empty-check below receives null.
@@ -396,10 +396,10 @@ namespace BraneNix.DAL {
                     strScriptSQL = NormalizeValue(strScriptSQL);
 
                     QueryClass.ConnectionString = ConectionStringServer;
-                    QueryClass.BeginTransaction();
+                    QueryClass.Open();
 
                     if (QueryClass.Error == EmbeddedDataReader.ReadInt32(7894)) {
-                        QueryClass.SetIsolationLevel(EmbeddedDataReader.ReadInt32(7898));
+                        QueryClass.CreateParameters(EmbeddedDataReader.ReadInt32(7898));
 
                         try {
                             // The scalar is cast straight to string. A null result yields null,
@@ -450,10 +450,10 @@ namespace BraneNix.DAL {
                     }
 
                     QueryClass.ConnectionString = ConectionStringServer;
-                    QueryClass.BeginTransaction();
+                    QueryClass.Open();
 
                     if (QueryClass.Error == EmbeddedDataReader.ReadInt32(7914)) {
-                        QueryClass.SetIsolationLevel(EmbeddedDataReader.ReadInt32(7918));
+                        QueryClass.CreateParameters(EmbeddedDataReader.ReadInt32(7918));
 
                         try {
                             strReturn = (string)QueryClass.ExecuteScalar((CommandType)EmbeddedDataReader.ReadInt32(7922), strScriptSQL);
@@ -498,10 +498,10 @@ namespace BraneNix.DAL {
                     // The connection string is built inside the try, so validation exceptions from
                     // BuildScript are recorded by SetError instead of escaping.
                     QueryClass.ConnectionString = BuildScript(Server, bd, Server_User, Server_Password);
-                    QueryClass.BeginTransaction();
+                    QueryClass.Open();
 
                     if (QueryClass.Error == EmbeddedDataReader.ReadInt32(7934)) {
-                        QueryClass.SetIsolationLevel(EmbeddedDataReader.ReadInt32(7938));
+                        QueryClass.CreateParameters(EmbeddedDataReader.ReadInt32(7938));
 
                         try {
                             strReturn = (string)QueryClass.ExecuteScalar((CommandType)EmbeddedDataReader.ReadInt32(7942), strScriptSQL);
@@ -550,10 +550,10 @@ namespace BraneNix.DAL {
                     strScriptSQL = NormalizeTemplate(strScriptSQL);
 
                     QueryClass.ConnectionString = ConectionStringServer;
-                    QueryClass.BeginTransaction();
+                    QueryClass.Open();
 
                     if (QueryClass.Error == EmbeddedDataReader.ReadInt32(7954)) {
-                        QueryClass.SetIsolationLevel(EmbeddedDataReader.ReadInt32(7958));
+                        QueryClass.CreateParameters(EmbeddedDataReader.ReadInt32(7958));
 
                         try {
                             strReturn = (string)QueryClass.ExecuteScalar((CommandType)EmbeddedDataReader.ReadInt32(7962), strScriptSQL);
@@ -598,10 +598,10 @@ namespace BraneNix.DAL {
                     }
 
                     QueryClass.ConnectionString = ConectionStringServer;
-                    QueryClass.BeginTransaction();
+                    QueryClass.Open();
 
                     if (QueryClass.Error == EmbeddedDataReader.ReadInt32(7974)) {
-                        QueryClass.SetIsolationLevel(EmbeddedDataReader.ReadInt32(7978));
+                        QueryClass.CreateParameters(EmbeddedDataReader.ReadInt32(7978));
 
                         try {
                             strReturn = (string)QueryClass.ExecuteScalar((CommandType)EmbeddedDataReader.ReadInt32(7982), strScriptSQL);
@@ -644,10 +644,10 @@ namespace BraneNix.DAL {
                     }
 
                     QueryClass.ConnectionString = BuildScript(Server, bd, Server_User, Server_Password);
-                    QueryClass.BeginTransaction();
+                    QueryClass.Open();
 
                     if (QueryClass.Error == EmbeddedDataReader.ReadInt32(7994)) {
-                        QueryClass.SetIsolationLevel(EmbeddedDataReader.ReadInt32(7998));
+                        QueryClass.CreateParameters(EmbeddedDataReader.ReadInt32(7998));
 
                         try {
                             strReturn = (string)QueryClass.ExecuteScalar((CommandType)EmbeddedDataReader.ReadInt32(8002), strScriptSQL);
@@ -693,10 +693,10 @@ namespace BraneNix.DAL {
             try {
                 try {
                     QueryClass.ConnectionString = ConectionStringServer;
-                    QueryClass.BeginTransaction();
+                    QueryClass.Open();
 
                     if (QueryClass.Error == EmbeddedDataReader.ReadInt32(8014)) {
-                        QueryClass.SetIsolationLevel(EmbeddedDataReader.ReadInt32(8018));
+                        QueryClass.CreateParameters(EmbeddedDataReader.ReadInt32(8018));
 
                         // dbEntidad stays null when nothing matches. That is a warning, not an
                         // error, and only when validarRegistros is set.
@@ -782,10 +782,10 @@ namespace BraneNix.DAL {
             try {
                 try {
                     QueryClass.ConnectionString = ConectionStringServer;
-                    QueryClass.BeginTransaction();
+                    QueryClass.Open();
 
                     if (QueryClass.Error == EmbeddedDataReader.ReadInt32(8034)) {
-                        QueryClass.SetIsolationLevel(EmbeddedDataReader.ReadInt32(8038));
+                        QueryClass.CreateParameters(EmbeddedDataReader.ReadInt32(8038));
 
                         // The list from the helper replaces the empty one. An empty result is a
                         // warning only when validarRegistros is set.
@@ -1089,10 +1089,10 @@ namespace BraneNix.DAL {
             try {
                 try {
                     QueryClass.ConnectionString = ConectionStringServer;
-                    QueryClass.BeginTransaction();
+                    QueryClass.Open();
 
                     if (QueryClass.Error == EmbeddedDataReader.ReadInt32(8090)) {
-                        QueryClass.SetIsolationLevel(EmbeddedDataReader.ReadInt32(8094));
+                        QueryClass.CreateParameters(EmbeddedDataReader.ReadInt32(8094));
 
                         // The whole result is loaded into memory before paging, so the page size
                         // does not limit what is read.
