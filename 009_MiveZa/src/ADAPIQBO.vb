@@ -535,10 +535,10 @@ Public Class ADAPIQBO
                 oDataTotalAppAuth = ObtenerTokenAutorizacionUsuario_RTOKEN()
             ElseIf response.Content.Contains("ApplicationAuthorizationFailed") Then
                 Dim dlgConfirm = MsgBox("Error de autorizacion en la Aplicacion", MsgBoxStyle.OkOnly, App.EmbeddedStrings.ReadString(138788))
-                App.FiscalGlobals.IsTestMode = False
+                App.FiscalGlobals.SpoolerRunning = False
             ElseIf response.StatusCode = 666 Then
                 Dim dlgConfirm = MsgBox("El Servicio FAT del Concentrador no está disponible", MsgBoxStyle.OkOnly, App.EmbeddedStrings.ReadString(138788))
-                App.FiscalGlobals.IsTestMode = False
+                App.FiscalGlobals.SpoolerRunning = False
             End If
 
             If App.FiscalGlobals.AuditEnabled Then
@@ -744,7 +744,7 @@ Public Class ADAPIQBO
                     nDevERP = nDev
                 End If
                 If nFact = -1 Then
-                    App.FiscalGlobals.IsTestMode = False
+                    App.FiscalGlobals.SpoolerRunning = False
                     Dim dlgConfirm = MsgBox("Error de comunicacion con QuickBooks Online", MsgBoxStyle.OkOnly, App.EmbeddedStrings.ReadString(140135))
                     Return New List(Of cTransERP)
 

@@ -186,7 +186,7 @@ ORDER BY transacc.reng_neto
         Try
             Return getTransacciones(oConfig, oBuscar)
         Catch ex As Exception
-            FiscalGlobals.IsTestMode = False
+            FiscalGlobals.SpoolerRunning = False
 
             Dim respuesta = MsgBox("Error al consultar la transacción", MsgBoxStyle.OkOnly, "Error")
             Return New List(Of cTransERP)

@@ -75,7 +75,7 @@ Public Class ADSAPSQL
             Return getTransacciones(oConfig, oBuscar)
 
         Else
-            FiscalGlobals.IsTestMode = False
+            FiscalGlobals.SpoolerRunning = False
             MsgBox(My.Resources.Auxiliares.noConsultaSincroEncabezados, MsgBoxStyle.OkOnly, My.Resources.Auxiliares.tituloConsultaSincro)
             Return New List(Of CydeTra.cTransERP)
         End If

@@ -373,17 +373,17 @@ Public Class BematechVE
         Dim serial As String = Space(15)
         Estado_Respuesta = BematechPrinterApi.BematechFiNumeroSerie(serial)
         ' The last ten characters of the trimmed serial become NoModel, and its first three select
-        ' DefaultModel.
+        ' PrinterModel.
         FiscalGlobals.NoModel = Right(Trim(serial), 10)
         Debug.Print(String.Format("serial:{0}", FiscalGlobals.NoModel))
 
         Select Case Left(FiscalGlobals.NoModel, 3)
             Case "112"
-                FiscalGlobals.DefaultModel = "MVE"
+                FiscalGlobals.PrinterModel = "MVE"
             Case "113"
-                FiscalGlobals.DefaultModel = "VE"
+                FiscalGlobals.PrinterModel = "VE"
             Case Else
-                FiscalGlobals.DefaultModel = "BF-600"
+                FiscalGlobals.PrinterModel = "BF-600"
         End Select
 
         Return FiscalGlobals.NoModel
@@ -469,7 +469,7 @@ Public Class BematechVE
         cadena += String.Format("VendedorX:{0}{1}{1}{1}{1}",
                                 ControlChars.Cr,
                                 ControlChars.Lf,
-                                String.Format("Atendido por:{0}", FiscalGlobals.DefaultModel),
+                                String.Format("Atendido por:{0}", FiscalGlobals.PrinterModel),
                                 ControlChars.Cr,
                                 ControlChars.Lf,
                                 ControlChars.Cr,

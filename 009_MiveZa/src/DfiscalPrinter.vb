@@ -123,7 +123,7 @@ Public Class DfiscalPrinter
     Public Shared Sub NoFiscalIF()
         Dim iError As UInteger = cFiscal.AbrirCNF()
         iError = cFiscal.LineaCNF(StTxtAFConsult, 0, 0, 0, 0, False)
-        iError = cFiscal.LineaCNF(String.Format(StTxtRIF, FiscalGlobals.DefaultModel), 0, 0, 0, 0, False)
+        iError = cFiscal.LineaCNF(String.Format(StTxtRIF, FiscalGlobals.PrinterModel), 0, 0, 0, 0, False)
         iError = cFiscal.LineaCNF(StTxtPrueba, 0, 0, 0, 0, False)
         iError = cFiscal.LineaCNF(StTxtNFiscal, 0, 0, 0, 0, False)
         iError = cFiscal.CerrarCNF()

@@ -423,23 +423,23 @@ Public Class FiscalPrinter
             Dim Str = PrinterApi.Consultar.Split(","c)
             FiscalGlobals.NoModel = Str(2).Replace("W", EmbeddedStrings.ReadString(330386))
 
-            ' The first three characters of the model select DefaultModel. An unlisted prefix
-            ' leaves DefaultModel unchanged, and only "NRI" also sends a configuration command.
+            ' The first three characters of the model select PrinterModel. An unlisted prefix
+            ' leaves PrinterModel unchanged, and only "NRI" also sends a configuration command.
             Select Case Strings.Left(FiscalGlobals.NoModel, 3)
                 Case "FAC"
-                    FiscalGlobals.DefaultModel = EmbeddedStrings.ReadString(330449)
+                    FiscalGlobals.PrinterModel = EmbeddedStrings.ReadString(330449)
                 Case "NDB"
-                    FiscalGlobals.DefaultModel = EmbeddedStrings.ReadString(330466)
+                    FiscalGlobals.PrinterModel = EmbeddedStrings.ReadString(330466)
                 Case "NDC"
-                    FiscalGlobals.DefaultModel = EmbeddedStrings.ReadString(330481)
+                    FiscalGlobals.PrinterModel = EmbeddedStrings.ReadString(330481)
                 Case "NRI"
-                    FiscalGlobals.DefaultModel = EmbeddedStrings.ReadString(330496)
+                    FiscalGlobals.PrinterModel = EmbeddedStrings.ReadString(330496)
                     Serial = PrinterApi.Configurar(CStr(300))
                     SharedServices.TextLogger.TXTLogJson(String.Format(EmbeddedStrings.ReadString(330511), Serial))
                 Case "FIS"
-                    FiscalGlobals.DefaultModel = EmbeddedStrings.ReadString(330548)
+                    FiscalGlobals.PrinterModel = EmbeddedStrings.ReadString(330548)
                 Case "TOT"
-                    FiscalGlobals.DefaultModel = EmbeddedStrings.ReadString(330563)
+                    FiscalGlobals.PrinterModel = EmbeddedStrings.ReadString(330563)
             End Select
 
             Return FiscalGlobals.NoModel

@@ -30,9 +30,9 @@ Public Class FiscalPrinterService
                 'Gets any status information to be set into properties
                 m_PrinterDataS1 = PrinterPanamaClass.GetS1PrinterData()
                 m_PrinterData = PrinterPanamaClass.GetSVPrinterData()
-                ' DefaultModel decides how many card slots SendTarj fills. It is also sent by
+                ' PrinterModel decides how many card slots SendTarj fills. It is also sent by
                 ' NoFiscalIF.
-                FiscalGlobals.DefaultModel = m_PrinterData.Model.ToString
+                FiscalGlobals.PrinterModel = m_PrinterData.Model.ToString
             End If
 
             ' "" is returned both when the port opened and when OpenFpCtrl returned False. Only an
@@ -219,7 +219,7 @@ Public Class FiscalPrinterService
         ' Most models have 16 card slots. The listed models have 24.
         Dim iture As Integer = 16
 
-        Select Case FiscalGlobals.DefaultModel
+        Select Case FiscalGlobals.PrinterModel
             Case "DP 40 K(FBE)-01", "DP 40(FBE)-01", "V88 KIOSK", "V88", "V86 KIOSK", "V86 RETAIL SE"
                 iture = 24
 
@@ -253,7 +253,7 @@ Public Class FiscalPrinterService
         Dim SendOK As Boolean = False
         ' Results are discarded. The model line prints before "No Fiscal".
         SendOK = PrinterPanamaClass.SendCmd("80")
-        SendOK = PrinterPanamaClass.SendCmd($"81{FiscalGlobals.DefaultModel}")
+        SendOK = PrinterPanamaClass.SendCmd($"81{FiscalGlobals.PrinterModel}")
         SendOK = PrinterPanamaClass.SendCmd($"81No Fiscal{vbLf}")
 
         SendOK = PrinterPanamaClass.SendCmd($"89")

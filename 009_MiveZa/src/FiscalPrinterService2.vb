@@ -31,7 +31,7 @@ Public Class FiscalPrinterService2
     ''' otherwise. preparaEstruturaDoc overwrites it per model, and the new value stays for later
     ''' calls.
     ''' </summary>
-    Private Shared mTiempoDivisor As Int32 = If(FiscalGlobals.DefaultModel = EmbeddedStrings.ReadString(210485), 250, 100)
+    Private Shared mTiempoDivisor As Int32 = If(FiscalGlobals.PrinterModel = EmbeddedStrings.ReadString(210485), 250, 100)
     Private Shared mUsarIGTF As Boolean = False
     Private Shared mExisteIGTF As Boolean = False
     Private Shared TfhkaIF As New TfhkaNet.IF.VE.Tfhka()
@@ -88,7 +88,7 @@ Public Class FiscalPrinterService2
         Dim Abrio As Boolean = False
         Dim mNewFlag As Boolean = True
         Dim AllowedIds As String() = {EmbeddedStrings.ReadString(311284), EmbeddedStrings.ReadString(311293)}
-        Select Case FiscalGlobals.DefaultModel
+        Select Case FiscalGlobals.PrinterModel
             Case EmbeddedStrings.ReadString(210522), EmbeddedStrings.ReadString(210485)
                 rcC = TfhkaIF.SendCmd(EmbeddedStrings.ReadString(311159))
                 rc = TfhkaIF.SendCmd(EmbeddedStrings.ReadString(311302))
@@ -257,7 +257,7 @@ Public Class FiscalPrinterService2
         Dim sRazon1 As String
         Dim lRazon As IEnumerable(Of String)
 
-        Select Case FiscalGlobals.DefaultModel
+        Select Case FiscalGlobals.PrinterModel
             Case EmbeddedStrings.ReadString(210332), EmbeddedStrings.ReadString(210347), EmbeddedStrings.ReadString(210372), EmbeddedStrings.ReadString(210395),
                  EmbeddedStrings.ReadString(210406), EmbeddedStrings.ReadString(210423), EmbeddedStrings.ReadString(210430), EmbeddedStrings.ReadString(210445)
                 ' These digit widths are Shared. A width set here for one model stays in effect
@@ -293,7 +293,7 @@ Public Class FiscalPrinterService2
                 End If
         End Select
 
-        Select Case FiscalGlobals.DefaultModel
+        Select Case FiscalGlobals.PrinterModel
             Case EmbeddedStrings.ReadString(210332), EmbeddedStrings.ReadString(210347), EmbeddedStrings.ReadString(210372), EmbeddedStrings.ReadString(210395),
                  EmbeddedStrings.ReadString(210406), EmbeddedStrings.ReadString(210423), EmbeddedStrings.ReadString(210462), EmbeddedStrings.ReadString(210485),
                  EmbeddedStrings.ReadString(210430), EmbeddedStrings.ReadString(210498), EmbeddedStrings.ReadString(210507), EmbeddedStrings.ReadString(210445)
@@ -303,7 +303,7 @@ Public Class FiscalPrinterService2
                 mPinOPEN = True
         End Select
 
-        If FiscalGlobals.DefaultModel = EmbeddedStrings.ReadString(210395) Then
+        If FiscalGlobals.PrinterModel = EmbeddedStrings.ReadString(210395) Then
             mTiempoDivisor = 100
         End If
 
@@ -366,7 +366,7 @@ Public Class FiscalPrinterService2
 
         ' On this model the closing notes go into the header. preparaImprimir skips them for the
         ' same model so they are not printed twice.
-        If FiscalGlobals.DefaultModel = EmbeddedStrings.ReadString(210552) Then
+        If FiscalGlobals.PrinterModel = EmbeddedStrings.ReadString(210552) Then
             Dim bNotas As Boolean = EnviarPagosIF(oTF, nLinea)
         End If
 
@@ -608,7 +608,7 @@ Public Class FiscalPrinterService2
         'pago parcial
         If bRes Then
             Dim Exists_formPagoASB As Int32 = 0
-            If FiscalGlobals.DefaultModel <> EmbeddedStrings.ReadString(210552) Then
+            If FiscalGlobals.PrinterModel <> EmbeddedStrings.ReadString(210552) Then
                 Dim bNotas As Boolean = EnviarPagosIF(oTF, 0)
             End If
             If oTr.Descuentos > 0 Then
@@ -1010,32 +1010,32 @@ Public Class FiscalPrinterService2
                 mIfData = TfhkaIF.GetS1PrinterData
                 mSVData = TfhkaIF.GetSVPrinterData
 
-                FiscalGlobals.DefaultModel = mSVData.Model.ToString
+                FiscalGlobals.PrinterModel = mSVData.Model.ToString
 
                 ' When the reported model contains this token, the first three characters of the
                 ' registered machine number pick the specific model.
-                If FiscalGlobals.DefaultModel.Contains(EmbeddedStrings.ReadString(313578)) Then
+                If FiscalGlobals.PrinterModel.Contains(EmbeddedStrings.ReadString(313578)) Then
 
                     Select Case Left(mIfData.RegisteredMachineNumber, 3)
                         Case EmbeddedStrings.ReadString(313593)
-                            FiscalGlobals.DefaultModel = EmbeddedStrings.ReadString(210537)
+                            FiscalGlobals.PrinterModel = EmbeddedStrings.ReadString(210537)
                         Case EmbeddedStrings.ReadString(313600)
-                            FiscalGlobals.DefaultModel = EmbeddedStrings.ReadString(210522)
+                            FiscalGlobals.PrinterModel = EmbeddedStrings.ReadString(210522)
                             'envio a borrar el flag 0 que es el que coloca la linea de poner impuesto despues
                             mLTrans.Add(EmbeddedStrings.ReadString(311159))
                             Dim ab As Boolean = TfhkaIF.SendCmd(mLTrans.Last)
                         Case EmbeddedStrings.ReadString(313607)
-                            FiscalGlobals.DefaultModel = EmbeddedStrings.ReadString(210552)
+                            FiscalGlobals.PrinterModel = EmbeddedStrings.ReadString(210552)
                         Case EmbeddedStrings.ReadString(313614)
-                            FiscalGlobals.DefaultModel = EmbeddedStrings.ReadString(210573)
+                            FiscalGlobals.PrinterModel = EmbeddedStrings.ReadString(210573)
                         Case EmbeddedStrings.ReadString(313621)
-                            FiscalGlobals.DefaultModel = EmbeddedStrings.ReadString(210462)
+                            FiscalGlobals.PrinterModel = EmbeddedStrings.ReadString(210462)
                         Case EmbeddedStrings.ReadString(313628)
-                            FiscalGlobals.DefaultModel = EmbeddedStrings.ReadString(210372)
+                            FiscalGlobals.PrinterModel = EmbeddedStrings.ReadString(210372)
                         Case EmbeddedStrings.ReadString(313635)
-                            FiscalGlobals.DefaultModel = EmbeddedStrings.ReadString(210423)
+                            FiscalGlobals.PrinterModel = EmbeddedStrings.ReadString(210423)
                         Case EmbeddedStrings.ReadString(313642)
-                            FiscalGlobals.DefaultModel = EmbeddedStrings.ReadString(210445)
+                            FiscalGlobals.PrinterModel = EmbeddedStrings.ReadString(210445)
                     End Select
                 End If
             End If
@@ -1361,7 +1361,7 @@ Public Class FiscalPrinterService2
     Public Shared Sub NoFiscalIF()
         Dim Abrio As Boolean = False
         Abrio = TfhkaIF.SendCmd(EmbeddedStrings.ReadString(314867))
-        Abrio = TfhkaIF.SendCmd(String.Format(EmbeddedStrings.ReadString(314936), FiscalGlobals.DefaultModel))
+        Abrio = TfhkaIF.SendCmd(String.Format(EmbeddedStrings.ReadString(314936), FiscalGlobals.PrinterModel))
         Abrio = TfhkaIF.SendCmd(EmbeddedStrings.ReadString(314967))
         Abrio = TfhkaIF.SendCmd(EmbeddedStrings.ReadString(315004))
     End Sub
@@ -1388,9 +1388,9 @@ Public Class FiscalPrinterService2
 
     Public Shared Sub SendTarj(oPag As cIntrPagoImpFiscal)
         SharedServices.TextLogger.TXTLogJson(EmbeddedStrings.ReadString(315094))
-        SharedServices.TextLogger.TXTLogJson(String.Format(EmbeddedStrings.ReadString(315127), FiscalGlobals.DefaultModel))
+        SharedServices.TextLogger.TXTLogJson(String.Format(EmbeddedStrings.ReadString(315127), FiscalGlobals.PrinterModel))
         Dim IRng As Int32
-        Select Case FiscalGlobals.DefaultModel
+        Select Case FiscalGlobals.PrinterModel
             Case EmbeddedStrings.ReadString(210332), EmbeddedStrings.ReadString(210395), EmbeddedStrings.ReadString(210347), EmbeddedStrings.ReadString(210406), EmbeddedStrings.ReadString(210372)
                 IRng = 19     'numero de item hasta donde se van a recorrer los remarks para la impresion
             Case Else

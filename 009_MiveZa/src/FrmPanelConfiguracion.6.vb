@@ -247,7 +247,7 @@ Partial Public Class FrmPanelConfiguracion
                         ' reservation message replaces the credentials message. PrintConfiguration
                         ' runs either way.
                         If lSacorrelsis.Count < 64 Then
-                            xt = String.Format("Debe dejar 64 facturas reservada en maquina fiscal: {0} => {1}  TIENES {2}", App.FiscalGlobals.DefaultModel, vbNewLine, lSacorrelsis.Count)
+                            xt = String.Format("Debe dejar 64 facturas reservada en maquina fiscal: {0} => {1}  TIENES {2}", App.FiscalGlobals.PrinterModel, vbNewLine, lSacorrelsis.Count)
 
                         End If
                         App.PrinterDispatcher.PrintConfiguration(oConf)

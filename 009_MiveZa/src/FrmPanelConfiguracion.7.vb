@@ -97,9 +97,9 @@ Partial Public Class FrmPanelConfiguracion
             If ocfg.CodFabricante = "DFCD0A" Then
                 Dim lParam = PrinterDispatcher.GetFlagList(ocfg)
                 ' For this maker, fewer than 64 flags means the licence can only be set from
-                ' FiscalGlobals.DefaultModel.
+                ' FiscalGlobals.PrinterModel.
                 If lParam.Count < 64 Then
-                    Dim msg As MsgBoxResult = MsgBox(String.Format("Este proveedor solo puede establecer licencia desde el punto {0}.", FiscalGlobals.DefaultModel), MsgBoxStyle.Critical, "Error al obtener licencia")
+                    Dim msg As MsgBoxResult = MsgBox(String.Format("Este proveedor solo puede establecer licencia desde el punto {0}.", FiscalGlobals.PrinterModel), MsgBoxStyle.Critical, "Error al obtener licencia")
                 End If
             End If
         End If

@@ -56,7 +56,7 @@ Public Class FrmPanelMetodosPagos
         Dim MaxInstrTar As Integer = 10
         Dim MaxInstrTarIGTF As Integer = 24
 
-        Select Case FiscalGlobals.DefaultModel
+        Select Case FiscalGlobals.PrinterModel
             Case "VMAXCOMVE", "VMAXSECUVE", "TOTALSOL", "TOTALVMAX", "APITEC"
                 ' These models accept 18 instruments. All others keep the limit of 10.
                 MaxInstrTar = 18

@@ -219,11 +219,11 @@ Public Class FrmPpal
         Me.lbSucursal.Text = $"{oConfig.CodSucu} -No existe tabla en BD."
       End Try
       iCant = 2
-      oConfig.MaxSt = FiscalCatalog.getMaxSt(FiscalGlobals.DefaultModel, oConfig)
+      oConfig.MaxSt = FiscalCatalog.getMaxSt(FiscalGlobals.PrinterModel, oConfig)
       iCant = 3
       If oConfig.Supervisar Then
         sumliValMontoTopes = PrinterDispatcher.GetAccumulatedIf(oConfig, NameOf(oConfig.topesIF))
-        oConfig.topesIF = FiscalCatalog.getTopes(FiscalGlobals.DefaultModel, oConfig)
+        oConfig.topesIF = FiscalCatalog.getTopes(FiscalGlobals.PrinterModel, oConfig)
       End If
       iCant = 4
       If sActualizarBD Then EnviarLISTAIVA()
@@ -258,7 +258,7 @@ Public Class FrmPpal
   End Sub
 
   Private Sub Status_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Status.MouseClick
-    If Me.btContinuar.Text = "Iniciar Spooler" And Not FiscalGlobals.IsTestMode And e.Button = MouseButtons.Right Then
+    If Me.btContinuar.Text = "Iniciar Spooler" And Not FiscalGlobals.SpoolerRunning And e.Button = MouseButtons.Right Then
       ' Explorer opens only on a right-click while the spooler is idle.
       Dim iRes As Integer = Shell(String.Format("explorer ""{0}""", FiscalGlobals.BaseDirectory), AppWinStyle.NormalFocus, False, -1)
     End If
@@ -290,19 +290,19 @@ Public Class FrmPpal
           System.Threading.Thread.Sleep(CInt(iTime))
           bFirstRun = False
         End If
-        ' With DetenerEnvioTransPendientes set, any pending document clears IsTestMode. That ends
+        ' With DetenerEnvioTransPendientes set, any pending document clears SpoolerRunning. That ends
         ' this loop at the next line and stops the Timer cycle after the status refresh.
         If oConfig.DetenerEnvioTransPendientes Then
           Dim iDocs = SpoolerQueries.getDocPendientes(oConfig)
-          If iDocs > 0 Then FiscalGlobals.IsTestMode = False
+          If iDocs > 0 Then FiscalGlobals.SpoolerRunning = False
         End If
-        If Not FiscalGlobals.IsTestMode Then Exit For 'Terminar el loop  
+        If Not FiscalGlobals.SpoolerRunning Then Exit For 'Terminar el loop  
         Dim oCydeTra As New cCydeTra With {.oConfig = oConfig, .oTransERP = oTransERP}
         Dim lsVal = FiscalGlobals.ProcessTransaction(oCydeTra, False)
       Next
     Else
       ' EndsWith is case-sensitive here, so only lower-case ".json" and ".mov" names are picked.
-      ' This branch never checks IsTestMode, so every listed file is sent in the same pass.
+      ' This branch never checks SpoolerRunning, so every listed file is sent in the same pass.
       Dim lsFiles = Directory.EnumerateFiles(FiscalGlobals.SpoolInputFolder, "*.*").Where(Function(w) w.EndsWith(".json") Or w.EndsWith(".mov")).ToList
       For Each sDoc As String In lsFiles
         iCont += 1
@@ -439,11 +439,11 @@ Public Class FrmPpal
     End If
 
     'Validar si esta trabajando o no para habilitar el botón de Continuar
-    If Not FiscalGlobals.IsTestMode Then
+    If Not FiscalGlobals.SpoolerRunning Then
       ' The label text was set from an Integer above, so CInt can parse it.
       lbDocumentosPendientes.Cursor = If(CInt(lbDocumentosPendientes.Text) > 0, Cursors.Hand, Cursors.Default)
       lbStatus.Cursor = Cursors.Hand
-      ' With IsTestMode False the cycle ends here. The Timer stays off, and the button goes back
+      ' With SpoolerRunning False the cycle ends here. The Timer stays off, and the button goes back
       ' to "Iniciar Spooler" and is enabled below.
       CProg.IsRunning = False : Timer.Enabled = False
       If oConfig.EstaView And oConfig.Estacion.Length > 0 Then
@@ -490,7 +490,7 @@ Public Class FrmPpal
     Else
       ' This is the only place the Timer is turned back on after a pass. EnviarPCMDSIF and
       ' EnviarDocumentosAlServidor turn it off, so each pass schedules the next one only while
-      ' IsTestMode stays True.
+      ' SpoolerRunning stays True.
       Timer.Enabled = True
       Me.btContinuar.Text = "Finalizar Spooler"
     End If
@@ -564,7 +564,7 @@ Public Class FrmPpal
         Me.btContinuar.Enabled = False
         ' Stopping only clears the flag. The running pass leaves its document loop at the next
         ' check, and the status refresh that follows resets the caption and re-enables the button.
-        FiscalGlobals.IsTestMode = False
+        FiscalGlobals.SpoolerRunning = False
         Return
       Case "Iniciar Spooler"
       Case Else
@@ -572,10 +572,10 @@ Public Class FrmPpal
     End Select
     Dim aFuentes As String() = {"FDB", "SQL"}
     bFirstRun = True
-    ' For FDB and SQL sources IsTestMode starts False, so the Timer runs one pass and the cycle
+    ' For FDB and SQL sources SpoolerRunning starts False, so the Timer runs one pass and the cycle
     ' stops when the status refresh sees the flag. These are the same sources for which Load turns
     ' on file dropping.
-    FiscalGlobals.IsTestMode = Not aFuentes.Contains(oConfig?.oOtraFuenteDatos?.FuenteDatos)
+    FiscalGlobals.SpoolerRunning = Not aFuentes.Contains(oConfig?.oOtraFuenteDatos?.FuenteDatos)
     Me.lbDocumentosPendientes.Cursor = Cursors.Default
     Me.lbStatus.Cursor = Cursors.Default
     Me.btReporteX.Visible = False
@@ -716,7 +716,7 @@ Public Class FrmPpal
     Dim bListo As Boolean = Me.btContinuar.Text = "Iniciar Spooler"
     Select Case e.KeyValue
       Case Keys.B
-        If Me.btContinuar.Text = "Iniciar Spooler" And Not FiscalGlobals.IsTestMode Then
+        If Me.btContinuar.Text = "Iniciar Spooler" And Not FiscalGlobals.SpoolerRunning Then
           My.Forms.FrmBuscarTransaccion.oConfig = oConfig
           Dim dr As DialogResult = My.Forms.FrmBuscarTransaccion.ShowDialog()
         End If
@@ -727,11 +727,11 @@ Public Class FrmPpal
       Case Keys.P
         If Me.btContinuar.Enabled Then Me.btContinuar.PerformClick()
       Case Keys.X
-        If Me.btContinuar.Text = "Iniciar Spooler" And Not FiscalGlobals.IsTestMode Then Imprimir_RepX()
+        If Me.btContinuar.Text = "Iniciar Spooler" And Not FiscalGlobals.SpoolerRunning Then Imprimir_RepX()
       Case Keys.Z
-        If Me.btContinuar.Text = "Iniciar Spooler" And Not FiscalGlobals.IsTestMode Then imprimirReporteZ()
+        If Me.btContinuar.Text = "Iniciar Spooler" And Not FiscalGlobals.SpoolerRunning Then imprimirReporteZ()
       Case Keys.L
-        If Me.btContinuar.Text = "Iniciar Spooler" And Not FiscalGlobals.IsTestMode Then
+        If Me.btContinuar.Text = "Iniciar Spooler" And Not FiscalGlobals.SpoolerRunning Then
           Me.Cursor = Cursors.WaitCursor
           Try
             SharedServices.TextLogger.TXTLogVer()
@@ -740,7 +740,7 @@ Public Class FrmPpal
           Me.Cursor = Cursors.Default
         End If
       Case Keys.V
-        If Me.btContinuar.Text = "Iniciar Spooler" And Not FiscalGlobals.IsTestMode Then
+        If Me.btContinuar.Text = "Iniciar Spooler" And Not FiscalGlobals.SpoolerRunning Then
           My.Forms.FrmVerificarID.oAConf = oConfig
           Dim dr As DialogResult = My.Forms.FrmVerificarID.ShowDialog()
           Me.Cursor = Cursors.Default
@@ -802,10 +802,10 @@ Public Class FrmPpal
           Me.btContinuar.Enabled = True
           ' A valid licence starts the spooler directly. ValidarDocumentosPendientes(True) above
           ' started the status refresh, and its completion runs on the UI thread after this method
-          ' returns. It therefore sees the IsTestMode set below and turns the Timer on.
+          ' returns. It therefore sees the SpoolerRunning set below and turns the Timer on.
           Me.btContinuar.Text = "Finalizar Spooler"
           Dim aFuentes As String() = {"FDB", "SQL"}
-          FiscalGlobals.IsTestMode = Not aFuentes.Contains(oConfig?.oOtraFuenteDatos?.FuenteDatos)
+          FiscalGlobals.SpoolerRunning = Not aFuentes.Contains(oConfig?.oOtraFuenteDatos?.FuenteDatos)
           Select Case oConfig.CodFabricante
             Case "02"
               Me.lbUltFactD.Text = "ÚLTIMO DOC."

@@ -52,7 +52,7 @@ Public Class JSON
             With oTF.oConfig
                 .CodFabricante = oConfig.CodFabricante
                 .Puerto = oConfig.Puerto
-                .MaxSt = FiscalCatalog.getMaxSt(DefaultModel, oConfig)
+                .MaxSt = FiscalCatalog.getMaxSt(PrinterModel, oConfig)
                 .Archivo = sFiles
                 .PrefijoPVenta = SpoolerQueries.getPrefijoFacturaPuntoVentas(oConfig)
             End With

@@ -399,7 +399,7 @@ Public Class QbdAdapter
             ' A negative last invoice number means no invoices are available. The user is warned
             ' and an empty list is returned without any query being made.
             If iUltNumReal < 0 Then
-                FiscalGlobals.IsTestMode = False
+                FiscalGlobals.SpoolerRunning = False
                 MsgBox(_NO_HAY_FACTURAS, MsgBoxStyle.OkOnly, "Aviso")
                 Return New List(Of cTransERP)
             End If
@@ -648,7 +648,7 @@ Public Class QbdAdapter
             ' A failed host query (empty sTabla) is only logged and shows no message box.
             If sTabla <> "" Then MsgBox(sMensError, MsgBoxStyle.OkOnly, _ERROR)
             SharedServices.TextLogger.TXTLogJson(sMensError)
-            FiscalGlobals.IsTestMode = False
+            FiscalGlobals.SpoolerRunning = False
             Return ""
         Finally
             'End session and close connection.

@@ -511,10 +511,10 @@ Public Class SELBERIXOdoo
             Case "ADImpFis" 'Autonumerados
                 ' CInt throws on non-numeric text, so sNumero must be an integer here.
                 Dim iP As Integer = CInt(sNumero)
-                ' A negative number switches IsTestMode off and warns the user before a fallback
+                ' A negative number switches SpoolerRunning off and warns the user before a fallback
                 ' filter is set.
                 If iP < 0 Then
-                    IsTestMode = False
+                    SpoolerRunning = False
                     MsgBox("Número para autonumerar incorrecto", MsgBoxStyle.OkOnly, "127496")
                     lAccMoveLineF = (New List(Of String) From {"date", "=", "127523"}).ToJsonArray()
                 ElseIf CInt(sNumero) < 1 Then 'ceros

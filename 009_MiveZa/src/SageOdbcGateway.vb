@@ -252,7 +252,7 @@ Public Class SageOdbcGateway
                 Return SAGEToLTrans(lTranA, lClientes)
 
             Else
-                FiscalGlobals.IsTestMode = False
+                FiscalGlobals.SpoolerRunning = False
                 MsgBox(My.Resources.NoValido, MsgBoxStyle.OkOnly, My.Resources.TituloMensaje)
                 Return New List(Of CydeTra.cTransERP)
             End If
@@ -459,7 +459,7 @@ Public Class SageOdbcGateway
             SharedServices.TextLogger.TXTLogJson(String.Format(My.Resources.fechaNotaEntaceptada, bUpDOWN))
 
             If bUpDOWN = vbNo Then
-                FiscalGlobals.IsTestMode = False
+                FiscalGlobals.SpoolerRunning = False
 
                 oTrSage.ONumero = Nothing
                 oTrSage.lItemsTrans = New List(Of CydeTra.cItemTrans)
@@ -479,7 +479,7 @@ Public Class SageOdbcGateway
             If sDifTrans > 1 Then
                 Dim icontinuar As MsgBoxResult = MsgBox(String.Format(My.Resources.alNumTransa, oTrSage.NumeroD, oTrSage.Descrip, lNumD, vbCrLf), MsgBoxStyle.OkOnly, My.Resources.NotaEntrega)
 
-                FiscalGlobals.IsTestMode = False
+                FiscalGlobals.SpoolerRunning = False
                 oTrSage.ONumero = Nothing
                 oTrSage.lItemsTrans = New List(Of CydeTra.cItemTrans)
             End If
@@ -498,7 +498,7 @@ Public Class SageOdbcGateway
                         If Not oResSave.EsError Then
                             oTrSage.NumeroD = oResSave.NUMEROD
                         Else
-                            FiscalGlobals.IsTestMode = False
+                            FiscalGlobals.SpoolerRunning = False
                         End If
                     Else
                         oTrSage.NumeroD = oTranAnt.NumeroD
@@ -520,8 +520,8 @@ Public Class SageOdbcGateway
         Dim str As String = oSGEncabezado.toJson()
         Dim base64 As String = Convert.ToBase64String(Text.Encoding.UTF8.GetBytes(str))
         Dim res As Boolean = putGarnoVio_SAGE50Audit(oSGEncabezado.PostOrder, iTicks, base64)
-        ' A failed audit insert only clears IsTestMode. The function returns True regardless.
-        If Not res Then FiscalGlobals.IsTestMode = False
+        ' A failed audit insert only clears SpoolerRunning. The function returns True regardless.
+        If Not res Then FiscalGlobals.SpoolerRunning = False
 
         Dim Registr As Boolean = SharedServices.TextLogger.Objetos2jsonFiles(sPath, oSGEncabezado)
         SharedServices.TextLogger.TXTLogJson(String.Format(My.Resources.regOBje, sPath))

@@ -459,8 +459,8 @@ Public Class SpoolerQueries
         Dim sEsta As String = ""
         Dim sSIF As String = "0"
         Dim sPagosT As String = ""
-        If FiscalGlobals.ConfigPath?.Length <> 0 AndAlso Not FiscalCatalog.getVENImpDigital().Contains(oConfig.CodFabricante) Then
-            sEsta = $" AND codmodel = '{FiscalGlobals.ConfigPath}'"
+        If FiscalGlobals.StationCodesSql?.Length <> 0 AndAlso Not FiscalCatalog.getVENImpDigital().Contains(oConfig.CodFabricante) Then
+            sEsta = $" AND codmodel = '{FiscalGlobals.StationCodesSql}'"
         End If
         If oTrERP.ErrorIF Then
             sSIF = "0"
@@ -603,8 +603,8 @@ Public Class SpoolerQueries
 
     Public Shared Function getUltTranDB(oConfig As cConfig, sTipo As String) As cTransERP
         Dim sCodFiscal As String = "", sLibre As String
-        If FiscalGlobals.ConfigPath?.Length > 0 AndAlso Not FiscalCatalog.getVENImpDigital().Contains(oConfig.CodFabricante) Then
-            sCodFiscal = $"{FiscalGlobals.ConfigPath}."
+        If FiscalGlobals.StationCodesSql?.Length > 0 AndAlso Not FiscalCatalog.getVENImpDigital().Contains(oConfig.CodFabricante) Then
+            sCodFiscal = $"{FiscalGlobals.StationCodesSql}."
         End If
 
         sLibre = $"and TipoFac = '{sTipo}'"
@@ -635,8 +635,8 @@ Public Class SpoolerQueries
 
     Public Shared Function getDocPendientes(oC As cConfig)
         Dim sLibre As String = ""
-        If FiscalGlobals.ConfigPath?.Length And FiscalGlobals.ConfigPath <> "0" Then
-            sLibre = $"{FiscalGlobals.ConfigPath}."
+        If FiscalGlobals.StationCodesSql?.Length And FiscalGlobals.StationCodesSql <> "0" Then
+            sLibre = $"{FiscalGlobals.StationCodesSql}."
         End If
         ConnectionString = $"SELECT count(*) FROM SAFACT
                 WHERE CodSucu = '{oC.CodSucu}' and Ordenz = '     ' and codsucu like '{sLibre}%' "

@@ -44,8 +44,8 @@ Public Class VmaxVe
         Dim nInTime As Integer = oVmaxFiscalP.ObtenerReporteInformativo()
         Dim s As String = oVmaxFiscalP.RetornoMI.sSerial
         App.FiscalGlobals.NoModel = If(s?.Length > 0, s, "Error : No se pudo abrir el puerto ")
-        ' DefaultModel is set only when a serial was read. Otherwise it is cleared.
-        App.FiscalGlobals.DefaultModel = If(s?.Length > 0, "¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡", "")
+        ' PrinterModel is set only when a serial was read. Otherwise it is cleared.
+        App.FiscalGlobals.PrinterModel = If(s?.Length > 0, "¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡¡", "")
         Return App.FiscalGlobals.NoModel
 
     End Function

@@ -98,7 +98,7 @@ Partial Public Class ZohoApi
             Dim lTrans = getTransacciones(oConfig, oTran).invoices
             Return ZohoToLTrans(lTrans)
         Else
-            App.FiscalGlobals.IsTestMode = False
+            App.FiscalGlobals.SpoolerRunning = False
             Return New List(Of CydeTra.cTransERP)
         End If
     End Function

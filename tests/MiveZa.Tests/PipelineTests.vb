@@ -22,7 +22,7 @@ Public Class PipelineTests
         Environment.SetEnvironmentVariable("FPSIM_DIR", Path.Combine(_dir, "fpsim"))
         Directory.CreateDirectory(Path.Combine(_dir, "fpsim"))
         ' No station filter (set when a saved config is loaded, e.g. by a screen test before this one).
-        FiscalGlobals.ConfigPath = Nothing
+        FiscalGlobals.StationCodesSql = Nothing
         File.WriteAllText(Path.Combine(_dir, TalteRex.Conectar.ArchivoUDL), "[oledb]" & vbCrLf & "Provider=SQLite;Data Source=erp.db;Initial Catalog=ERP" & vbCrLf)
         SharedServices.ConnectionParameters = SharedServices.ConnectorPrimary.Conexion(Path.Combine(_dir, TalteRex.Conectar.ArchivoUDL))
         Assert.True(Sql(File.ReadAllText(Path.Combine(Repo, "stubs", "ErpDatabase", "erp_schema.sql"))))
@@ -94,7 +94,7 @@ Public Class PipelineTests
         If sFabricante <> "TU" Then File.WriteAllText(Path.Combine(_dir, "fpsim", "state.txt"), "Error=" & CInt(CDbl(EmbeddedStrings.ReadString(110776))))
         Dim oConfig = Config(sPais, sFabricante)
         PrinterDispatcher.OpenPrinter(oConfig)
-        oConfig.MaxSt = FiscalCatalog.getMaxSt(FiscalGlobals.DefaultModel, oConfig)
+        oConfig.MaxSt = FiscalCatalog.getMaxSt(FiscalGlobals.PrinterModel, oConfig)
         Dim dispatch As Func(Of cCydeTra, cRespProv) = AddressOf EnviarDocFiscal.SendPanamaTransaction
         If sFabricante = "TF" Then dispatch = AddressOf EnviarDocFiscal.SendVenezuelaTransaction
         If sFabricante = "TP" Then dispatch = AddressOf EnviarDocFiscal.DOM

@@ -14,12 +14,12 @@ Public Class ScreensTests
     Private Shared ReadOnly Repo As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", ".."))
     Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "mzscreens-" & Guid.NewGuid().ToString("N"))
 
-    ' ConfigStore.LoadConfig leaves the stations in FiscalGlobals.ConfigPath (a filter of the document queries) and the forms
+    ' ConfigStore.LoadConfig leaves the stations in FiscalGlobals.StationCodesSql (a filter of the document queries) and the forms
     ' set the thread culture: other tests start without them.
     Private ReadOnly _culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        FiscalGlobals.ConfigPath = Nothing
+        FiscalGlobals.StationCodesSql = Nothing
         Threading.Thread.CurrentThread.CurrentCulture = _culture
         ' FrmConf and its settings panel are default instances (My.Forms) that keep the side-menu item and config they had.
         MyProject.Forms.FrmConf = Nothing

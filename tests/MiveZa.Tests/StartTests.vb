@@ -29,7 +29,7 @@ Public Class StartTests
         cnx.Conexion(Path.Combine(dir, TalteRex.Conectar.ArchivoUDL))
         Assert.True(cnx.Ejecutar(File.ReadAllText(Path.Combine(Repo, "stubs", "ErpDatabase", "erp_schema.sql"))) >= 0)
         Assert.True(cnx.Ejecutar("INSERT INTO SACONF (CodSucu, Descrip, idVersion, idFiscal) VALUES ('EXEDFS', 'EMPRESA', 70000, 'J000000001')") >= 0)
-        ' The saved config lives where FiscalGlobals.ProgramLogPath names it (a hidden-string path: its placeholder).
+        ' The saved config lives where FiscalGlobals.ConfigFilePath names it (a hidden-string path: its placeholder).
         If config IsNot Nothing Then File.WriteAllText(Path.Combine(dir, EmbeddedStrings.ReadString(335319)), config)
         Return dir
     End Function

@@ -11,7 +11,7 @@ Module ConfigStore
 			If config.Estacion.Length > 1 Then
 				SpoolerQueries.putControl(config)
 			End If
-			SharedServices.TextLogger.WriteTextFile(FiscalGlobals.ProgramLogPath, Newtonsoft.Json.JsonConvert.SerializeObject(config, Newtonsoft.Json.Formatting.Indented))
+			SharedServices.TextLogger.WriteTextFile(FiscalGlobals.ConfigFilePath, Newtonsoft.Json.JsonConvert.SerializeObject(config, Newtonsoft.Json.Formatting.Indented))
 		Catch ex As Exception
 			SharedServices.TextLogger.TXTLogJson($"Error Save Json {ex.Message}{ex.StackTrace}")
 			MsgBox(ex.Message, , $"{ProgramSettings.ProgramInfo.sNombre} Save Json")
@@ -22,13 +22,13 @@ Module ConfigStore
 		Dim saveRequired As Boolean = False
 		Dim cGetODBCs As Boolean = False
 		Dim oRet As New CydeTra.cConfig
-		If IO.File.Exists(FiscalGlobals.ProgramLogPath) Then
+		If IO.File.Exists(FiscalGlobals.ConfigFilePath) Then
 			Try
 
 				' Any exception from here on is treated as invalid settings and forces the restart
 				' below.
-				oRet = Newtonsoft.Json.JsonConvert.DeserializeObject(Of CydeTra.cConfig)(My.Computer.FileSystem.ReadAllText(FiscalGlobals.ProgramLogPath))
-				If oRet.CodEsta.Count > 0 Then FiscalGlobals.ConfigPath = oRet.CodEstaSQL
+				oRet = Newtonsoft.Json.JsonConvert.DeserializeObject(Of CydeTra.cConfig)(My.Computer.FileSystem.ReadAllText(FiscalGlobals.ConfigFilePath))
+				If oRet.CodEsta.Count > 0 Then FiscalGlobals.StationCodesSql = oRet.CodEstaSQL
 				Dim oInfoEmpresa As CydeTra.cCompanyData = SpoolerQueries.getSACONF("EXEDFS")
 				oRet.AppInfo = SharedServices.ConnectorPrimary.getVersionProgramaCompleta(ProgramSettings.ProgramInfo)
 				oRet.idFiscal = oInfoEmpresa.idFiscal
@@ -109,8 +109,8 @@ Module ConfigStore
 		' Both files are deleted and the app restarts on a parse failure or a company mismatch, so
 		' the next run begins with fresh settings.
 		If cGetODBCs Then
-			IO.File.Delete(FiscalGlobals.ProgramLogPath)
-			IO.File.Delete(FiscalGlobals.ProgramConfigPath)
+			IO.File.Delete(FiscalGlobals.ConfigFilePath)
+			IO.File.Delete(FiscalGlobals.PaymentSetFilePath)
 			Application.Restart()
 			Application.ExitThread()
 		End If

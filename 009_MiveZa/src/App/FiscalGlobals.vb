@@ -1,24 +1,24 @@
 Imports MiveZa
 Namespace Global.App
 Module FiscalGlobals
-    Public ConfigPath As String
+    Public StationCodesSql As String
     ''' <summary>
     ''' Auditar la Transacción Fiscal para Desarrollo y Soporte
     ''' </summary>
     Public AuditEnabled As Boolean
     Public MainForm As System.Windows.Forms.Form = My.Forms.FrmSplashFactElec
     Public NoModel As String = ""
-    Public DefaultModel As String = ""
+    Public PrinterModel As String = ""
     ''' <summary>
     ''' This is the process working directory, not the executable's folder; every path below is
     ''' built from it once, at module start.
     ''' </summary>
     Public BaseDirectory As String =
     System.IO.Directory.GetCurrentDirectory()
-    Public ProgramLogPath As String =
+    Public ConfigFilePath As String =
     String.Format(EmbeddedStrings.ReadString(335319), BaseDirectory _
                   , ProgramSettings.ProgramInfo.Nombre_Programa)
-    Public ProgramConfigPath As String =
+    Public PaymentSetFilePath As String =
     String.Format(EmbeddedStrings.ReadString(335344), BaseDirectory _
                   , ProgramSettings.ProgramInfo.Nombre_Programa)
     Public ErrorLogPath As String = String.Format(EmbeddedStrings.ReadString(335379), BaseDirectory)
@@ -39,7 +39,7 @@ Module FiscalGlobals
     Public LastResponse As String = ""
     Public FiscalLogFile As String = EmbeddedStrings.ReadString(333439)
     Public ServiceUrl As String = EmbeddedStrings.ReadString(110600)
-    Public IsTestMode As Boolean = False
+    Public SpoolerRunning As Boolean = False
     ''' <summary>Set while a source reads its last numbers (ADOfiBarman clears it when there are none).</summary>
     Public enProcesoUltimoNumero As Boolean = False
     Public ErrorMessage As String = EmbeddedStrings.ReadString(335530)
@@ -56,7 +56,7 @@ Module FiscalGlobals
             Dim success = True
             Dim startedAt = Now
             ' Overwrites any model already held in config before the printer is queried.
-            config.sModel = DefaultModel
+            config.sModel = PrinterModel
             Dim printerStatus = PrinterDispatcher.GetPrinterStatus(config)
             Dim serialNumber As String = PrinterDispatcher.GetSerialNumber(config)
             'Validación AntiClon

@@ -199,9 +199,9 @@ If oTrans.ReEnvio Then
 MsgBox(sMsgUser, MsgBoxStyle.OkOnly, ProgramSettings.ProgramInfo.sNombre)
 Else
 sMsgUser &= EmbeddedStrings.ReadString(305753)
-' No is the default button, and choosing it sets IsTestMode to False.
+' No is the default button, and choosing it sets SpoolerRunning to False.
 If MsgBox(sMsgUser, vbYesNo + vbDefaultButton2, ProgramSettings.ProgramInfo.sNombre) = vbNo Then
-FiscalGlobals.IsTestMode = False
+FiscalGlobals.SpoolerRunning = False
 End If
 End If
 End If
@@ -219,7 +219,7 @@ Call SharedServices.TextLogger.TXTLogJson(String.Format(EmbeddedStrings.ReadStri
 Dim oResp As cRespTran = SpoolerQueries.putTransaccion(oTrans)
 If oResp.EsError And oConfig.oOtraFuenteDatos.FuenteDatos = EmbeddedStrings.ReadString(5614) Then
 MsgBox(oResp.ErrorMsg, Title:=EmbeddedStrings.ReadString(306070))
-FiscalGlobals.IsTestMode = False
+FiscalGlobals.SpoolerRunning = False
 End If
 
 Call SharedServices.TextLogger.TXTLogJson(String.Format(EmbeddedStrings.ReadString(306109), oResp.EsError, oResp.ErrorMsg))

@@ -482,7 +482,7 @@ Friend Class PrinterBridge
                 SMfpS1 = bFpCtrl.GetS1PrinterData()
                 SMfp = bFpCtrl.GetSVPrinterData()
                 ' PrintDiagnostics embeds this model in one of its commands.
-                FiscalGlobals.DefaultModel = SMfp.Model.ToString
+                FiscalGlobals.PrinterModel = SMfp.Model.ToString
 
             End If
 
@@ -610,7 +610,7 @@ Friend Class PrinterBridge
 
         ' Each result overwrites the one before, so all four commands are sent whatever happens.
         Stus = bFpCtrl.SendCmd(EmbeddedStrings.ReadString(314867))
-        Stus = bFpCtrl.SendCmd(String.Format(EmbeddedStrings.ReadString(314936), FiscalGlobals.DefaultModel))
+        Stus = bFpCtrl.SendCmd(String.Format(EmbeddedStrings.ReadString(314936), FiscalGlobals.PrinterModel))
         Stus = bFpCtrl.SendCmd(EmbeddedStrings.ReadString(314967))
         Stus = bFpCtrl.SendCmd(EmbeddedStrings.ReadString(315004))
 

@@ -656,11 +656,11 @@ Namespace Global.App
             ' A file that fails to read or deserialize is deleted and an empty payment set is
             ' returned, without the default card. The next call then finds no file and builds the
             ' default.
-            If File.Exists(FiscalGlobals.ProgramConfigPath) Then
+            If File.Exists(FiscalGlobals.PaymentSetFilePath) Then
                 Try
-                    payments = JsonConvert.DeserializeObject(Of CydeTra.cIntrPagoImpFiscal)(My.Computer.FileSystem.ReadAllText(FiscalGlobals.ProgramConfigPath))
+                    payments = JsonConvert.DeserializeObject(Of CydeTra.cIntrPagoImpFiscal)(My.Computer.FileSystem.ReadAllText(FiscalGlobals.PaymentSetFilePath))
                 Catch ex As Exception
-                    File.Delete(FiscalGlobals.ProgramConfigPath)
+                    File.Delete(FiscalGlobals.PaymentSetFilePath)
                 End Try
             Else
                 ' With no file, the default holds one card, number 7, "Bicentenario".
@@ -675,7 +675,7 @@ Namespace Global.App
                 ' MaxSt is computed from the default model and stored on the config before
                 ' ProcessTransaction runs, so the transaction sees the new limit. Any error is
                 ' logged and returns False.
-                fiscalData.oConfig.MaxSt = FiscalCatalog.getMaxSt(FiscalGlobals.DefaultModel, fiscalData.oConfig)
+                fiscalData.oConfig.MaxSt = FiscalCatalog.getMaxSt(FiscalGlobals.PrinterModel, fiscalData.oConfig)
                 Return FiscalGlobals.ProcessTransaction(fiscalData, True)
             Catch ex As Exception
                 SharedServices.TextLogger.TXTLogJson(String.Format("error:{0} - StackTrace: {1}", ex.Message, ex.StackTrace))
