@@ -64,8 +64,8 @@ Public Class PrinterJobTests
     <Fact>
     Public Sub MemoryRangeByNumberAndByDateSendTheirCommands()
         AppState.Manufacturer = "0"
-        FiscalPrinterCommands.SendFormattedCommand(0, 1, 3)
-        FiscalPrinterCommands.SendDateRangeReport(1, Date.Today, Date.Today)
+        FiscalPrinterCommands.PrintZReportRange(0, 1, 3)
+        FiscalPrinterCommands.PrintZReportDateRange(1, Date.Today, Date.Today)
         Assert.Equal(2, Journal().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Count(Function(l) l.Contains("|SendCmd|")))
     End Sub
 
@@ -74,7 +74,7 @@ Public Class PrinterJobTests
     <InlineData("3")>
     Public Sub DrawerOpens(maker As String)
         AppState.Manufacturer = maker
-        FiscalPrinterCommands.RunPrinterQuery()
+        FiscalPrinterCommands.OpenDrawer()
         Assert.Equal("1", State("Drawer"))
     End Sub
 
@@ -84,7 +84,7 @@ Public Class PrinterJobTests
     <InlineData("3", "|pnpdll|PFCierraNF|")>
     Public Sub NonFiscalDocumentPrints(maker As String, expected As String)
         AppState.Manufacturer = maker
-        FiscalPrinterCommands.RunFiscalClosure()
+        FiscalPrinterCommands.PrintNonFiscalDocument()
         Assert.Contains(expected, Journal())
         If maker <> "0" Then Assert.Equal("1", State("LastNonFiscal"))
     End Sub
@@ -94,7 +94,7 @@ Public Class PrinterJobTests
     <InlineData("3", "|pnpdll|PFreset|")>
     Public Sub ResetCancelsTheOpenDocument(maker As String, expected As String)
         AppState.Manufacturer = maker
-        FiscalPrinterCommands.ReprintLastDocument()
+        FiscalPrinterCommands.CancelOpenDocument()
         Assert.Contains(expected, Journal())
         Assert.Equal("0", State("DocOpen"))
     End Sub

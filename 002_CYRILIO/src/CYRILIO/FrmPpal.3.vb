@@ -62,7 +62,7 @@ Partial Public Class FrmPpal
             Tab2.Text = StringTable.GetString(65983)
         End If
         ' This flag decides what the MTGaveta click does. When true, the screen is refreshed. When
-        ' false, the printer query runs.
+        ' false, the drawer opens.
         _stateFlag = False
         If AppState.BranchCode.Length > 0 Or AppState.ReservedText.Length = 0 Then
             _stateFlag = True
@@ -87,7 +87,7 @@ Partial Public Class FrmPpal
             Call RefreshMainScreen()
             Me.Enabled = True
         Else
-            Call FiscalPrinterCommands.RunPrinterQuery()
+            Call FiscalPrinterCommands.OpenDrawer()
         End If
     End Sub
 
@@ -105,7 +105,7 @@ Partial Public Class FrmPpal
 
     Private Sub OnNonFiscalClick(ByVal sender As Object, ByVal e As EventArgs) Handles MTNoFiscal.Click
         If AppState.ReservedText <> "" Then
-            Call FiscalPrinterCommands.RunFiscalClosure()
+            Call FiscalPrinterCommands.PrintNonFiscalDocument()
         End If
     End Sub
 
@@ -137,10 +137,10 @@ Partial Public Class FrmPpal
             Case 0
                 ' A zero in either bound counts as not entered, and nothing is sent.
                 If intDesde.Value <> 0 And intHasta.Value <> 0 Then
-                    Call FiscalPrinterCommands.SendFormattedCommand(cbTipoDoc.SelectedIndex, intDesde.Value, intHasta.Value)
+                    Call FiscalPrinterCommands.PrintZReportRange(cbTipoDoc.SelectedIndex, intDesde.Value, intHasta.Value)
                 End If
             Case 1
-                Call FiscalPrinterCommands.SendDateRangeReport(cbTipoDoc.SelectedIndex, dtFechaDesde.Value, dtFechaHasta.Value)
+                Call FiscalPrinterCommands.PrintZReportDateRange(cbTipoDoc.SelectedIndex, dtFechaDesde.Value, dtFechaHasta.Value)
         End Select
     End Sub
 

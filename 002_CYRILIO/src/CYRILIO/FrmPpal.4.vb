@@ -96,7 +96,7 @@ Partial Public Class FrmPpal
         ' Reprinting runs only when ReservedText holds some text, the same value copied to the
         ' clipboard.
         If Licensing.AppState.ReservedText <> "" Then
-            Licensing.FiscalPrinterCommands.ReprintLastDocument()
+            Licensing.FiscalPrinterCommands.CancelOpenDocument()
         End If
     End Sub
 End Class

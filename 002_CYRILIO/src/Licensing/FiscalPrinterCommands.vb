@@ -296,7 +296,7 @@ Module FiscalPrinterCommands
                 AddListEntry(String.Format(StringTable.GetString(68372), lsTmp))
         End Select
     End Sub
-    Public Sub SendFormattedCommand(reportType As Integer, fromNumber As Integer, toNumber As Integer) 'PrintZreportRango
+    Public Sub PrintZReportRange(reportType As Integer, fromNumber As Integer, toNumber As Integer) 'PrintZreportRango
 
         Dim printerModel = AppState.Manufacturer
         Select Case printerModel
@@ -331,7 +331,7 @@ Module FiscalPrinterCommands
         End Select
 
     End Sub
-    Public Sub SendDateRangeReport(reportType As Integer, fromDate As Date, toDate As Date) 'PrintZreportRangoFechas
+    Public Sub PrintZReportDateRange(reportType As Integer, fromDate As Date, toDate As Date) 'PrintZreportRangoFechas
 
         Dim printerModel = AppState.Manufacturer
         Select Case printerModel
@@ -359,7 +359,7 @@ Module FiscalPrinterCommands
         End Select
 
     End Sub
-    Public Sub ReprintLastDocument()
+    Public Sub CancelOpenDocument()
 
         Dim printerModel = AppState.Manufacturer
         Select Case printerModel
@@ -393,7 +393,7 @@ Module FiscalPrinterCommands
 
         AddListEntry(StringTable.GetString(68620))
     End Sub
-    Public Sub RunFiscalClosure()
+    Public Sub PrintNonFiscalDocument()
 
         Dim ebResult1 As Boolean
 
@@ -427,8 +427,8 @@ Module FiscalPrinterCommands
 
             Case 3, 4
                 lastResponse = PfPrinterNative.OpenPort(AppState.Port.Replace(StringTable.GetString(67335), ""))
-                ' Opens an invoice, prints two fixed lines and closes it as the closure step for
-                ' these makes.
+                ' Opens an invoice, prints two fixed lines and closes it as the non-fiscal document
+                ' for these makes.
                 lastResponse = PfPrinterNative.OpenInvoice()
 
                 lastResponse = PfPrinterNative.InvoiceLine(StringTable.GetString(68952))
@@ -441,7 +441,7 @@ Module FiscalPrinterCommands
         End Select
         AddListEntry(StringTable.GetString(68620))
     End Sub
-    Public Sub RunPrinterQuery()
+    Public Sub OpenDrawer()
 
         Dim printerModel = AppState.Manufacturer
         ' Only makes 2 and 3 open the drawer. Make 4, unlike in the other methods, does nothing
