@@ -230,7 +230,7 @@ namespace PellaRa
             return cliente;
         }
 
-        private static listaItems gelListaItems(cCydeTra oCydeTra)
+        private static listaItems getListaItems(cCydeTra oCydeTra)
         {
             var oTransERP = oCydeTra.oTransERP;
             var oConfig = oCydeTra.oConfig;
@@ -632,7 +632,7 @@ namespace PellaRa
                 codigoSucursalEmisor = item,
                 tipoSucursal = "1",
                 datosTransaccion = Funciones.getDatosTransaccion(oCydeTra),
-                listaItems = Funciones.gelListaItems(oCydeTra),
+                listaItems = Funciones.getListaItems(oCydeTra),
                 totalesSubTotales = Funciones.getTotalesSubTotales(oTransERP),
                 pedidoComercialGlobal = Funciones.getPedidoComercialGlobal(oTransERP)
             };

@@ -97,7 +97,7 @@ Public Class FrmAjusteIF
             If res = MsgBoxResult.Yes Then
                 ' Disabling the form blocks a second click while the printer call runs.
                 Me.Enabled = False
-                Dim res1 As Boolean = App.PrinterDispatcher.SetMaxStock(vcFun)
+                Dim res1 As Boolean = App.PrinterDispatcher.ReprocessTransaction(vcFun)
                 ' A false result still reports the document as registered, only marked without
                 ' authorization.
                 Dim resp As MsgBoxResult = MsgBox(String.Format("Documento registrado {0}", If(res1, "", "sin Autorizacion")), MsgBoxStyle.OkOnly, App.ProgramSettings.ProgramInfo.sNombre)

@@ -92,7 +92,7 @@ namespace TelteVan.CyneNex
             {
                 return new cInformacionReferencia
                 {
-                    NCFModificado = $"{DGII.Datos.getAjustarNFC(oTF.oReferencia?.NumeroD)}",
+                    NCFModificado = $"{DGII.Datos.getAjustarNCF(oTF.oReferencia?.NumeroD)}",
                     FechaNCFModificado = $"{oTF.oReferencia.Fecha:dd-MM-yyyy}",
                     CodigoModificacion = "1",
                     RazonModificacion = "1",
@@ -403,7 +403,7 @@ namespace TelteVan.CyneNex
             cTransERP oTransERP = cTF.oTransERP;
 
             string fechaVencimientoSecuencia = Datos.getFechaVencimientoSecuencia(oConfig.Vencimiento, tipoComprobante);
-            string ncf = Datos.getAjustarNFC(oTransERP.NumeroD);
+            string ncf = Datos.getAjustarNCF(oTransERP.NumeroD);
 
             // There is a single payment line, using form "1", for the full total.
             List<cTablaFormasPago> TablaFormasPago = new()

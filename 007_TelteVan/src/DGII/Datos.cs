@@ -31,7 +31,7 @@ namespace TelteVan.DGII
         /// characters, or Substring throws. Zeros go between the 3-character prefix and the rest:
         /// "B011" becomes "B01" + "0000000001" = "B010000000001".
         /// </summary>
-        public static string getAjustarNFC(string cadena)
+        public static string getAjustarNCF(string cadena)
         {
             // Verificar si la cadena tiene menos de 13 caracteres
             if (cadena.Length < 13)

@@ -670,7 +670,7 @@ Namespace Global.App
             End If
             Return payments
         End Function
-        Public Shared Function SetMaxStock(fiscalData As CydeTra.cCydeTra) As Boolean
+        Public Shared Function ReprocessTransaction(fiscalData As CydeTra.cCydeTra) As Boolean
             Try
                 ' MaxSt is computed from the default model and stored on the config before
                 ' ProcessTransaction runs, so the transaction sees the new limit. Any error is
