@@ -1,8 +1,8 @@
 // Stand-in for a fiscal printer device (no hardware here): one simulated printer whose state lives in
 // files under $FPSIM_DIR (default ./fpsim): state.txt (key=value: serial, RIF, counters, tax rates,
 // accumulators of the open period), zreports.txt (the Z store, one line per Z) and journal.txt (every
-// command received, one line each). Linked into the TfhkaNet and ZemaImporter stand-ins; the native
-// pnpdll stand-in (stubs/native/pnpdll.c) reads and writes the same files.
+// command received, one line each). Linked into the TfhkaNet, ZemaImporter, VmaxComVe, DfiscalCom and
+// PrinterApi stand-ins; the native pnpdll and bemafi32 stand-ins (stubs/native) read and write the same files.
 using System;
 using System.Collections.Generic;
 using System.Globalization;

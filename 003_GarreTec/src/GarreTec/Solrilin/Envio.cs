@@ -169,7 +169,7 @@ namespace GarreTec.Solrilin
             {
                
                 var Token = objUser?.accessToken;
-                // Logs in only when no token is cached. A cached token is reused as is.
+                // Logs in only when no token is cached. A cached token is reused until the service refuses it.
                 if (objUser?.accessToken == null)
                 {
                     objUser = getUser(oTF);
