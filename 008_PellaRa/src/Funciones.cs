@@ -17,24 +17,24 @@ namespace PellaRa
         {
             var oTransERP = oCydeTra.oTransERP;
             var oConfig = oCydeTra.oConfig;
-            var text = "1";
+            var tipoDocumento = "1";
             // Destination is foreign ("2") only for export class "EX". Every other class, including
             // blanks, is treated as domestic ("1").
-            var text2 = ((oTransERP.oClient.Clase == "EX") ? "2" : "1");
+            var destinoOperacion = ((oTransERP.oClient.Clase == "EX") ? "2" : "1");
             switch (oTransERP.TipoFac)
             {
                 case "FA":
-                    text = "1";
+                    tipoDocumento = "1";
                     switch (oTransERP.oClient.Clase)
                     {
                         case "FE":
-                            text = "2";
+                            tipoDocumento = "2";
                             break;
                         case "EX":
-                            text = "3";
+                            tipoDocumento = "3";
                             break;
                         default:
-                            text = "1";
+                            tipoDocumento = "1";
                             break;
                     }
                     break;
@@ -44,33 +44,33 @@ namespace PellaRa
                     // is attached.
                     if (!(oTransERP.oReferencia?.HaciendaRespuesta?.Length > 0))
                     {
-                        text = "6";
+                        tipoDocumento = "6";
                     }
                     else
                     {
-                        text = "5";
+                        tipoDocumento = "5";
                     }
                     break;
                 case "NC":
                     if (!(oTransERP.oReferencia?.HaciendaRespuesta?.Length > 0))
                     {
-                        text = "8";
+                        tipoDocumento = "8";
                     }
                     else
                     {
-                        text = "7";
+                        tipoDocumento = "7";
                     }
                     break;
                 case "NE":
-                    text = "4";
+                    tipoDocumento = "4";
                     break;
             }
             // The feature is on when credential slot 3 is non-empty and not "NA"
             // (case-insensitive). In that mode the notes are numbered.
-            var flag = !string.IsNullOrEmpty(oConfig.oFactElec.Credenciales[3]?.ToUpper()) && oConfig.oFactElec.Credenciales[3].ToUpper() != "NA";
+            var numerarNotas = !string.IsNullOrEmpty(oConfig.oFactElec.Credenciales[3]?.ToUpper()) && oConfig.oFactElec.Credenciales[3].ToUpper() != "NA";
             var list = oConfig.oFactElec.Credenciales.Skip(4).Take(4).Where(c => c.Length > 0).ToList();
             var informacionInteres = string.Empty;
-            if (!flag)
+            if (!numerarNotas)
             {
                 informacionInteres = oTransERP.NotasCompleta + "\r\n" + string.Join("\r\n", list);
             }
@@ -108,18 +108,17 @@ namespace PellaRa
                 informacionInteres = "1)" + oTransERP.NotasCompleta + "\r\n" + string.Join("\r\n", list2) + "\r\n" + stringBuilder.ToString();
             }
             var tuple = Func.getSucursalYPuntoFacturacion(oConfig.oFactElec.Credenciales[2], oTransERP.FELSucursal);
-            var item2 = tuple.Cod;
-            var item3 = tuple.PuntoFacturacion;
+            var puntoFacturacion = tuple.PuntoFacturacion;
             var datosTransaccion = new datosTransaccion
             {
                 tipoEmision = "1",
-                tipoDocumento = text,
+                tipoDocumento = tipoDocumento,
                 numeroDocumentoFiscal = oTransERP.NumeroD,
-                puntoFacturacionFiscal = item3,
+                puntoFacturacionFiscal = puntoFacturacion,
                 fechaEmision = oTransERP.FechaE.ToString("yyyy-MM-dd"),
                 naturalezaOperacion = "1",
                 tipoOperacion = "2",
-                destinoOperacion = text2,
+                destinoOperacion = destinoOperacion,
                 formatoCAFE = "2",
                 entregaCAFE = "2",
                 envioContenedor = "2",
@@ -144,55 +143,55 @@ namespace PellaRa
         private static cliente getCliente(cTransERP transERP)
         {
             var oClient = transERP.oClient;
-            var text = "1";
-            var iD = oClient.ID3;
-            string text2 = null;
+            var tipoClienteFE = "1";
+            var numeroRUC = oClient.ID3;
+            string digitoVerificadorRUC = null;
             // A tax ID type of 1 maps to contributor type "1". Anything else maps to "2" unless
             // the client type overrides it below.
-            var text3 = (oClient.TipoID3 == 1) ? "1" : "2";
-            string text4 = null;
-            string text5 = null;
+            var tipoContribuyente = (oClient.TipoID3 == 1) ? "1" : "2";
+            string nroIdentificacionExtranjero = null;
+            string tipoIdentificacion = null;
             // The location code is built as "province-district-subdistrict". District and
             // subdistrict keep only their last three digits, so a city code 801 and municipality
             // code 80102 give "8-801-102".
-            var text6 = string.Format("{0}-{1}-{2}", oClient.EstadoCod, Funciones.getUltimosTresDigitos(oClient.CiudadCod.ToString()), Funciones.getUltimosTresDigitos(oClient.MunicipioCod.ToString()));
+            var codigoUbicacion = string.Format("{0}-{1}-{2}", oClient.EstadoCod, Funciones.getUltimosTresDigitos(oClient.CiudadCod.ToString()), Funciones.getUltimosTresDigitos(oClient.MunicipioCod.ToString()));
             switch (transERP.oClient.TipoCli)
             {
                 case 0:
                 case 4:
-                    text = "1";
-                    text2 = oClient.DigitoVerificador.ToString("00");
+                    tipoClienteFE = "1";
+                    digitoVerificadorRUC = oClient.DigitoVerificador.ToString("00");
                     break;
                 case 1:
-                    text = "1";
-                    text3 = "1";
+                    tipoClienteFE = "1";
+                    tipoContribuyente = "1";
                     break;
                 case 2:
                     // Foreign clients (type 2) send the ID as a foreign identification, clearing
                     // the RUC, contributor type and location code.
-                    text = "2";
-                    text3 = null;
-                    iD = null;
-                    text6 = null;
-                    text4 = oClient.ID3;
-                    text5 = "13";
+                    tipoClienteFE = "2";
+                    tipoContribuyente = null;
+                    numeroRUC = null;
+                    codigoUbicacion = null;
+                    nroIdentificacionExtranjero = oClient.ID3;
+                    tipoIdentificacion = "13";
                     break;
                 case 3:
-                    text = "4";
-                    text2 = oClient.DigitoVerificador.ToString("00");
+                    tipoClienteFE = "4";
+                    digitoVerificadorRUC = oClient.DigitoVerificador.ToString("00");
                     break;
             }
             var cliente = new cliente
             {
-                tipoClienteFE = text,
-                tipoContribuyente = text3,
-                numeroRUC = iD,
-                digitoVerificadorRUC = text2,
+                tipoClienteFE = tipoClienteFE,
+                tipoContribuyente = tipoContribuyente,
+                numeroRUC = numeroRUC,
+                digitoVerificadorRUC = digitoVerificadorRUC,
                 razonSocial = transERP.getClieDescrip,
                 direccion = transERP.oClient.DirecCompleta,
-                nroIdentificacionExtranjero = text4,
-                tipoIdentificacion = text5,
-                codigoUbicacion = text6,
+                nroIdentificacionExtranjero = nroIdentificacionExtranjero,
+                tipoIdentificacion = tipoIdentificacion,
+                codigoUbicacion = codigoUbicacion,
                 provincia = oClient.EstadoDescrip,
                 distrito = oClient.CiudadDescrip,
                 corregimiento = oClient.MunicipioDescrip,
@@ -215,17 +214,17 @@ namespace PellaRa
                 });
                 // Split never returns an empty array, so the "PA" fallback only applies if
                 // DirecCompleta is empty. In that case array[0] is "" rather than "PA".
-                var text7 = (array.Length != 0) ? array[0] : "PA";
-                var text8 = (array.Length > 1) ? array[1] : "Ciudad de Panama, Panama";
-                var array2 = text7.Split(new char[]
+                var pais = (array.Length != 0) ? array[0] : "PA";
+                var direccion = (array.Length > 1) ? array[1] : "Ciudad de Panama, Panama";
+                var array2 = pais.Split(new char[]
                 {
                     ';'
                 });
-                text7 = ((array2.Length != 0) ? array2[0] : "PA");
-                var text9 = (array2.Length > 1) ? array2[1] : "";
-                cliente.pais = text7;
-                cliente.paisOtro = text9;
-                cliente.direccion = text8;
+                pais = ((array2.Length != 0) ? array2[0] : "PA");
+                var paisOtro = (array2.Length > 1) ? array2[1] : "";
+                cliente.pais = pais;
+                cliente.paisOtro = paisOtro;
+                cliente.direccion = direccion;
             }
             return cliente;
         }
