@@ -81,31 +81,31 @@ namespace PellaRa.SYRERA
             SYRERA.cDGen cDGen = new SYRERA.cDGen();
             cDGen.iAmb = (oCydeTra.oConfig.oFactElec.Testeo ? c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(613) : c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(610));
             cDGen.iTpEmis = c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(224);
-            string txt;
+            string iDoc;
             string dest = c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(610);
             // TipoFac picks the document type. In the first branch the client class also decides
             // it, and for the class tested first it switches the destination as well. In the
             // second branch the type depends on whether a prior response is on the reference. Any
             // other TipoFac leaves iDoc empty.
-            string left = trans.TipoFac;
-            if (left == c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(616))
+            string tipoFac = trans.TipoFac;
+            if (tipoFac == c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(616))
             {
-                string left2 = trans.oClient.Clase;
-                if (left2 == c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(3030))
+                string clase = trans.oClient.Clase;
+                if (clase == c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(3030))
                 {
-                    txt = c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(239);
+                    iDoc = c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(239);
                     dest = c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(613);
                 }
-                else if (left2 == c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(3272))
-                    txt = c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(249);
+                else if (clase == c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(3272))
+                    iDoc = c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(249);
                 else
-                    txt = c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(224);
+                    iDoc = c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(224);
             }
-            else if (left == c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(3263))
-                txt = ((trans.oReferencia != null && !string.IsNullOrEmpty(trans.oReferencia.HaciendaRespuesta)) ? c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(244) : c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(619));
+            else if (tipoFac == c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(3263))
+                iDoc = ((trans.oReferencia != null && !string.IsNullOrEmpty(trans.oReferencia.HaciendaRespuesta)) ? c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(244) : c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(619));
             else
-                txt = "";
-            cDGen.iDoc = txt;
+                iDoc = "";
+            cDGen.iDoc = iDoc;
             // dNroDF and dSeg come from the same NumeroD, padded to 10 and 9 digits. Example:
             // "123" becomes "0000000123" and "000000123". PadLeft never truncates, so a longer
             // number passes through as it is.
@@ -133,7 +133,7 @@ namespace PellaRa.SYRERA
             // Export data is attached only when the document type chosen above is the one set for
             // the class tested first in the first TipoFac branch; every other document has no
             // gFExp.
-            cDGen.gFExp = ((txt == c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(239)) ? new SYRERA.cGFExp
+            cDGen.gFExp = ((iDoc == c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(239)) ? new SYRERA.cGFExp
             {
                 cCondEntr = c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(3324),
                 cMoneda = c3054052135dc0ce643b4daff2e375962.c3fa3d0e5e9659f9f76f2d8a3f2a7f6b8(3256),
@@ -270,9 +270,9 @@ namespace PellaRa.SYRERA
             // rather than throwing. The list must still hold at least seven entries, since indexes
             // 3 to 6 are read directly.
             string[] rucParts = credenciales[2].Split('.');
-            string text = rucParts.ElementAtOrDefault(0) ?? "";
-            string text1 = rucParts.ElementAtOrDefault(1) ?? "";
-            string text2 = rucParts.ElementAtOrDefault(2) ?? "";
+            string tipoRuc = rucParts.ElementAtOrDefault(0) ?? "";
+            string ruc = rucParts.ElementAtOrDefault(1) ?? "";
+            string dv = rucParts.ElementAtOrDefault(2) ?? "";
             return new SYRERA.cGEmis
             {
                 dNombEm = credenciales[3],
@@ -281,9 +281,9 @@ namespace PellaRa.SYRERA
                 dDirecEm = credenciales[4],
                 gRucEmi = new SYRERA.cGRuc
                 {
-                    dTipoRuc = text,
-                    dRuc = text1,
-                    dDV = text2
+                    dTipoRuc = tipoRuc,
+                    dRuc = ruc,
+                    dDV = dv
                 },
                 gUbiEm = new SYRERA.cGUbi
                 {
