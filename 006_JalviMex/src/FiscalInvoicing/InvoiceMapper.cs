@@ -56,70 +56,70 @@ namespace FiscalInvoicing
         public static List<TaxLine> BuildTaxLines(List<cTax> pLstTaxesTmp)
         {
             List<TaxLine> list = new List<TaxLine>();
-            foreach (cTax item2 in pLstTaxesTmp)
+            foreach (cTax tax in pLstTaxesTmp)
             {
-                decimal? taxable_amount = new decimal?(item2.TGravable);
-                decimal? tax_amount = new decimal?(item2.Monto);
-                decimal? percent = new decimal?(item2.MtoTax);
-                string text = "01";
+                decimal? taxable_amount = new decimal?(tax.TGravable);
+                decimal? tax_amount = new decimal?(tax.Monto);
+                decimal? percent = new decimal?(tax.MtoTax);
+                string taxCode = "01";
                 decimal? per_unit_amount = null;
                 decimal? base_unit_measure = null;
-                string text2 = null;
-                string codTaxs = item2.CodTaxs;
+                string unitMeasureCode = null;
+                string codTaxs = tax.CodTaxs;
                 if (codTaxs == "ICUI" || codTaxs == StringPool.ReadString(60807) || codTaxs == StringPool.ReadString(60814))
                 {
-                    text = "ICUI";
-                    text2 = "94";
+                    taxCode = "ICUI";
+                    unitMeasureCode = "94";
                 }
                 else if (codTaxs == StringPool.ReadString(60819) || codTaxs == StringPool.ReadString(60824))
                 {
-                    text = StringPool.ReadString(60819);
+                    taxCode = StringPool.ReadString(60819);
                 }
                 else if (codTaxs == "FTK" || codTaxs == StringPool.ReadString(60831))
                 {
-                    text = "FTK";
-                    text2 = "4A";
+                    taxCode = "FTK";
+                    unitMeasureCode = "4A";
                 }
                 else if (codTaxs == "IVADP" || codTaxs == StringPool.ReadString(60847))
                 {
-                    text = "IVADP";
+                    taxCode = "IVADP";
                     taxable_amount = null;
                     percent = null;
-                    per_unit_amount = new decimal?(item2.MtoTasa);
+                    per_unit_amount = new decimal?(tax.MtoTasa);
                     // Base units are the amount over the per-unit rate times 100: amount 500 at
                     // rate 50 gives 1000. A zero rate throws DivideByZeroException.
-                    base_unit_measure = new decimal?(item2.Monto * 100m / item2.MtoTasa);
+                    base_unit_measure = new decimal?(tax.Monto * 100m / tax.MtoTasa);
                 }
                 else if (codTaxs == StringPool.ReadString(60856) || codTaxs == StringPool.ReadString(60861))
                 {
-                    text = StringPool.ReadString(60856);
+                    taxCode = StringPool.ReadString(60856);
                 }
-                else if (item2.CodTaxs.StartsWith("ADV"))
+                else if (tax.CodTaxs.StartsWith("ADV"))
                 {
-                    text = "ADV";
-                    text2 = "94";
+                    taxCode = "ADV";
+                    unitMeasureCode = "94";
                 }
 
                 // Fixed-value taxes carry amount and per-unit value instead of base and percent;
                 // IVADP is left out because it already set its own per-unit fields above.
-                if (item2.EsPorct == 0 && text != "IVADP")
+                if (tax.EsPorct == 0 && taxCode != "IVADP")
                 {
                     taxable_amount = null;
                     percent = null;
-                    tax_amount = new decimal?(item2.Monto);
-                    base_unit_measure = new decimal?(item2.MtoTax != 0m ? item2.Monto / item2.MtoTax : 0m);
-                    per_unit_amount = new decimal?(item2.MtoTax);
+                    tax_amount = new decimal?(tax.Monto);
+                    base_unit_measure = new decimal?(tax.MtoTax != 0m ? tax.Monto / tax.MtoTax : 0m);
+                    per_unit_amount = new decimal?(tax.MtoTax);
                 }
 
                 list.Add(new TaxLine
                 {
-                    tax_code = text,
+                    tax_code = taxCode,
                     tax_amount = tax_amount,
                     taxable_amount = taxable_amount,
                     percent = percent,
                     per_unit_amount = per_unit_amount,
                     base_unit_measure = base_unit_measure,
-                    unit_measure_code = text2
+                    unit_measure_code = unitMeasureCode
                 });
             }
 
