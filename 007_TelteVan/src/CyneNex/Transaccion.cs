@@ -29,7 +29,7 @@ namespace TelteVan.CyneNex
             // it. Moving this line below the initializer would make those helpers see the previous
             // call's type. Concurrent calls share the field and oConfig, so they can overwrite
             // each other's values.
-            tipoComprobante = TransERP.NumeroD.stLeft(3).Replace(TipodeIdentificacion.ECF.ToString(), "");
+            tipoComprobante = TransERP.NumeroD.stLeft(3).Replace(TipodeIdentificacion.ECF, "");
            
             cDocumentoElectronico oDocumentoElectronico = new cDocumentoElectronico
             {
@@ -58,7 +58,7 @@ namespace TelteVan.CyneNex
                 {
                  new()
                     {
-                        Valor = TipodeIdentificacion.ECF.ToString(),
+                        Valor = TipodeIdentificacion.ECF,
                         Campo = TransERP.NotasCompleta
                  }
                 };
@@ -83,17 +83,17 @@ namespace TelteVan.CyneNex
             return jsonTransacc;
         }
 
-        private static cInformacionReferencia getInformacionReferencia(cTransERP oTF)
+        private static cInformacionReferencia getInformacionReferencia(cTransERP oTransERP)
         {
 
             // A reference is produced only when the transaction points to a prior document with a
             // number. Without one, InformacionReferencia is null.
-            if (oTF.oReferencia != null && oTF.oReferencia.NumeroD.Length > 0)
+            if (oTransERP.oReferencia != null && oTransERP.oReferencia.NumeroD.Length > 0)
             {
                 return new cInformacionReferencia
                 {
-                    NCFModificado = $"{DGII.Datos.getAjustarNCF(oTF.oReferencia?.NumeroD)}",
-                    FechaNCFModificado = $"{oTF.oReferencia.Fecha:dd-MM-yyyy}",
+                    NCFModificado = DGII.Datos.getAjustarNCF(oTransERP.oReferencia?.NumeroD),
+                    FechaNCFModificado = $"{oTransERP.oReferencia.Fecha:dd-MM-yyyy}",
                     CodigoModificacion = "1",
                     RazonModificacion = "1",
                 };
@@ -145,11 +145,11 @@ namespace TelteVan.CyneNex
         /// A discount is added as one general line only when Descuentos is positive. An empty list
         /// is returned as null so that the section is left out.
         /// </summary>
-        private static List<cDescuentosORecargos> getDescuentosORecargos(cTransERP oTF)
+        private static List<cDescuentosORecargos> getDescuentosORecargos(cTransERP oTransERP)
         {
             List<cDescuentosORecargos> lstDescuentosORecargos = new List<cDescuentosORecargos>();
 
-            if (oTF.Descuentos > 0)
+            if (oTransERP.Descuentos > 0)
             {
                 lstDescuentosORecargos.Add(
                     new cDescuentosORecargos
@@ -159,7 +159,7 @@ namespace TelteVan.CyneNex
                         Descripcion = "DESCUENTO GENERAL",
                         TipoValor = "$",
                         Valor = null,
-                        Monto = oTF.Descuentos.stDO(),
+                        Monto = oTransERP.Descuentos.stDO(),
                         IndicadorFacturacion = "4"
                     }
                 );
@@ -168,11 +168,11 @@ namespace TelteVan.CyneNex
             return lstDescuentosORecargos.Any() ? lstDescuentosORecargos : null;
         }
 
-        private static List<cDetallesItem> getDetallesItem(cTransERP oTF)
+        private static List<cDetallesItem> getDetallesItem(cTransERP oTransERP)
         {
             List<cDetallesItem> lstDetallesItem = new List<cDetallesItem>();
 
-            foreach (var item in oTF.lItemsTrans)
+            foreach (var item in oTransERP.lItemsTrans)
             {
 
                 string sIndicadorFacturacion = Datos.getIndicadorFacturacion(item.CodTaxs);
@@ -232,12 +232,12 @@ namespace TelteVan.CyneNex
 
                 // This uses the same condition as the document-level OtraMoneda, so item and
                 // header foreign amounts either appear together or not at all.
-                if (oTF.Factor > 1 && oTF.Moneda.Length > 0)
+                if (oTransERP.Factor > 1 && oTransERP.Moneda.Length > 0)
                 {
                     oItem.OtraMonedaDetalle = new cOtraMonedaDetalle
                     {
-                        Monto = (item.TotalItem / oTF.Factor).stDO(),
-                        Precio = (item.Precio / oTF.Factor).stDO(),
+                        Monto = (item.TotalItem / oTransERP.Factor).stDO(),
+                        Precio = (item.Precio / oTransERP.Factor).stDO(),
                     };
                 }
                 // Type 13 items carry a retention block with zero ITBIS and ISR amounts. This
@@ -260,13 +260,13 @@ namespace TelteVan.CyneNex
             return lstDetallesItem;
         }
 
-        private static cTotales getTotales(cTransERP oTF)
+        private static cTotales getTotales(cTransERP oTransERP)
         {
             // Tax brackets are looked up by TipoIVA 1 to 3. A bracket with no matching entry
             // leaves its gravado, rate and total fields null.
-            var _tax1 = oTF.lTAXES.FirstOrDefault(t => t.TipoIVA == 1);
-            var _tax2 = oTF.lTAXES.FirstOrDefault(t => t.TipoIVA == 2);
-            var _tax3 = oTF.lTAXES.FirstOrDefault(t => t.TipoIVA == 3);
+            var _tax1 = oTransERP.lTAXES.FirstOrDefault(t => t.TipoIVA == 1);
+            var _tax2 = oTransERP.lTAXES.FirstOrDefault(t => t.TipoIVA == 2);
+            var _tax3 = oTransERP.lTAXES.FirstOrDefault(t => t.TipoIVA == 3);
             // A missing bracket contributes 0 to the sum.
             decimal totalTaxes = (_tax1?.Monto ?? 0) + (_tax2?.Monto ?? 0) + (_tax3?.Monto ?? 0);
 
@@ -281,11 +281,11 @@ namespace TelteVan.CyneNex
 
             return new cTotales
             {
-                MontoGravadoTotal = oTF.TGravable != 0 ? oTF.TGravable.stDO() : null,
+                MontoGravadoTotal = oTransERP.TGravable != 0 ? oTransERP.TGravable.stDO() : null,
                 MontoGravadoI1 = _tax1?.TGravable.stDO(),
                 MontoGravadoI2 = _tax2?.TGravable.stDO(),
                 MontoGravadoI3 = _tax3?.TGravable.stDO(),
-                MontoExento = oTF.TExento != 0 ? oTF.TExento.stDO() : null,
+                MontoExento = oTransERP.TExento != 0 ? oTransERP.TExento.stDO() : null,
                 ITBIS1 = _tax1?.MtoTax.ToString("0.00"),
                 ITBIS2 = _tax2?.MtoTax.ToString("0.00"),
                 ITBIS3 = _tax3?.MtoTax.ToString("0.00"),
@@ -295,7 +295,7 @@ namespace TelteVan.CyneNex
                 TotalITBIS = totalTaxes != 0 || _tax3 is not null ? totalTaxes.stDO() : null,
                 MontoImpuestoAdicional = null,
                 ImpuestosAdicionales = null,
-                MontoTotal = oTF.MtoTotal.stDO(),
+                MontoTotal = oTransERP.MtoTotal.stDO(),
                 MontoNoFacturable = null,
                 MontoPeriodo = null,
                 SaldoAnterior = null,
