@@ -76,21 +76,21 @@ Public Class Archivos
     End Function
 
     Public Shared Function getDateAppFTP() As cFtpFecha
-        Dim dFechaFTP, dEshpanolFecha As Date
+        Dim dFechaFTP, dFechaLocal As Date
         Dim sFilePath As String
         Dim sFileName As String
 
         dFechaFTP = New Date(1979, 1, 2)
-        dEshpanolFecha = New Date(1979, 1, 2)
+        dFechaLocal = New Date(1979, 1, 2)
 
         sFilePath = Application.StartupPath + "\TotalAppFD.exe"
         sFileName = "\TotalAppHF.exe"
 
-        dEshpanolFecha = FileDateTime(sFilePath + sFileName)
+        dFechaLocal = FileDateTime(sFilePath + sFileName)
         dFechaFTP = getFTPDateTime(FTP_Server_String + sFileName, UserName, Password)
 
         Dim result As New cFtpFecha With {.Actualizar = False, .Fecha = New Date(1979, 1, 2)}
-        If dFechaFTP > dEshpanolFecha Then
+        If dFechaFTP > dFechaLocal Then
             result = New cFtpFecha With {.Actualizar = True, .Fecha = dFechaFTP}
         End If
 

@@ -136,8 +136,7 @@ Public Class FrmPpal
     End Sub
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs)
-        Dim lp As Object = strAppPath
-        BajarArchivosDesdeURL(If(System.Configuration.ConfigurationManager.AppSettings("urlDirectorio"), "https://updates.example/wp-content/uploads/totalvirtualdesk/Instalador/"), lp, xinfo.lArchivos)
+        BajarArchivosDesdeURL(If(System.Configuration.ConfigurationManager.AppSettings("urlDirectorio"), "https://updates.example/wp-content/uploads/totalvirtualdesk/Instalador/"), strAppPath, xinfo.lArchivos)
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs)
