@@ -24,7 +24,7 @@ Public Class Archivos
     End Function
 
     Public Shared Sub BajarArchivosDesdeURL(urlDirectorio As String, sDirectorioLocal As String, lArchivos As List(Of String))
-        Dim webClient As New WebClient
+        Using webClient As New WebClient
 
         Try
             If Not Directory.Exists(sDirectorioLocal) Then
@@ -44,7 +44,9 @@ Public Class Archivos
                 End If
             Next
         Catch ex As Exception
+            Throw
         End Try
+        End Using
     End Sub
 
     Public Shared Sub EliminarArchivosLocales(sDirectorioLocal As String)
@@ -83,7 +85,7 @@ Public Class Archivos
         dFechaFTP = New Date(1979, 1, 2)
         dFechaLocal = New Date(1979, 1, 2)
 
-        sFilePath = Application.StartupPath + "\TotalAppFD.exe"
+        sFilePath = Application.StartupPath
         sFileName = "\TotalAppHF.exe"
 
         dFechaLocal = FileDateTime(sFilePath + sFileName)
@@ -105,9 +107,9 @@ Public Class Archivos
         ftpRequest.UsePassive = False
 
         Try
-            Dim ftpResponse As FtpWebResponse = ftpRequest.GetResponse()
-
-            Return ftpResponse.LastModified
+            Using ftpResponse As FtpWebResponse = ftpRequest.GetResponse()
+                Return ftpResponse.LastModified
+            End Using
         Catch ex As Exception
             Return New Date(1979, 1, 2)
         End Try
@@ -116,9 +118,9 @@ Public Class Archivos
     Public Shared Function ObtenerArchivosEnFTP() As List(Of String)
         Dim lResult As New List(Of String)
         Dim ftpRequest As FtpWebRequest
-        Dim ftpResponse As FtpWebResponse
+        Dim ftpResponse As FtpWebResponse = Nothing
         Dim ftpStream As Stream
-        Dim reader As StreamReader
+        Dim reader As StreamReader = Nothing
 
         Try
             ftpRequest = FtpWebRequest.Create(FTP_Server_String)
@@ -138,6 +140,9 @@ Public Class Archivos
             ftpResponse.Close()
         Catch ex As Exception
             MsgBox(String.Format("Error al obtener archivos: {0}", ex.Message), MsgBoxStyle.OkOnly, "Atención")
+        Finally
+            If reader IsNot Nothing Then reader.Close()
+            If ftpResponse IsNot Nothing Then ftpResponse.Close()
         End Try
 
         Return lResult.Where(Function(x As String) x.Length > 4).ToList()

@@ -141,6 +141,11 @@ Public Class FrmPpal
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs)
         lbNuevaVersion.Text = ""
+        ' A failed download is shown in place of the installer prompt.
+        If e.Error IsNot Nothing Then
+            lbNuevaVersion.Text = e.Error.Message
+            Return
+        End If
         Const mensaje = "Los archivos han sido descargados" & vbNewLine & vbNewLine &
                           "Deseas ejecutar el instalador ?"
         Dim boton = MsgBox(mensaje, MsgBoxStyle.YesNo, "Actualización TotalAppEvrara")
