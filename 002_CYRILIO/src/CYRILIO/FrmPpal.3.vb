@@ -110,8 +110,9 @@ Partial Public Class FrmPpal
     End Sub
 
     Private Sub OnZNumberEntered(ByVal sender As Object, ByVal e As EventArgs) Handles ZNumberButton.Click
-        If ZNumberInput.Text <> "" And AppState.ReservedText <> "" Then
-            Call FiscalPrinterCommands.PrintZReportByNumber(CInt(ZNumberInput.Text))
+        Dim iZNumber As Integer
+        If ZNumberInput.Text <> "" And AppState.ReservedText <> "" AndAlso Integer.TryParse(ZNumberInput.Text, iZNumber) Then
+            Call FiscalPrinterCommands.PrintZReportByNumber(iZNumber)
         End If
     End Sub
 
@@ -239,7 +240,7 @@ Partial Public Class FrmPpal
             .FechaHasta = FechaHasta.Value,
             .sSerial = cbImpresoraFiscal.Text
         }
-        Dim Workbook As New XLWorkbook
+        Using Workbook As New XLWorkbook
         Dim sPath As String = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringTable.GetString(66512) & TextHelpers.FormatDateOne(oBuscar.FechaDesde) & StringTable.GetString(66537)
         Dim dtToExcel As DataTable = DataAccess.getLibroXLS(oBuscar)
         ' There is no row check here, so an empty result still produces a workbook.
@@ -252,6 +253,7 @@ Partial Public Class FrmPpal
         Catch ex As Exception
             Dim oMsg As MsgBoxResult = MsgBox(StringTable.GetString(66615), MsgBoxStyle.OkOnly, AppGlobals._logFolder)
         End Try
+        End Using
     End Sub
 
     Private Sub ConfigureLayoutForTab(ByVal sender As Object, ByVal e As EventArgs) Handles TabPpal.SelectedIndexChanged
