@@ -79,6 +79,7 @@ Partial Public Class FrmPpal
 
         AppGlobals._buildNumber = DataAccess.getSAVersion()
 
+        Database.DownloadFileIfNeeded("COLA_FORMA_PAGO_LINEA_1", False)
         Database.SyncFileToDatabase("COLA_FORMA_PAGO_LINEA_1", False, 9000603)
         Database.DownloadFileIfNeeded("COLA_FORMA_PAGO_LINEA_2", False)
         Database.SyncFileToDatabase("COLA_FORMA_PAGO_LINEA_2", False, 9000603)
