@@ -47,16 +47,21 @@ Public Class frm_Splash
 
             'Iniciar apertura de la aplicacion
             Try
-                ' Failures in this block are caught by the inner handler and only go to debug
-                ' output, not to the log or a message box.
+                ' Failures in this block go to debug output and are then passed on to the outer
+                ' handler, which logs them and shows a message box.
                 Dim msg As String = bRequiredVersion()
                 ' Keeps the splash on screen for 3 seconds, blocking the UI thread, before the
                 ' main form appears.
                 Threading.Thread.Sleep(3000)
                 Me.Visible = False
                 AppGlobals._mainForm.Show()
+                ' Shown after the main form, so the warning does not hold up the start.
+                If msg <> "" Then
+                    MsgBox(msg, MsgBoxStyle.Exclamation, "Version de la Base de Datos")
+                End If
             Catch ex As Exception
                 Debug.Print("errorstart" & ex.Message)
+                Throw
             End Try
 
         Catch ex As Exception
