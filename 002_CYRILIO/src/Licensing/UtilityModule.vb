@@ -51,7 +51,7 @@ Module UtilityModule
 
     Sub StartApplication()
         Dim processId As Integer
-        processId = Interaction.Shell("CTaskManager.exe " & Application.StartupPath, AppWinStyle.NormalFocus)
+        processId = Interaction.Shell("CTaskManager.exe """ & Application.StartupPath & """", AppWinStyle.NormalFocus)
     End Sub
     'web request
     Function DownloadPageText(ByVal url As String) As String
@@ -59,12 +59,14 @@ Module UtilityModule
         Dim request As System.Net.HttpWebRequest = System.Net.WebRequest.Create(url)
         request.ContentType = "application/x-www-form-urlencoded"
         ' Get the response
-        Dim response As System.Net.HttpWebResponse = request.GetResponse
-        Dim dataStream As IO.Stream = response.GetResponseStream
-        ' Open the stream using a StreamReader for easy access.
-        Dim reader As New IO.StreamReader(dataStream)
-        ' Read the content.
-        Return reader.ReadToEnd
+        Using response As System.Net.HttpWebResponse = request.GetResponse
+            Dim dataStream As IO.Stream = response.GetResponseStream
+            ' Open the stream using a StreamReader for easy access.
+            Using reader As New IO.StreamReader(dataStream)
+                ' Read the content.
+                Return reader.ReadToEnd
+            End Using
+        End Using
     End Function
     Function CheckForUpdate(Optional ByVal approvedOnly As Boolean = False) As String()
 
@@ -87,7 +89,7 @@ Module UtilityModule
         remoteDate = GetFtpFileDate(ftpUrl & exeName, ftpUser, ftpPassword)
         Dim result As String() = {0, ""}
         If localDate < remoteDate Then
-            result = {1, remoteDate.ToString("dd/MM/yyyy hh:mm")}
+            result = {1, remoteDate.ToString("dd/MM/yyyy HH:mm")}
         End If
         Return result
     End Function
@@ -98,9 +100,10 @@ Module UtilityModule
         request.Method = System.Net.WebRequestMethods.Ftp.GetDateTimestamp
         request.UsePassive = False
         Try
-            Dim response As System.Net.FtpWebResponse = request.GetResponse
+            Using response As System.Net.FtpWebResponse = request.GetResponse
 
-            GetFtpFileDate = response.LastModified
+                GetFtpFileDate = response.LastModified
+            End Using
 
         Catch ex As Exception
             GetFtpFileDate = New DateTime(1979, 1, 2)
@@ -126,10 +129,11 @@ Module UtilityModule
         Dim localPath As String = String.Format("{0}/DLL/{1}", currentFolder, fileName)
         Dim ftpUrl As String = String.Format("ftp://209.250.232.228/{0}", fileName)
         Try
+            myWebClientDLL.DownloadFile(New Uri(ftpUrl), localPath & ".tmp")
             If IO.File.Exists(localPath) Then
                 IO.File.Delete(localPath)
             End If
-            myWebClientDLL.DownloadFile(New Uri(ftpUrl), localPath)
+            IO.File.Move(localPath & ".tmp", localPath)
         Catch ex As Exception
 
             Database.WriteLog(String.Format("error al DLL {0} server.", fileName), 1, True)
@@ -149,7 +153,7 @@ Module UtilityModule
     Sub WriteLogFile(ByVal text As String, ByVal fileName As String, Optional ByVal useStartupPath As Boolean = True)
         Try
             Dim filePath As String = String.Format("{0}\{1}.txt", Application.StartupPath, fileName)
-            If useStartupPath = False Then filePath = fileName & "\.txt"
+            If useStartupPath = False Then filePath = fileName & ".txt"
             Dim writer As System.IO.StreamWriter
             writer = New System.IO.StreamWriter(filePath)
             'se escribe la cadena en la primera linea
@@ -181,7 +185,7 @@ Module UtilityModule
 
             location = Objip.countryCode & "_" & Objip.query & "_" & Objip.Isp.Replace("(", "").Replace(")", "").Replace(" ", "").Replace(".", "").Replace(",", "").Replace("_", "")
             If detailed = False Then
-                location = If(Objip.countryCode = "COL", "CO", "CA")
+                location = If(Objip.countryCode = "CO", "CO", "CA")
             End If
         Catch ex As Exception
             Database.WriteLog("connection u_u!!!!", 1, True)
@@ -302,7 +306,11 @@ Module UtilityModule
             Dim readCount As Integer
             dataStream.Position = 0
             Using gzip As New IO.Compression.GZipStream(dataStream, IO.Compression.CompressionMode.Decompress)
-                readCount = gzip.Read(buffer, 0, buffer.Length)
+                Dim offset As Integer = 0
+                Do
+                    readCount = gzip.Read(buffer, offset, buffer.Length - offset)
+                    offset += readCount
+                Loop While readCount > 0 AndAlso offset < buffer.Length
             End Using
             Return System.Text.Encoding.Unicode.GetString(buffer, 0, buffer.Length)
         End Using
