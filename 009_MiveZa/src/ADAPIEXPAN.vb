@@ -41,7 +41,9 @@ Public Class ADAPIEXPAN
                                         Where n.Tipo = .TipoFac _
                                         And n.Numero = .NumeroD).ToList
                 ' Hacer la Transaccion con el Encabezado y los Detalles
-                oTransERP = ExPanToTrans(oEncabezadoX, oDetalles)
+                If oEncabezadoX IsNot Nothing Then
+                    oTransERP = ExPanToTrans(oEncabezadoX, oDetalles)
+                End If
             End If
 
             ' ** BUSCAR EN FiscalCatalog ?
