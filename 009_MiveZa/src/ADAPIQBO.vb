@@ -21,8 +21,8 @@ Public Class ADAPIQBO
     Private Const sTipoDF As String = "DF"
 
     ''' <summary>
-    ''' doCallAPIQBO fetches a new token set only while access_token is Nothing. A failed fetch
-    ''' stores an empty string, which is not Nothing, so that empty token is kept.
+    ''' doCallAPIQBO fetches a new token set while access_token is Nothing or empty. A failed fetch
+    ''' stores an empty string, so the next call fetches again.
     ''' </summary>
     Private Shared oDataTotalAppAuth As New cDataTotalAppAuth
     Private Shared sCliente_id As String = "YOUR_CLIENT_ID"
@@ -449,7 +449,7 @@ Public Class ADAPIQBO
     ''' </summary>
     Private Shared Function doCallAPIQBO(sTipo As String, oBusq As Object, oConfig As cConfig) As cRestResponse
 
-        If oDataTotalAppAuth.access_token Is Nothing Then
+        If String.IsNullOrEmpty(oDataTotalAppAuth.access_token) Then
             oDataTotalAppAuth = ObtenerTokenAutorizacionUsuario()
         End If
         Dim token As String = oDataTotalAppAuth.access_token
@@ -1225,11 +1225,10 @@ Public Class ADAPIQBO
 
         'Obtener lista de items asociados a este
 
-        For Each oLNext In oL.GroupLineDetail.Line
+        For Each oLNext In oL.GroupLineDetail.Line.Where(Function(x) If(x.SalesItemLineDetail?.ItemRef?.name, "") <> "Descuento")
             nNumLinea += 1
-            ' Children look for their discount in lLines, which holds the document's top-level
-            ' lines.
-            Dim oRes = loadDataItemGrupoSub(nNumLinea, sTipoFac, sNumeroDoc, nMontoImp, oLNext, oInvoice, lLines)
+            ' Children look for their discount among their sibling lines in the group.
+            Dim oRes = loadDataItemGrupoSub(nNumLinea, sTipoFac, sNumeroDoc, nMontoImp, oLNext, oInvoice, oL.GroupLineDetail.Line)
             lITrans.AddRange(oRes.lItemsTrans)
             lITax.AddRange(oRes.lItemsTax)
         Next
@@ -1266,7 +1265,10 @@ Public Class ADAPIQBO
                 'Buscar la informacion del impuesto
                 lIva = (From t In oInvoice.TaxCode Where t.Id = oL.SalesItemLineDetail.TaxCodeRef?.value).FirstOrDefault
                 ' Only the first sales rate detail of the tax code is used.
-                nIVA = (From t In oInvoice.TaxRate Where t.Id = lIva?.SalesTaxRateList?.TaxRateDetail(0)?.TaxRateRef.value).FirstOrDefault.RateValue
+                Dim sRateId As String = lIva?.SalesTaxRateList?.TaxRateDetail?.FirstOrDefault()?.TaxRateRef?.value
+                If sRateId IsNot Nothing Then
+                    nIVA = If((From t In oInvoice.TaxRate Where t.Id = sRateId).FirstOrDefault?.RateValue, 0)
+                End If
             End If
 
         End If
@@ -1343,7 +1345,7 @@ Public Class ADAPIQBO
     ''' resolved at run time.
     ''' </summary>
     Private Shared Function getClientBase(oTran As Object, oModCliente As cCliente) As cClient
-        Dim sCliente As String = oTran.Customer.DisplayName
+        Dim sCliente As String = oModCliente.Customer?.DisplayName
         Dim sRif = FiscalCatalog.getClienteDatosFiscalesPan(If(oModCliente.Customer?.Fax?.FreeFormNumber, ""))
 
 
@@ -1351,7 +1353,7 @@ Public Class ADAPIQBO
         Dim sEmail = oModCliente.Customer.PrimaryEmailAddr?.Address
         Dim oCliente As New cClient
         With oCliente
-            .CodClie = oTran.Customer.Id
+            .CodClie = oModCliente.Customer?.Id
             .Descrip = sCliente
             .ID3 = sRif.ID3
             .TipoID3 = sRif.TipoID3
