@@ -265,7 +265,7 @@ SELECT
     transacc.codzona as CodZona,
     signo_op as SignoOp,
     transacc.concepto0 estado
-    From (select *	from {0}::Transacc Where status='' {3}) {0} transacc	left join (select * from {1}::facturas) {1}facturas	on transacc.numfactu = {1}facturas.numfactu		and transacc.codauto = {1}facturas.codauto		and2{2}
+    From (select * from {0}::Transacc Where status='') transacc left join (select * from {1}::facturas) facturas on transacc.numfactu = facturas.numfactu and transacc.codauto = facturas.codauto inner join {1}::factclie fact on transacc.codclie = fact.codclie {3}
 UNION
 select
 case when pos_otros.CodOperView = 'MONTO_BS_IMP' Or pos_otros.CodOperView = 'MONTOBS' then pos_otros.total else pos_movto.tot_mont_moneda1 end as Total,
@@ -310,7 +310,7 @@ on	pos_movto.FEC_HOR_INI_FAC = pos_otros.FEC_HOR_INI_FAC
 left join (select * from {5}::facturas) facturas
 	  on pos_movto.num_fact = facturas.numfactu
        and facturas.status = '' and pos_movto.seudoEsta = facturas.codauto
-left join (select * from {6}) transacc
+left join (select * from {5}::Transacc) transacc
 	on	transacc.numunico = right(pos_movto.num_fact,7)
 	and transacc.codauto = pos_movto.num_estac
 inner join {5}::factclie fact
@@ -331,6 +331,7 @@ order by transacc.numunico desc, transacc.reng_neto desc
             .Estacion = oTran.CodUsua
         }
         Dim auxTrans As cTransERP = (getEncabezados(oConfig, oTransBuscar)).FirstOrDefault
+        If IsNothing(auxTrans) Then Return New cTransERP With {.NumeroD = "", .FechaE = Now, .lItemsTrans = New List(Of cItemTrans)}
         Dim oClinte As cClient = getCliente(auxTrans, oConfig)
         Dim lItemts As List(Of cItemTrans) = getDetalles(auxTrans, oConfig)
         Dim lItemsTax As List(Of cTax) = ADSAPSQL.lItemsTransTolItemsTax(lItemts)
@@ -345,11 +346,13 @@ order by transacc.numunico desc, transacc.reng_neto desc
         End If
         With auxTrans
             .lPays = New List(Of cPay)
-            .Contado = oPays.Contado
-            .Credito = oPays.Credito
-            .CancelE = oPays.CancelE
-            .CancelT = oPays.CancelT
-            .CancelC = oPays.CancelC
+            If Not IsNothing(oPays) Then
+                .Contado = oPays.Contado
+                .Credito = oPays.Credito
+                .CancelE = oPays.CancelE
+                .CancelT = oPays.CancelT
+                .CancelC = oPays.CancelC
+            End If
         End With
         If oTran.TipoFac = mTIPOFAC Then auxTrans.oReferencia = New cReferencia With {.HaciendaRespuesta = ""}
         auxTrans.CodEsta = oConfig.CodEsta.lGetValue(0)
@@ -396,7 +399,7 @@ rep.concepto4 = '{6}',
 rep.concepto5 = '{7}',
 trans.concepto0 = '{2}'
 from {0}::report_fiscal rep
-inner join (select * {1} trans
+inner join (select * {1}) trans
 	on trans.numunico = rep.numunico
 	and trans.codusua = rep.codestac
 where trans.numunico = '{9}' and trans.codusua = '{8}'
