@@ -195,7 +195,7 @@ Public Class ADOfiBarman
         cli = getCliente(oTran.CodClie)
         items = getItems(tran)
         tran.oClient = cli
-        tran.DescuentosParcial = items.Descuentos
+        tran.DescuentosParcial = items.DescuentosParcial
         tran.lItemsTrans = items.lItemsTrans
         tran.lItemsTax = items.lItemsTax
         ' "D" documents get an empty reference.
