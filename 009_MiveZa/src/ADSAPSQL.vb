@@ -124,7 +124,7 @@ Public Class ADSAPSQL
         oTran.lItemsTrans = lItemsTrans
         oTran.lItemsTax = lItemsTax
 
-        If oClie.TipoCli <> 1 Then
+        If oClie.TipoCli <> 0 Then
             oTran.Descrip = oClie.Descrip
             oTran.Direc1 = oClie.Direc1
             oTran.Telef = oClie.Telef
