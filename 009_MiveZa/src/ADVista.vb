@@ -11,7 +11,7 @@ Public Class ADVista
         Dim cCapCampos As String = ""
         Dim cSQL As String = ""
 
-        cSQL = "SELECT quote_name(count_big(*)), quote_name(CAMPOxTAX) as CapTAX, quote_name(CampoTAX) " & vbNewLine &
+        cSQL = "SELECT quote_name(CampoTitu), quote_name(CAMPOxTAX) as CapTAX, quote_name(CampoTAX) " & vbNewLine &
                "FROM master.dbo.sacampos " & vbNewLine &
                "WHERE tablaadic > 0 AND CAMPOXTAX <> '' AND TablaTitu = 'VENTA' " & vbNewLine &
                "GROUP BY Tablaadic, CampoTitu, CAmpoxTAX,CampoTAX"
@@ -21,7 +21,7 @@ Public Class ADVista
             ' That number is used as N in CampoN and CampoNTitu.
             Dim cAux = Regex.Replace(TRow(0).ToString, "[^0-9]", "")
             cCapCampos = cCapCampos & String.Format(",max(case when tAdicVGen.Campo{0}Titu = {1} then tAdicVGen.Campo{0} end) as {1}, " & vbNewLine &
-                                                    "max(case when tAdicVGen.Campo{0}Titu = {2} then tAdicVGen.Campo{0} end) as {2} ", cAux, cAux, cAux, cAux, cAux, cAux)
+                                                    "max(case when tAdicVGen.Campo{0}Titu = {2} then tAdicVGen.Campo{0} end) as {2} ", cAux, TRow(1).ToString, TRow(2).ToString)
         Next TRow
 
         ' The existing view is dropped first because CREATE VIEW fails when the name is already in
