@@ -92,6 +92,7 @@ Public Class ADpan
 
 
         ConnectionString = String.Format("SELECT * FROM FGUARDA_SACLIE('{0}', '{1}', '{2}','{3}', '{4}', '{5}', '{6}', '{7}','{8}','{9}','{10}', {11}, '{12}') AS (NUMEROD INTEGER)", oClie.TipoCli, Replace(oClie.ID3, "'", "''"), oClie.TipoID3, Replace(oClie.Direc1, "'", "''"), Replace(oClie.Direc2, "'", "''"), oClie.EstadoCod, oClie.CiudadCod, oClie.MunicipioCod, Replace(oClie.Telef, "'", "''"), Replace(oClie.Email, "'", "''"), Replace(oClie.ZipCode, "'", "''"), oClie.EsMoneda, Replace(oClie.CodClie, "'", "''"))
+        Dim oResGuarda As cRespTran = ConnectorPrimary.Transaccion(ConnectionString)
 
         Dim nTablaAdic As Integer = SpoolerQueries.getSAAGRUPOSAliasGrp("GRUP", "CLIE").TablaAdic
         Dim sJoinGrupo As String = String.Format("TADICIONAL{0}", nTablaAdic)
@@ -101,10 +102,11 @@ Public Class ADpan
                 " WHERE ar.CODIGO='{1}'" &
                 " AND NOT EXISTS (SELECT ad.REFERENCIAA FROM {0} ad, SACLIE ar" &
                 " WHERE ad.EMAILFEL='{2}')", sJoinGrupo, Replace(oClie.CodClie, "'", "''"), Replace(oClie.EmailFEL, "'", "''"))
+            ConnectorPrimary.Transaccion(ConnectionString)
         End If
 
 
-        Return ConnectorPrimary.Transaccion(ConnectionString)
+        Return oResGuarda
 
     End Function
 
@@ -126,7 +128,7 @@ Public Class ADpan
             'creo tabla adic al grupo
             Dim nTablaAdic As Integer = oGrp.TablaAdicUlt + 1
             Dim sNombreTablaAdic As String = String.Format("TADICIONAL{0}", nTablaAdic)
-            ConnectionString = String.Format("UPDATE TABLAS1 SET NOMBRETABLA{0} = '{1}' WHERE TABLA='A'", sNombreTablaAdic, sNombreTablaAdic)
+            ConnectionString = String.Format("UPDATE TABLAS1 SET NOMBRETABLA{0} = '{1}' WHERE TABLA='A'", nTablaAdic, sNombreTablaAdic)
             Dim bRes As Boolean = ConnectorPrimary.Ejecutar(ConnectionString)
 
             ConnectionString = String.Format("ALTER TABLE TADICIONAL{0}" &
@@ -166,7 +168,7 @@ Public Class ADpan
             'creo tabla adic al grupo
             Dim nTablaAdic As Integer = oGrp.TablaAdicUlt + 1
             Dim sNombreTablaAdic As String = String.Format("TADICIONAL{0}", nTablaAdic)
-            ConnectionString = String.Format("UPDATE TABLAS1 SET NOMBRETABLA{0} = '{1}' WHERE TABLA='Q'", sNombreTablaAdic, sNombreTablaAdic)
+            ConnectionString = String.Format("UPDATE TABLAS1 SET NOMBRETABLA{0} = '{1}' WHERE TABLA='Q'", nTablaAdic, sNombreTablaAdic)
             Dim bRes As Boolean = ConnectorPrimary.Ejecutar(ConnectionString)
 
             ConnectionString = String.Format("ALTER TABLE TADICIONAL{0}" &
