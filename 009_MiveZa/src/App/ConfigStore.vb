@@ -25,8 +25,8 @@ Module ConfigStore
 		If IO.File.Exists(FiscalGlobals.ConfigFilePath) Then
 			Try
 
-				' Any exception from here on is treated as invalid settings and forces the restart
-				' below.
+				' Only a settings file that cannot be parsed is treated as invalid and forces the
+				' restart below.
 				oRet = Newtonsoft.Json.JsonConvert.DeserializeObject(Of CydeTra.cConfig)(My.Computer.FileSystem.ReadAllText(FiscalGlobals.ConfigFilePath))
 				If oRet.CodEsta.Count > 0 Then FiscalGlobals.StationCodesSql = oRet.CodEstaSQL
 				Dim oInfoEmpresa As CydeTra.cCompanyData = SpoolerQueries.getSACONF("EXEDFS")
@@ -103,7 +103,7 @@ Module ConfigStore
 				If saveRequired Then SaveConfig(oRet)
 			Catch ex As Exception
 				SharedServices.TextLogger.TXTLogJson($"Error JSON: {ex.Message} {ex.StackTrace}")
-				cGetODBCs = True
+				If IsNothing(oRet) OrElse TypeOf ex Is Newtonsoft.Json.JsonException Then cGetODBCs = True
 			End Try
 		End If
 		' Both files are deleted and the app restarts on a parse failure or a company mismatch, so
