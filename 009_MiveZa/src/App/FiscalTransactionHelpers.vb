@@ -134,7 +134,7 @@ End If
 ' 10 vs 85 leaves 5.
 Dim lItemsDescuentos As List(Of CydeTra.cItemTrans) = oTrans.lItemsTrans.Where(Function(x) Math.Abs(x.Descuento) > Decimal.Zero AndAlso (Convert.ToDouble((x.PriceO - Math.Abs(x.Descuento)) - x.Precio) > 0.0)).ToList
 If lItemsDescuentos.Count > 0 Then
-Return EmbeddedStrings.ReadString(304683) + String.Join(EmbeddedStrings.ReadString(144611), lItemsDescuentos.Select(Function(x) String.Format(EmbeddedStrings.ReadString(418777), x.CodItem, x.Descrip1, x.PriceO, x.Descuento, x.Precio, (x.PriceO + x.Descuento) - x.Precio)))
+Return EmbeddedStrings.ReadString(304683) + String.Join(EmbeddedStrings.ReadString(144611), lItemsDescuentos.Select(Function(x) String.Format(EmbeddedStrings.ReadString(418777), x.CodItem, x.Descrip1, x.PriceO, x.Descuento, x.Precio, (x.PriceO - Math.Abs(x.Descuento)) - x.Precio)))
 Else
 ' Differences of one unit or less are treated as rounding and not reported.
 If MontoTransOri - MontoItemsOri > Decimal.One Then
@@ -165,7 +165,7 @@ SpoolerQueries.putErrorFact(oTF)
 Else
 sEnviaFactura = ""
 End If
-If oRR.WSRespuesta?.Length = 0 Then
+If String.IsNullOrEmpty(oRR.WSRespuesta) Then
 ' The flags show the stage that failed: nothing printed, opening without detail, or detail without
 ' closing.
 If Not oRR.Apertura And Not oRR.Detalle And Not oRR.Cierre Then
