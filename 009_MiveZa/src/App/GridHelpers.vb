@@ -108,7 +108,7 @@ Module GridHelpers
                 With column
                     .HeaderCell.Style.BackColor = HeaderBackColor
                     .HeaderCell.Style.ForeColor = Color.White
-                    .SortMode = True
+                    .SortMode = DataGridViewColumnSortMode.Automatic
                 End With
             Next
             With .Columns(0)
@@ -341,6 +341,7 @@ Module GridHelpers
             .Columns.Clear()
             .Enabled = False
             .Enabled = True
+            .DataSource = Nothing
             .DataSource = dataSource
             .CellBorderStyle = DataGridViewCellBorderStyle.None
             .DefaultCellStyle.SelectionBackColor = Color.White
