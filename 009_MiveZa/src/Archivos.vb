@@ -135,13 +135,15 @@ Public Class Archivos
             Dim request As FtpWebRequest = WebRequest.Create(sFTP_Path)
             request.Credentials = New NetworkCredential(sFTP_User, sFTP_Pass)
             request.Method = EmbeddedStrings.ReadString(4085)
-            Dim response As FtpWebResponse = request.GetResponse()
-            Dim streamReader As StreamReader = New StreamReader(response.GetResponseStream())
-            While Not streamReader.EndOfStream
-                lArchivos.Add(streamReader.ReadLine())
-            End While
-            streamReader.Close()
-            response.Close()
+            Using response As FtpWebResponse = request.GetResponse()
+                Using streamReader As StreamReader = New StreamReader(response.GetResponseStream())
+                    While Not streamReader.EndOfStream
+                        lArchivos.Add(streamReader.ReadLine())
+                    End While
+                    streamReader.Close()
+                End Using
+                response.Close()
+            End Using
         Catch ex As Exception
             SharedServices.TextLogger.TXTLogJson(String.Format(EmbeddedStrings.ReadString(4094), ex.Message))
         End Try
@@ -186,8 +188,9 @@ Public Class Archivos
         If fInfo.Exists Then
             Try
                 SharedServices.TextLogger.TXTLogJson(String.Format(EmbeddedStrings.ReadString(4299), sArchivo))
-                Dim lector = New BinaryReader(fInfo.OpenRead())
-                Bytes = lector.ReadBytes(CInt(fInfo.Length))
+                Using lector = New BinaryReader(fInfo.OpenRead())
+                    Bytes = lector.ReadBytes(CInt(fInfo.Length))
+                End Using
             Catch ex As Exception
                 SharedServices.TextLogger.TXTLogJson(String.Format(EmbeddedStrings.ReadString(4354), ex.Message))
                 Return Nothing
