@@ -88,8 +88,8 @@ Public Class BematechVE
                 Dim FM As String = fechaF.ToString("MM")
                 Dim FY As String = fechaF.ToString("yyyy")
 
-                ' "hh" is the 12-hour clock with no AM/PM, so 15:30 sends "03" and "30".
-                Dim HH As String = fechaF.ToString("hh")
+                ' "HH" is the 24-hour clock, so 15:30 sends "15" and "30".
+                Dim HH As String = fechaF.ToString("HH")
                 Dim MM As String = fechaF.ToString("mm")
                 Dim SS As String = fechaF.ToString("ss")
                 ' This takes the last six characters of NumeroF; shorter values are passed whole.
@@ -114,8 +114,8 @@ Public Class BematechVE
         Dim oTrans As cTransERP = oTF.oTransERP
         Dim oConfig As cConfig = oTF.oConfig
         Dim r As New cRespItem
-        ' These flags are declared outside the item loop. Once any item sets one, it stays True,
-        ' and every later item also sends an extended description.
+        ' These flags are declared outside the item loop and are cleared at the start of each
+        ' item.
         Dim iDescAct As Boolean
         Dim iLotAct As Boolean
 
@@ -125,6 +125,8 @@ Public Class BematechVE
         Dim LImp As List(Of cImprimir) = oConfig.LImp.Where(Function(x) LImpDetalle.Contains(x.id)).ToList
 
         For Each it In oTrans.lItemsTrans
+            iDescAct = False
+            iLotAct = False
             'Verifica si el item es Excento
             Dim tax As String = ""
             If it.EsExento = 1 Or it.MtoTax = 0 Then
@@ -138,8 +140,8 @@ Public Class BematechVE
             'Separator descriptions
             Dim Unidad As String = ""
             ' Three decimals with the period removed, e.g. 2.5 gives "2500". ToString uses the
-            ' current culture's separator, and the Replace strips only a period.
-            Dim peso As String = it.Cantidad.ToString("0.000").Replace(".", "")
+            ' invariant culture's period, which the Replace strips.
+            Dim peso As String = it.Cantidad.ToString("0.000", System.Globalization.CultureInfo.InvariantCulture).Replace(".", "")
             Dim price As String = it.Precio.stDO.Replace(".", "")
             Dim Desc1 As String = it.Descrip1
 
@@ -174,11 +176,9 @@ Public Class BematechVE
             Dim rTrans As String = String.Format("Estado_Respuesta:{0} Codigo PLU:{1} Nro de Linea:{2} Descripcion:{3} Precio Unit:{4} Monto Total:{5} IvaRep:{6} IvaMto:{7}", iRetorno, it.CodItem, it.NroLinea, Desc1, peso, price, it.EsExento, it.MtoTax)
             lRetorno.Add(rTrans)
 
-            ' An item succeeds only when the printer returns 1 and the item is flagged exempt or
-            ' carries a tax amount. An item with EsExento 0 and MtoTax 0 counts as a failure even
-            ' on a return of 1. The first failure records that item's code and line and stops the
-            ' loop, so later items are never sent.
-            If iRetorno = 1 And (it.EsExento <> 0 Or it.MtoTax <> 0) Then
+            ' An item succeeds only when the printer returns 1. The first failure records that
+            ' item's code and line and stops the loop, so later items are never sent.
+            If iRetorno = 1 Then
                 r = cRespItem.ctr
             Else
                 r = cRespItem.ctr(it.CodItem, it.NroLinea)
@@ -214,12 +214,14 @@ Public Class BematechVE
         End If
         'EFECTIVO
         Dim sMonto As String
+        Dim pagosOk As Boolean = True
         ' Each method is sent only when its amount is above zero, in this order: cash, check,
         ' advance, tax with withheld VAT, credit, cards.
         If oTrans.CancelE > 0 Then
             sMonto = oTrans.CancelE.stDO.Replace(".", "")
             iRetorno = BematechPrinterApi.BematechFiEfectuaFormaPago(oTrans.iPagDesc.Efectivo, sMonto)
             lRetorno.Add(String.Format("Codigo:{0} Efectivo:{1} Monto:{2}", iRetorno, oTrans.iPagDesc.Efectivo, sMonto))
+            If iRetorno <> 1 Then pagosOk = False
         End If
 
         'CHEQUE
@@ -227,6 +229,7 @@ Public Class BematechVE
             sMonto = oTrans.CancelC.stDO.Replace(".", "")
             iRetorno = BematechPrinterApi.BematechFiEfectuaFormaPago(oTrans.iPagDesc.Cheque, sMonto)
             lRetorno.Add(String.Format("Codigo:{0} Cheque:{1} Monto:{2}", iRetorno, oTrans.iPagDesc.Cheque, sMonto))
+            If iRetorno <> 1 Then pagosOk = False
         End If
 
         'ADELANTO EFECTIVO
@@ -234,6 +237,7 @@ Public Class BematechVE
             sMonto = oTrans.CancelA.stDO.Replace(".", "")
             iRetorno = BematechPrinterApi.BematechFiEfectuaFormaPago(oTrans.iPagDesc.Adelando, sMonto)
             lRetorno.Add(String.Format("Codigo:{0} Adelanto:{1} Monto:{2}", iRetorno, oTrans.iPagDesc.Adelando, sMonto))
+            If iRetorno <> 1 Then pagosOk = False
         End If
 
         'IMPUESTO
@@ -242,6 +246,7 @@ Public Class BematechVE
             sMonto = (oTrans.CancelI + oTrans.RetenIVA).stDO.Replace(".", "")
             iRetorno = BematechPrinterApi.BematechFiEfectuaFormaPago(oTrans.iPagDesc.Impuesto, sMonto)
             lRetorno.Add(String.Format("Codigo:{0} Impuesto:{1} Monto:{2}", iRetorno, oTrans.iPagDesc.Impuesto, sMonto))
+            If iRetorno <> 1 Then pagosOk = False
         End If
 
         'CREDITO
@@ -249,6 +254,7 @@ Public Class BematechVE
             sMonto = oTrans.Credito.stDO.Replace(".", "")
             iRetorno = BematechPrinterApi.BematechFiEfectuaFormaPago(oTrans.iPagDesc.Credito, sMonto)
             lRetorno.Add(String.Format("Codigo:{0} Credito:{1} Monto:{2}", iRetorno, oTrans.iPagDesc.Credito, sMonto))
+            If iRetorno <> 1 Then pagosOk = False
         End If
 
         'TARJETA MONTO
@@ -260,6 +266,7 @@ Public Class BematechVE
                 Dim PagoDescrip As String = Left(p.PagoDescrip, 16)
                 iRetorno = BematechPrinterApi.BematechFiEfectuaFormaPago((PagoDescrip), sMonto)
                 lRetorno.Add(String.Format("Codigo:{0} TARJETA:{1} Monto:{2}", iRetorno, Left(p.PagoDescrip, 16), sMonto))
+                If iRetorno <> 1 Then pagosOk = False
             Next
         End If
 
@@ -310,7 +317,7 @@ Public Class BematechVE
                         strComentH += oTrans.Notas10 & "{IFS}"
                     End If
                 Case LImpCierre(10)
-                    strComentH += String.Format("Cantidad de Articulos: {0:0.00}", oTrans.MtoTotal / FiscalGlobals.MaxAmount)
+                    strComentH += String.Format("Cantidad de Articulos: {0:0.00}", oTrans.lItemsTrans.Sum(Function(x) x.Cantidad))
                 Case LImpCierre(11)
                     strComentH += String.Format("Articulos VS Unds: {0:0.00}", oTrans.MtoTotal * FiscalGlobals.MaxAmount)
                 Case LImpCierre(12)
@@ -321,14 +328,14 @@ Public Class BematechVE
 
         Next
         Dim iFin As Integer = BematechPrinterApi.BematechFiFinalizarCierreCupon(strComentH)
-        ' This logs iRetorno from the last payment call; iFin is neither logged nor checked.
+        ' This logs iRetorno from the last payment call; iFin is not logged.
         lRetorno.Add(String.Format("Codigo:{0} Comentarios:{1}", iRetorno, strComentH))
 
         System.Threading.Thread.Sleep(400)
 
-        ' Only the subtotal call's return (r) decides the result; payment and finish returns are
-        ' just logged. On 1 the drawer opens and True is returned.
-        If (r = 1) Then
+        ' The subtotal, every payment and the finish call must return 1; then the drawer opens and
+        ' True is returned.
+        If (r = 1) AndAlso pagosOk AndAlso iFin = 1 Then
             iRetorno = BematechPrinterApi.BematechFiAccionaGaveta()
             Return True
         End If
@@ -410,9 +417,9 @@ Public Class BematechVE
         Dim sid As String = Space(18)
         Dim iRet As Integer = BematechPrinterApi.BematechFiVersionDll(sid)
 
-        ' This removes digits 1 to 9, colons and commas but keeps 0, periods and letters; e.g.
-        ' "1,20" gives "0".
-        Dim str As String = Regex.Replace(sid, "[1-9:,]", "")
+        ' This removes colons and commas but keeps digits, periods and letters; e.g. "1,20" gives
+        ' "120".
+        Dim str As String = Regex.Replace(sid, "[:,]", "")
         Return str
     End Function
     Public Shared Function getVersionFirmware() As String
@@ -466,7 +473,7 @@ Public Class BematechVE
         'NO FISCAL..................................................................................
         Dim cadena As String = ""
         'Imprimiendo cadena
-        cadena += String.Format("VendedorX:{0}{1}{1}{1}{1}",
+        cadena += String.Format("VendedorX:{0}{1}{2}{3}{4}{5}{6}{7}{8}",
                                 ControlChars.Cr,
                                 ControlChars.Lf,
                                 String.Format("Atendido por:{0}", FiscalGlobals.PrinterModel),
@@ -512,45 +519,44 @@ Public Class BematechVE
             '1
             If s4 >= 128 Then
                 s4 = s4 - 128
-                ' This is an assignment, not an append. When several s4 bits are set, only the
-                ' text of the lowest one survives; e.g. s4 = 130 (128 + 2) ends as the paper-end
-                ' text.
-                EstadoDescripcion = "Se ha realizado al menos un documento fiscal "
+                ' Each set s4 bit appends its text; e.g. s4 = 130 (128 + 2) carries both this
+                ' and the paper-end text.
+                EstadoDescripcion += "Se ha realizado al menos un documento fiscal "
             End If
             '2
             If (s4 >= 64) Then
                 s4 = s4 - 64
-                EstadoDescripcion = "Zeta Diaria ya emitida "
+                EstadoDescripcion += "Zeta Diaria ya emitida "
             End If
             '3
             If (s4 >= 32) Then
                 s4 = s4 - 32
-                EstadoDescripcion = "Cancelada la preventa actual "
+                EstadoDescripcion += "Cancelada la preventa actual "
             End If
             '4
             If (s4 >= 16) Then
                 s4 = s4 - 16
-                EstadoDescripcion = "RIF Registrado "
+                EstadoDescripcion += "RIF Registrado "
             End If
             '5
             If (s4 >= 8) Then
                 s4 = s4 - 8
-                EstadoDescripcion = "Se detecto error en la comunicacion Fiscal "
+                EstadoDescripcion += "Se detecto error en la comunicacion Fiscal "
             End If
             '6
             If (s4 >= 4) Then
                 s4 = s4 - 4
-                EstadoDescripcion = "Ultimo comando ejecutado con error "
+                EstadoDescripcion += "Ultimo comando ejecutado con error "
             End If
             '7-No Hay Papel
             If (s4 >= 2) Then
                 s4 = s4 - 2
-                EstadoDescripcion = "Final de Papel - No hay papel "
+                EstadoDescripcion += "Final de Papel - No hay papel "
             End If
             '8
             If (s4 >= 1) Then
                 s4 = s4 - 1
-                EstadoDescripcion = "Fiscal no ha sido Inicializado "
+                EstadoDescripcion += "Fiscal no ha sido Inicializado "
             End If
 
             ' The s4 text and the s2 texts are joined by an extra space.
@@ -600,7 +606,7 @@ Public Class BematechVE
             If (EstadoDescripcion.Length = 0) Then
                 EstadoNumero = "4"
                 EstadoDescripcion = "SIN FACTURAR (DIFERENTE DE FISCAL/NO FISCAL"
-            ElseIf EstadoDescripcion = "Final de Papel - No hay papel " Then
+            ElseIf EstadoDescripcion.Contains("Final de Papel - No hay papel ") Then
                 BematechPrinterApi.BematechFiAnulaCupon()
             End If
             Dim stp As String = String.Format(".......: S2: {0} - S4: {1} EstadoDescripcion: {2}", s4, s2, EstadoDescripcion)
@@ -641,8 +647,8 @@ Public Class BematechVE
         Dim prn As Integer
 
         ' A return of 0 shows err302 and leaves the result False. Only 1 or -27 query the
-        ' printer's error bytes. Any other code leaves them at 0, so the Else branch below returns
-        ' True.
+        ' printer's error bytes. Any other negative code is shown and leaves the result False;
+        ' other codes leave them at 0, so the Else branch below returns True.
         If Retorno = 0 Then
             Resp = MsgBox(My.Resources.err302, MsgBoxStyle.Critical, TituloVentana)
             Exit Function
@@ -650,6 +656,9 @@ Public Class BematechVE
             'buscar errores
             Resp = BematechPrinterApi.BematechFiRetornoImpresora(ErrorCod, iEstado, iMensaje)
             RError = Str(ErrorCod) & " / " & Str(iEstado) & " / " & Str(iMensaje)
+        ElseIf Retorno < 0 Then
+            Resp = MsgBox("Return: " & Str(Retorno), MsgBoxStyle.Critical, TituloVentana)
+            Exit Function
         End If
 
         If (Label <> "") And Retorno <> 0 Then
