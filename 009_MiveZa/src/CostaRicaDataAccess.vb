@@ -41,11 +41,11 @@ Public Class CostaRicaDataAccess
         End Select
 
         SharedServices.ConnectionString = String.Format(
-            "UPDATE VENTA SET {1} WHERE CodSucu = '{0}' and TipoFac = '{2}'{0} AND NumeroD = '{3}' AND TipoTran = 'V';" & vbNewLine &
-            "UPDATE VDTAFSAL SET {1} WHERE CodSucu = '{0}' and TipoFac = '{2}'{0} and DocOrigen = '{3}';" & vbNewLine &
-            "UPDATE VENTA SET CorNotaEntrega = '{1}' WHERE CodSucu = '{0}' and TipoFac = 'NEN_N' AND NumeroD = '{2}';" & vbNewLine &
-            "UPDATE VDTAFSAL SET CorNotaEntrega = '{1}' WHERE CodSucu = '{0}' and TipoFac = 'NEN_N' AND NroOrigen = '{2}';",
-            sCodSucu, sTipoFac, sCodSucu, sTipoFac, sNumeroDCamp, sNumeroDCamp, sNumeroD, sCodSucu, sNumeroD, sNumeroDCamp)
+            "UPDATE VENTA SET {1} WHERE CodSucu = '{0}' and TipoFac = '{2}' AND NumeroD = '{3}' AND TipoTran = 'V';" & vbNewLine &
+            "UPDATE VDTAFSAL SET {1} WHERE CodSucu = '{0}' and TipoFac = '{2}' and DocOrigen = '{3}';" & vbNewLine &
+            "UPDATE VENTA SET CorNotaEntrega = '{4}' WHERE CodSucu = '{0}' and TipoFac = 'NEN_N' AND NumeroD = '{3}';" & vbNewLine &
+            "UPDATE VDTAFSAL SET CorNotaEntrega = '{4}' WHERE CodSucu = '{0}' and TipoFac = 'NEN_N' AND NroOrigen = '{3}';",
+            sCodSucu, sNumeroDCamp, sTipoFac, sNumeroD, oTrans.oCorrelativos.ValueInt)
 
         Dim oRsp As cRespTran = SharedServices.ConnectorPrimary.Transaccion(SharedServices.ConnectionString)
         ' The response is returned even on error, after the user has been told and putErrorFact
@@ -116,7 +116,7 @@ Public Class CostaRicaDataAccess
     ''' takes the next free number, for example TablaAdicUlt 12 gives TablaAdic13.
     ''' </summary>
     Private Shared Function crearTablaAdicACLIE()
-        Dim oSAAGRUPOS As cSAAGRUPOSAliasGrp = SpoolerQueries.getSAAGRUPOSAliasGrp("SAITEM", "CABYS_CR")
+        Dim oSAAGRUPOS As cSAAGRUPOSAliasGrp = SpoolerQueries.getSAAGRUPOSAliasGrp("SACLIE", "EXC_CR")
 
         If oSAAGRUPOS.TablaAdic = 0 And oSAAGRUPOS.TablaAdicExiste = False Then
             Dim iNewTa = oSAAGRUPOS.TablaAdicUlt + 1
@@ -125,7 +125,7 @@ Public Class CostaRicaDataAccess
                 "update SAAGRUPOS set TablaAdic = {1} " & vbNewLine &
                 "where Origen = 'SACLIE' and Tipo = 'EXC_CR';" & vbNewLine &
                 "UPDATE SACAMPOS SET CampoTabla = '{0}', GrupoTitu = 'EXC_CR', CampoTitu = '{0}' " & vbNewLine &
-                "WHERE CampoTabla = ''" & vbNewLine, sTabla, sTabla)
+                "WHERE CampoTabla = ''" & vbNewLine, sTabla, iNewTa)
             ' The metadata batch runs in its own Ejecutar call, before and apart from the CREATE
             ' TABLE batch.
             SharedServices.ConnectorPrimary.Ejecutar(SharedServices.ConnectionString)
@@ -140,7 +140,7 @@ Public Class CostaRicaDataAccess
                 "update SASERIALES set Inactivo = 1 Where Seudonimo = 'SACLIE' and SerialGeneral = 1;" & vbNewLine &
                 "insert into {0}(CodClie) values ('');" & vbNewLine &
                 "update SACAMPOS set TablaAdic = {1} where Seudonimo = 'SACLIE';" & vbNewLine,
-                iNewTa, iNewTa, iNewTa, iNewTa, iNewTa, iNewTa, iNewTa)
+                sTabla, iNewTa)
             SharedServices.ConnectorPrimary.Ejecutar(SharedServices.ConnectionString)
         ElseIf oSAAGRUPOS.TablaAdicExiste = True Then
             Dim iNewTa = oSAAGRUPOS.TablaAdicUlt + 1
@@ -157,7 +157,7 @@ Public Class CostaRicaDataAccess
     ''' Follows the same rules as crearTablaAdicACLIE, for the VENTA extra-field table.
     ''' </summary>
     Private Shared Function crearTablaAdicVentaExE()
-        Dim oSAAGRUPOS As cSAAGRUPOSAliasGrp = SpoolerQueries.getSAAGRUPOSAliasGrp("SAITEM_CABYS_CR", "CABYS_CR")
+        Dim oSAAGRUPOS As cSAAGRUPOSAliasGrp = SpoolerQueries.getSAAGRUPOSAliasGrp("VENTA", "EXC_CR")
 
         If oSAAGRUPOS.TablaAdic = 0 And oSAAGRUPOS.TablaAdicExiste = False Then
             Dim iNewTa = oSAAGRUPOS.TablaAdicUlt + 1
@@ -166,7 +166,7 @@ Public Class CostaRicaDataAccess
                 "update SAAGRUPOS set TablaAdic = {1} " & vbNewLine &
                 "where Origen = 'VENTA' and Tipo = 'EXC_CR';" & vbNewLine &
                 "UPDATE SACAMPOS SET CampoTabla = '{0}', GrupoTitu = 'EXC_CR', CampoTitu = '{0}' " & vbNewLine &
-                "WHERE CampoTabla = ''" & vbNewLine, sTabla, sTabla)
+                "WHERE CampoTabla = ''" & vbNewLine, sTabla, iNewTa)
             SharedServices.ConnectorPrimary.Ejecutar(SharedServices.ConnectionString)
             SharedServices.ConnectionString = String.Format(
                 "CREATE TABLE {0} " & vbNewLine &
@@ -178,10 +178,10 @@ Public Class CostaRicaDataAccess
                 "PorPrecio nvarchar(1) not null default('N'), " & vbNewLine &
                 "NumDoc nvarchar (50) not null " & vbNewLine &
                 ");" & vbNewLine &
-                "ALTER TABLE{0} ADD CONSTRAINT DF_{0}_PorPrecio  DEFAULT ('N') FOR PorPrecio;" & vbNewLine & vbNewLine &
+                "ALTER TABLE {0} ADD CONSTRAINT DF_{0}_PorPrecio  DEFAULT ('N') FOR PorPrecio;" & vbNewLine & vbNewLine &
                 "update SASERIALES set Inactivo = 1 Where Seudonimo = 'VENTA' and SerialGeneral = 1;" & vbNewLine &
                 "update SACAMPOS set TablaAdic = {1} where Seudonimo = 'VENTA';" & vbNewLine,
-                iNewTa, iNewTa, iNewTa, iNewTa, iNewTa, iNewTa, iNewTa)
+                sTabla, iNewTa)
             SharedServices.ConnectorPrimary.Ejecutar(SharedServices.ConnectionString)
         ElseIf oSAAGRUPOS.TablaAdicExiste = True Then
             Dim iNewTa = oSAAGRUPOS.TablaAdicUlt + 1
@@ -206,7 +206,7 @@ Public Class CostaRicaDataAccess
         SharedServices.ConnectionString = String.Format(
             "select it.CodItem, ex.CABYS_CR, exdet.ID10, exdet.ID11 from SAITEM as it with(nolock) inner join {0} as ex with(nolock) on " &
             "ex.CodItem = it.CodItem inner join {1} as exdet with(nolock) on " &
-            "ex.CABYS_CR = exdet.ID11 where it.CodItem in ({2})", sTabla, sItems, sTablaDet, sItems)
+            "ex.CABYS_CR = exdet.ID11 where it.CodItem in ({2})", sTabla, sTablaDet, sItems)
         Return SharedServices.ConnectorPrimary.Listas(Of cCodigoItemCr)(SharedServices.ConnectionString)
     End Function
 
