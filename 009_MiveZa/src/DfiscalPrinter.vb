@@ -93,7 +93,7 @@ Public Class DfiscalPrinter
         Return "0"
     End Function
     Public Shared Function GetZNumber() As Integer
-        Return ""
+        Return 0
     End Function
     ''' <summary>
     ''' A failed X report is only logged, and callers are not told.
@@ -283,8 +283,8 @@ Public Class DfiscalPrinter
                         Case StIdLinDatosEquip
                             If oRI.Refere.Length > 0 Then
                                 ' Values are joined with StTxtMarcador, with no marker before the
-                                ' first. The text grows across all items and is not reset per
-                                ' item.
+                                ' first, and go out as one comment line after the item's other
+                                ' lines.
                                 sAccIn = If(sAccIn.Length > 0, sAccIn & StTxtMarcador, "") & oRI.Refere
                             End If
                         Case StIdLinnroDoc
@@ -302,6 +302,10 @@ Public Class DfiscalPrinter
                             End If
                     End Select
                 Next
+                If sAccIn.Length > 0 Then
+                    [iN] = cFiscal.ComentarioCF(sAccIn, 0, 0, 0, 0, False)
+                    sAccIn = ""
+                End If
 
                 System.Threading.Thread.Sleep(250)
 
