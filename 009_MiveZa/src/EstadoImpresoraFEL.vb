@@ -49,7 +49,7 @@ Public Class EstadoImpresoraFEL
             oEstadoImpresora = cEstadoImpresora.Create(StringResources.StringTable.GetText(276494), ES_IMPRESION_DETALLES.PVENTA_NUMERO)
         ElseIf sPrefijoFact.Length <> 0 Then
             oEstadoImpresora = cEstadoImpresora.Create(StringResources.StringTable.GetText(276499), ES_IMPRESION_DETALLES.PREF_FACT)
-        ElseIf sPrefijoFE = Left(sPrefijoPventa, sPrefijoFE.Length) Then
+        ElseIf sPrefijoFE.Length > 0 AndAlso sPrefijoFE = Left(sPrefijoPventa, sPrefijoFE.Length) Then
             oEstadoImpresora = cEstadoImpresora.Create(StringResources.StringTable.GetText(276504), String.Format(ES_IMPRESION_DETALLES.PREF_FE, sPrefijoFE, sPrefijoPventa))
         ElseIf bVerficarCamposAdicionales = False Then
             oEstadoImpresora = cEstadoImpresora.Create(StringResources.StringTable.GetText(276509), ES_IMPRESION_DETALLES.CAMPOS_ADICIONALES_FALSE)
