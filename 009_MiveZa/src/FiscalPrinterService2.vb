@@ -34,6 +34,7 @@ Public Class FiscalPrinterService2
     Private Shared mTiempoDivisor As Int32 = If(FiscalGlobals.PrinterModel = EmbeddedStrings.ReadString(210485), 250, 100)
     Private Shared mUsarIGTF As Boolean = False
     Private Shared mExisteIGTF As Boolean = False
+    Private Shared mPagDocOk As Boolean = False
     Private Shared TfhkaIF As New TfhkaNet.IF.VE.Tfhka()
 
     Public Shared Function getFlag() As List(Of String)
@@ -236,7 +237,7 @@ Public Class FiscalPrinterService2
         Dim resRif As Boolean
         Dim resRazon As Boolean
         Dim resNroDoc As Boolean
-        Dim resRef As Boolean
+        Dim resRef As Boolean = True
         Dim resAnula As Boolean
 
         Dim Abrio As Boolean = True
@@ -256,6 +257,7 @@ Public Class FiscalPrinterService2
         Dim sRazon As String
         Dim sRazon1 As String
         Dim lRazon As IEnumerable(Of String)
+        mDivFac = 1
 
         Select Case FiscalGlobals.PrinterModel
             Case EmbeddedStrings.ReadString(210332), EmbeddedStrings.ReadString(210347), EmbeddedStrings.ReadString(210372), EmbeddedStrings.ReadString(210395),
@@ -359,9 +361,9 @@ Public Class FiscalPrinterService2
             mLTrans.Add(String.Format(EmbeddedStrings.ReadString(311893), oTr.oReferencia.NumeroF))
             resRef = TFHKAsendCmd(mLTrans.Last)
             mLTrans.Add(String.Format(EmbeddedStrings.ReadString(311906), stFecha(oTr.oReferencia.Fecha)))
-            resRef = TFHKAsendCmd(mLTrans.Last)
+            resRef = TFHKAsendCmd(mLTrans.Last) And resRef
             mLTrans.Add(String.Format(EmbeddedStrings.ReadString(311919), oTr.oReferencia.NumeroP))
-            resRef = TFHKAsendCmd(mLTrans.Last)
+            resRef = TFHKAsendCmd(mLTrans.Last) And resRef
         End If
 
         ' On this model the closing notes go into the header. preparaImprimir skips them for the
@@ -372,7 +374,7 @@ Public Class FiscalPrinterService2
 
         ' A failure in any header step cancels the document. resLinea holds only the result of the
         ' last extra line sent, not of every line.
-        If Not resRif Or Not resRazon Or Not resLinea Or Not resNroDoc Or Not resEnviocab Or Not Abrio Then
+        If Not resRif Or Not resRazon Or Not resLinea Or Not resNroDoc Or Not resEnviocab Or Not Abrio Or Not resRef Then
             mLTrans.Add(String.Format(EmbeddedStrings.ReadString(311932), resRif, resRazon, resLinea, resNroDoc, Abrio, resEnviocab))
             resAnula = TfhkaIF.SendCmd(mLTrans.Last)
             mLTrans.Add(EmbeddedStrings.ReadString(136766))
@@ -461,10 +463,10 @@ Public Class FiscalPrinterService2
                         Dim Largo As Int32 = ocppri.Length + DescripExtra.Length
                         MaxLargo = oCfg.MaxSt.iItem
                         ' Here the description overflow is printed as a comment. With iItem 40 and
-                        ' a code part of 8 characters, the comment starts at character 32 of the
+                        ' a code part of 8 characters, the comment starts at character 33 of the
                         ' description.
                         If Largo > MaxLargo Then
-                            mLTrans.Add(EmbeddedStrings.ReadString(312349) & Mid(DescripExtra, MaxLargo - ocppri.Length, oCfg.MaxSt.iComentario))
+                            mLTrans.Add(EmbeddedStrings.ReadString(312349) & Mid(DescripExtra, Math.Max(MaxLargo - ocppri.Length, 0) + 1, oCfg.MaxSt.iComentario))
                             Abrio = TFHKAsendCmd(mLTrans.Last)
                         End If
                     Case EmbeddedStrings.ReadString(210573), EmbeddedStrings.ReadString(210537)
@@ -696,6 +698,7 @@ Public Class FiscalPrinterService2
             ' the rest. getPagDoc returns 0 both when nothing is owed and when the read fails.
             Dim mtoPag = getPagDoc()  'Pagos totales del documento
             mLTrans.Add(String.Format(EmbeddedStrings.ReadString(312831), mtoPag))
+            If Not mPagDocOk Then iPagos = False
             If CDbl(mtoPag) > 0 Then
                 mLTrans.Add(sTot)
                 iPagos = TFHKAsendCmd(mLTrans.Last)
@@ -1244,12 +1247,14 @@ Public Class FiscalPrinterService2
         Return Nothing
     End Function
     Public Shared Function getPagDoc() As Decimal
+        mPagDocOk = False
         Try
             Dim Otfp_doc As TfhkaNet.IF.VE.S2PrinterData = TfhkaIF.GetS2PrinterData
             If Not IsNothing(Otfp_doc) Then
                 If FiscalGlobals.AuditEnabled Then SharedServices.TextLogger.Objetos2jsonFiles(EmbeddedStrings.ReadString(314561), Otfp_doc)
-                ' A missing object or an exception also returns 0, so callers cannot tell a failed
-                ' read from nothing owed.
+                ' A missing object or an exception also returns 0. mPagDocOk tells a failed read
+                ' from nothing owed.
+                mPagDocOk = True
                 Return CDec(Otfp_doc.AmountPayable)
             Else
                 SharedServices.TextLogger.TXTLogJson(EmbeddedStrings.ReadString(314610))
@@ -1337,6 +1342,7 @@ Public Class FiscalPrinterService2
         Try
             TfhkaIF.PrintZReport()
         Catch ex As Exception
+            Throw
 
         End Try
     End Sub
