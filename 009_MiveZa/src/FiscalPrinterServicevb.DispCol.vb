@@ -49,7 +49,9 @@ Public Class DispCol
         oBH.Security.Mode = If(url.StartsWith("https"), ServiceModel.BasicHttpSecurityMode.Transport, ServiceModel.BasicHttpSecurityMode.None)
         ' Builds a new client from the shared client's binding and replaces the shared instance,
         ' so the test or production endpoint is chosen again on every call from oFE.Testeo.
+        Dim oWsAnterior = _ws
         _ws = New WsEnviarDocumentoClient(oBH, New EndpointAddress(url))
+        oWsAnterior.Abort()
 
         Const NL As String = vbNewLine
         Dim oRespuesta As DispColEnviarDocumentos.felRespuestaEnvio =
@@ -202,6 +204,7 @@ Public Class DispCol
 
         Dim col = 0
         For Each oIT In cT.lItemsTrans
+            bIVA = False
 
             'begin: Descripciones
             Dim aDesc As List(Of String) = oIT.DescripCompleta.SplitXChar(240).ToList
@@ -567,6 +570,7 @@ Public Class DispCol
             .prefijoFacturaModificada = Text.RegularExpressions.Regex.Replace(cT.oReferencia.NumeroD.ToUpper, "[^A-Z]+", "")
             .consecutivoFacturaModificada = Text.RegularExpressions.Regex.Replace(cT.oReferencia.NumeroD.ToUpper, "[^0-9]+", "")
             .fechaFacturaModificadaSpecified = True
+            .fechaFacturaModificada = cT.oReferencia.Fecha
         End With
         aRel(0) = [oR]
 
