@@ -65,7 +65,7 @@ Public Class FrmAjusteIF
     ''' One handler serves every listed input, so leaving any of them recomputes all taxes and the
     ''' total.
     ''' </summary>
-    Private Sub doFA_Leave(sender As Object, e As System.EventArgs) Handles doFA.Leave, doFB.Leave, doFC.Leave, doFE.Leave, doFIGTF.Leave
+    Private Sub doFA_Leave(sender As Object, e As System.EventArgs) Handles doFA.Leave, doFB.Leave, doFC.Leave, doFE.Leave, doFIGTF.Leave, doFP.Leave
         ' Tax is base times rate over 100, rounded to 2 decimals with midpoints away from zero.
         ' For example, 100.05 at 16% gives 16.008, which rounds to 16.01.
         AumA = CDec(Math.Round(doFA.Value * oTAXES.TaxA / 100, 2, MidpointRounding.AwayFromZero).stNum)
@@ -79,7 +79,7 @@ Public Class FrmAjusteIF
         lbTaxFIGTF.Text = AumIGTF.stNum
         ' The IGTF base itself is not added, only its tax. For example, exempt 10 plus base A 100
         ' with 16.00 tax gives 126.00.
-        Total = CDec(doFE.Value + doFA.Value + AumA + doFB.Value + AumB + doFC.Value + AumC + AumIGTF)
+        Total = CDec(doFE.Value + doFP.Value + doFA.Value + AumA + doFB.Value + AumB + doFC.Value + AumC + AumIGTF)
         lbTotal.Text = Total.stNum()
     End Sub
 
@@ -107,7 +107,7 @@ Public Class FrmAjusteIF
     End Sub
     Private Function AumDSG() As cTransERP
         Dim dsg As New cTransERP
-        Dim MontoT As Decimal = CDec(doFE.Value + doFA.Value + doFB.Value + doFC.Value)
+        Dim MontoT As Decimal = CDec(doFE.Value + doFP.Value + doFA.Value + doFB.Value + doFC.Value)
         Dim oClient As New cClient
         With oClient
             .ID3 = "J000000000"
