@@ -49,7 +49,7 @@ Public Class FrmClientes
                 Me.lbEstados.Text = "Provincia"
                 Me.lbCiudad.Text = "Distrito"
                 lbMunicipio.Visible = True
-                Me.lbMunicipio.Text = "Distrito"
+                Me.lbMunicipio.Text = "Corregimiento"
                 cbTipIdentificacion.Visible = False
                 cbMunicipio.Visible = True
                 iiDigitoVerificador.Visible = False
@@ -191,9 +191,12 @@ Public Class FrmClientes
             End If
 
         Catch ex As Exception
-            ' Selection errors are only written to debug output, and the previous binding stays in
-            ' place.
+            ' Selection errors are shown to the user, and the form returns to blank objects so a
+            ' later save does not write the previous client.
             Debug.Print($"Error en {ex.Message}")
+            bsClientesCol.DataSource = New CydeTra.cClient
+            bsClientes.DataSource = New CydeTra.cClientInfoCol
+            MessageBox.Show(Me, $"Error en {ex.Message}", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
 
     End Sub
@@ -233,6 +236,9 @@ Public Class FrmClientes
                 iRTran = CostaRicaDataAccess.putSACLIEcr(ofacCli)
             Case "PAN"
                 iRTran = ADpan.putSACLIEPan(ofacCli)
+            Case Else
+                Dim iRtErr = DevComponents.DotNetBar.ToastNotification.Show(Me, "Cliente no actualizado: país no soportado", 4000)
+                Exit Sub
         End Select
 
         Dim sMsg = "Cliente actualizado correctaemente"
