@@ -26,9 +26,11 @@ Public Class FrmColClientesRetenciones
         Dim oListmp As List(Of cClientesReten) = CType(Me.bs.DataSource, List(Of cClientesReten))
         Dim errorInt As Integer = CInt(SpoolerQueries.putClientesRetenciones(Me.oSaclieCol.CodClie, oListmp))
 
-        ' A negative result shows nothing to the user.
+        ' A negative result shows an error message to the user.
         If errorInt >= 0 Then
             Dim obj = ToastNotification.Show(Me, "Lo datos fueron guardados satisfactoriamente.", 4000, eToastPosition.BottomCenter)
+        Else
+            Dim objErr = ToastNotification.Show(Me, "Error: los datos no pudieron ser guardados.", 4000, eToastPosition.BottomCenter)
         End If
     End Sub
 #End Region
