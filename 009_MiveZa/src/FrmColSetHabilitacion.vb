@@ -28,6 +28,9 @@ Public Class FrmColSetHabilitacion
         ' Shows the error text from oRet when EsError is set, otherwise the success text, for 4000
         ' ms.
         Dim oToast As IntPtr = ToastNotification.Show(Me, sErrorMsg, 4000)
+        If (oRet.EsError = True) Then
+            Exit Sub
+        End If
         Dim msgResp = MsgBox("Set de documentos para habilitación eliminado éxitosamente.", MsgBoxStyle.OkOnly, ProgramSettings.ProgramInfo.sNombre)
         My.Forms.FrmConf.Close()
         Me.Close()
