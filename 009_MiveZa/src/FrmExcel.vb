@@ -114,8 +114,9 @@ Public Class FrmExcel
 
                 Dim oData As New cCydeTra With {.oConfig = oeConfig, .oTransERP = oeData}
 
-                ' RunWorkerAsync throws InvalidOperationException if the worker is still busy from
-                ' an earlier send.
+                ' The form stays disabled until the worker completes, so a second send cannot start
+                ' while it is busy.
+                Me.Enabled = False
                 bgw.RunWorkerAsync(oData)
 
             End If
