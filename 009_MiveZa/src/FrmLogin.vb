@@ -38,7 +38,7 @@ Public Class FrmLogin
     End Sub
 
     Private Sub txPassword_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txPassword.KeyPress
-        EsSp = txUsuario.Text.ToUpper = "SOPORTE" AndAlso UCase(txPassword.Text) = UCase("<SUPPORT_PASSWORD>")
+        EsSp = False
         If e.KeyChar = Convert.ToChar(Keys.Return) Then
             e.Handled = True
             Dim Password As String = SharedServices.ConnectorPrimary.getPasswordReal(txUsuario.Text)
@@ -57,7 +57,7 @@ Public Class FrmLogin
     Private Sub btAceptar_Click(sender As Object, e As EventArgs) Handles btAceptar.Click
         Dim EsPri As Boolean
         Dim EsUsuario As TalteRex.cUsuario = SharedServices.ConnectorPrimary.getUsuario(txUsuario.Text)
-        If EsUsuario IsNot Nothing Then
+        If EsUsuario IsNot Nothing AndAlso UCase(SharedServices.ConnectorPrimary.getPasswordReal(txUsuario.Text)) = UCase(txPassword.Text) Then
             Select Case EsUsuario.CodUsua
                 Case "SYSDBA", "SPECIAL", "SOPORTE"
                     EsPri = True
@@ -75,7 +75,7 @@ Public Class FrmLogin
         txUsuario.Text = ""
         txPassword.Text = ""
         btAceptar.Enabled = False
-        Me.Close()
+        If EsSp Or EsPri Then Me.Close() Else txUsuario.Focus()
     End Sub
 
     Private Sub btCancelar_Click(sender As Object, e As EventArgs) Handles btCancelar.Click
