@@ -15,7 +15,7 @@ Public Class FrmPanelClientesTipoReten
 
         Dim dtAux As New List(Of cClientesReten)
 
-        dsCpteTipoReten.DataSource = dtAux
+        If dsCpteTipoReten.DataSource Is Nothing Then dsCpteTipoReten.DataSource = dtAux
 
         dgvClientesReten.DataSource = dsCpteTipoReten
     End Sub
