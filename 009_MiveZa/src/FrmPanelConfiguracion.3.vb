@@ -60,10 +60,11 @@ Partial Public Class FrmPanelConfiguracion
             GridHelpers.BindGridAndMeasureWidth(dgEstaciones, lEste)
 
         Catch ex As Exception
-            ' Load errors are only written to debug output, and the form still opens with whatever
-            ' was bound before the failure.
+            ' Load errors are shown to the user and written to debug output, and the form still
+            ' opens with whatever was bound before the failure.
             Debug.Print(ex.Message)
             Debug.Print(ex.StackTrace)
+            MsgBox(String.Format("No se pudo cargar la configuración completa: {0}", ex.Message), MsgBoxStyle.OkOnly, EmbeddedStrings.ReadString(5019))
         End Try
         Me.AllowDrop = True
     End Sub
@@ -120,6 +121,8 @@ Partial Public Class FrmPanelConfiguracion
             cbPuertos.Visible = False
             ckFacElecTesteo.Visible = False
             cbRepresentacionGrafica.Visible = False
+            ckUpFirm.Visible = False
+            lbInfoBema.Visible = False
             dgEstaciones.Visible = True
 
 
