@@ -169,6 +169,7 @@ Partial Public Class FrmPanelConfiguracion
         Try
             Dim client As System.Net.Sockets.TcpClient
             client = New System.Net.Sockets.TcpClient("127.0.0.1", iPuerto)
+            client.Close()
             ' A successful connection means another process is already listening here, so the
             ' port is reported as taken.
             Return False
@@ -454,7 +455,7 @@ Partial Public Class FrmPanelConfiguracion
             ' With the default shell execution in .NET Framework, "runas" asks for elevation.
             ' Declining the prompt raises an exception that ends in the Catch below.
             Dim start As New ProcessStartInfo With {
-                 .FileName = Environment.ExpandEnvironmentVariables("%comspec%") & "\c", 'ejecutar comandos cmd
+                 .FileName = Environment.ExpandEnvironmentVariables("%comspec%"), 'ejecutar comandos cmd
                  .Arguments = "/c " & sParameter,
                  .Verb = "runas", 'ejecutar como administrador
                  .WindowStyle = ProcessWindowStyle.Hidden 'continuar en background en la consola
