@@ -19,7 +19,10 @@ Partial Public Class FrmPanelConfiguracion
         If sender.Checked Then
             Dim msg As MsgBoxResult
 
-            msg = MsgBox("Al desactivar la verificación, no se le notificará si la aplicación de FACTURACIÓN está detenida. <p>¿Confirmar cambio?", MsgBoxStyle.Exclamation, "Advertencia")
+            msg = MsgBox("Al desactivar la verificación, no se le notificará si la aplicación de FACTURACIÓN está detenida. <p>¿Confirmar cambio?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, "Advertencia")
+            If msg <> MsgBoxResult.Yes Then
+                ckNoVerificarEjecucionApp.Checked = False
+            End If
         End If
     End Sub
 
@@ -140,7 +143,7 @@ Partial Public Class FrmPanelConfiguracion
 
 
         Catch ex As Exception
-            SharedServices.TextLogger.TXTLogJson(String.Format("Error al intentar abrir VENTA MODERNA archivo {0}", ex.Message, String.Format(EmbeddedStrings.ReadString(10022), ex.Message, ex.StackTrace)))
+            SharedServices.TextLogger.TXTLogJson(String.Format("Error al intentar abrir VENTA MODERNA archivo {0} {1}", ex.Message, String.Format(EmbeddedStrings.ReadString(10022), ex.Message, ex.StackTrace)))
 
             Dim msg As MsgBoxResult
 
