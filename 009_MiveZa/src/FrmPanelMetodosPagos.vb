@@ -109,10 +109,14 @@ Public Class FrmPanelMetodosPagos
 
         ElseIf ((lst.Count >= 1) And (lst.Count <= MaxInstrTar)) Or CType(bsTARJ.DataSource, List(Of cIntrPago)).Count = 0 Then
 
-            PrinterDispatcher.OpenPrinter(cConfig)
-            PrinterDispatcher.SendCardPayment(cConfig, cInstrPagos)
+            Dim rptaError As String = PrinterDispatcher.OpenPrinter(cConfig)
+            If String.IsNullOrEmpty(rptaError) Then
+                PrinterDispatcher.SendCardPayment(cConfig, cInstrPagos)
+                strMsg = "Instrumentos de Pagos Agregados Satisfactoriamente"
+            Else
+                strMsg = rptaError
+            End If
             PrinterDispatcher.ClosePrinter(cConfig)
-            strMsg = "Instrumentos de Pagos Agregados Satisfactoriamente"
         End If
 
         Dim Timer = ToastNotification.Show(Me, strMsg, 4000)
