@@ -24,6 +24,7 @@ Public Class FrmPpal
   Private Sub FrmPpal_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
     If Not Supervisor Then
       If Me.btContinuar.Text = "Iniciar Spooler" Then
+        Dim bTimerActivo As Boolean = Me.Timer.Enabled
         Me.Timer.Enabled = False
         Dim opt As MsgBoxResult = MsgBox("¿Realmente desea salir?", MsgBoxStyle.YesNo, $"{ProgramSettings.ProgramInfo.sNombre}-{FiscalGlobals.LastResponse}")
         If opt = MsgBoxResult.Yes Then
@@ -32,7 +33,7 @@ Public Class FrmPpal
         Else
           e.Cancel = True
         End If
-        Me.Timer.Enabled = True
+        Me.Timer.Enabled = bTimerActivo
       Else
         e.Cancel = True
         MsgBox("Debe ''Finalizar Spooler'' antes de salir de la aplicación", MsgBoxStyle.OkOnly, $"{ProgramSettings.ProgramInfo.sNombre}-{FiscalGlobals.LastResponse}")
@@ -432,6 +433,8 @@ Public Class FrmPpal
       ElseIf FiscalGlobals.NoModel.Length < 10 Then
         oEstado.Estado = $"Para registrar Spooler Transacciones en Puerto: {oConfig.Puerto}, Serial: {FiscalGlobals.NoModel} aguarde activación. Comuníquese con su Proveedor."
       End If
+      lbEstado.Text = oEstado.Estado
+      lbEstado.ForeColor = Color.Red
     End If
     LbProg.Text = "".PadLeft(50, " "c)
     If oConfig.Supervisar Then
