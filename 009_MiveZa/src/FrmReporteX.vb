@@ -10,7 +10,7 @@ Public Class FrmReporteX
     ''' This is the FormatString for every amount label. It is read only when the bindings are
     ''' created in Load, so changing it afterwards has no effect on the display.
     ''' </summary>
-    Public stNumeros As String = "TextoFecha"
+    Public stNumeros As String = "N"
     ''' <summary>
     ''' This fetches the X report from the printer and binds each amount label to its matching
     ''' column.
