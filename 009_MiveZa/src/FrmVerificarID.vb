@@ -53,14 +53,14 @@ Public Class FrmVerificarID
             oAFiscal = WS.getDatosFiscales(cydeTra)
 
 
-            ' Only code "300" carries a check digit; otherwise DvValueLabel keeps its previous
-            ' text.
+            ' Only code "300" carries a check digit; otherwise DvValueLabel is cleared.
             If oAFiscal.CodClie = "300" Then
                 lbDescrip.Text = oAFiscal.Descrip
                 IdValueLabel.Text = oAFiscal.ID3
                 DvValueLabel.Text = oAFiscal.DigitoVerificador
                 lbInfo.Text = oAFiscal.DescripExt
             Else
+                DvValueLabel.Text = ""
                 lbDescrip.Text = oAFiscal.Descrip
                 IdValueLabel.Text = oAFiscal.ID3
                 lbInfo.Text = oAFiscal.DescripExt
@@ -106,6 +106,13 @@ Public Class FrmVerificarID
     Private Sub bgwBuscar_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwBuscar.RunWorkerCompleted
         CProg.IsRunning = False
 
+        If e.Error IsNot Nothing Then
+            DevComponents.DotNetBar.ToastNotification.Show(Me, e.Error.Message,
+                                                           4000,
+                                                           DevComponents.DotNetBar.eToastPosition.TopCenter)
+            Exit Sub
+        End If
+
         ' DoWork stores the result in the oAClient field, and this handler reads it back on the UI
         ' thread, where the labels may be written.
         If oAClient.CodClie = "300" Then
@@ -114,6 +121,7 @@ Public Class FrmVerificarID
             DvValueLabel.Text = oAClient.DigitoVerificador
             lbInfo.Text = oAClient.DescripExt
         Else
+            DvValueLabel.Text = ""
             lbDescrip.Text = oAClient.Descrip
             IdValueLabel.Text = oAClient.ID3
             lbInfo.Text = oAClient.DescripExt
