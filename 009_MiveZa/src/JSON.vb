@@ -25,9 +25,9 @@ Public Class JSON
                 If Not IsNothing(oTF?.oRespProv?.WSObjeto) Then
 
                     Dim obj = oTF.oRespProv?.WSObjeto
-                    ' Only dashes are removed here; when NumeroD holds just digits and dashes,
-                    ' this name matches the transaction copy's name.
-                    Archivo = (String.Format("{0}\AudFac\{1}_{2}_{3}.json", ErrorLogPath, ProgramInfo.IniApp, otrans.TipoFac, otrans.NumeroD.Replace("-", "")))
+                    ' Only dashes are removed here; the "_Resp" suffix keeps this name apart
+                    ' from the transaction copy's name.
+                    Archivo = (String.Format("{0}\AudFac\{1}_{2}_{3}_Resp.json", ErrorLogPath, ProgramInfo.IniApp, otrans.TipoFac, otrans.NumeroD.Replace("-", "")))
                     TextLogger.WriteTextFile(Archivo, JsonConvert.SerializeObject(obj, Newtonsoft.Json.Formatting.Indented, New JsonSerializerSettings With {.NullValueHandling = Newtonsoft.Json.NullValueHandling.Ignore}))
                 End If
             End If
