@@ -356,8 +356,8 @@ Public Class RigaVe
 
                 Thread.Sleep(100)
                 gHandle = PnpPrinterNative.PFtotal()
-                reply.Add($"CF dt.CloseFiscalReceipt {gStatus}")
-                Return True
+                reply.Add($"CF dt.CloseFiscalReceipt {gHandle}")
+                Return gHandle = Util.ack
             Else
                 ' A failed subtotal cancels the open document, and the caller gets False.
                 gHandle = PnpPrinterNative.PFCancelaDoc("LF", " ")
