@@ -122,7 +122,7 @@ Public Class SELBERIXAlegra
     End Function
 
     ''' <summary>
-    ''' Expects the query to return at least one transaction. Only the first is used.
+    ''' Returns an empty sale when the query returns no transaction. Only the first is used.
     ''' </summary>
     Public Shared Function ObtenerDatos(oTF As cCydeTra) As cTransERP
 
@@ -130,6 +130,7 @@ Public Class SELBERIXAlegra
         Dim oConfig As cConfig = oTF.oConfig
 
         Dim oAlegra As cAlegraTrans = getTransacciones(oTrans.TipoFac, oTrans.ONumero, oConfig).FirstOrDefault
+        If oAlegra Is Nothing Then Return New cTransERP With {.NumeroD = "", .FechaE = Now, .lItemsTrans = New List(Of cItemTrans)}
         ' This replaces the embedded client with the record from the clients endpoint.
         ' AlegraToTrans reads identification, email and address from it.
         oAlegra.client = getClientes(oAlegra.client.id, oConfig)
@@ -307,7 +308,7 @@ Public Class SELBERIXAlegra
             .Descrip = oTranA.client.name,
             .ID3 = oTranA.client.identification,
             .TipoID3 = 1, .TipoCli = 1,
-            .DescripExt = "", .Direc1 = oTranA.client.address.address, .Direc2 = "", .Direc3 = "", .Email = oTranA.client.email, .ZipCode = "",
+            .DescripExt = "", .Direc1 = If(oTranA.client.address Is Nothing, "", oTranA.client.address.address), .Direc2 = "", .Direc3 = "", .Email = oTranA.client.email, .ZipCode = "",
             .Telef = StringTable.ReadString(110456),
             .Fax = "", .EstadoCod = 1, .EstadoDescrip = StringTable.ReadString(110473), .CiudadCod = 1001, .CiudadDescrip = StringTable.ReadString(110473), .MunicipioCod = 0, .MunicipioDescrip = ""}
 
