@@ -470,14 +470,13 @@ Public Class SELBERIXOdoo
 
     ''' <summary>
     ''' Returns the ERP uid. It returns -1 when the body carries an error object, -2 when the body
-    ''' lacks the text "Error", and -3 for a non-200 status.
+    ''' is empty, and -3 for a non-200 status.
     ''' </summary>
     Public Shared Function getLogin(oConfig As cConfig) As Integer
         Dim oResponse = getCall("124214", 0, Nothing, oConfig)
         If oResponse.StatusCode = "200" Then
-            ' The test is case-sensitive. Only bodies containing "Error" are parsed; any other 200
-            ' body yields -2.
-            If oResponse.Content.Contains("Error") Then
+            ' Any non-empty 200 body is parsed; an empty 200 body yields -2.
+            If Not String.IsNullOrEmpty(oResponse.Content) Then
                 Dim oResult = oResponse.Content.toObj(Of cRespCall)()
                 If oResult.error Is Nothing Then
                     Return oResult.result
@@ -559,7 +558,7 @@ Public Class SELBERIXOdoo
         Dim oRP As cRespProv = oTF.oRespProv
         Dim iUsuario As Integer = getLogin(oTF.oConfig)
 
-        Dim sPutISF = $"{{""vat-control_number"": ""{oTr.ONumero}"", ""printer"": ""{oRP.Numero}"",""lot-remote-seq"": ""{oRP.Impresora}"",""lot-fiscal"":""{oRP.NumeroZ}""}}"
+        Dim sPutISF = $"{{""vat-control_number"": ""{oTr.ONumero}"", ""printer"": ""{oRP.Impresora}"",""lot-remote-seq"": ""{oRP.Numero}"",""lot-fiscal"":""{oRP.NumeroZ}""}}"
         Dim oResponse = getCall("124394", iUsuario, sPutISF, oTF.oConfig)
         If oResponse.StatusCode = "200" Then
             Dim oResult As cRootPUT = oResponse.Content.toObj(Of cRootPUT)
@@ -651,7 +650,7 @@ Public Class SELBERIXOdoo
             Dim sDes10 As String = (From oP In lProd Where oP.id = oIt.product_id(0) Select oP.sDescrip10).FirstOrDefault
 
             'Precio unitario
-            Dim dPU As Decimal = Math.Round(oIt.price_subtotal / oIt.quantity, 4)
+            Dim dPU As Decimal = Math.Round(If(oIt.quantity = 0, oIt.price_unit, oIt.price_subtotal / oIt.quantity), 4)
             Dim dDescto As Decimal
 
             ' Per-unit discount derived from the net price. Example: price_unit 40 with dPU 30
@@ -834,7 +833,7 @@ Public Class SELBERIXOdoo
                     .NumeroF = If(oTr.oRefDataFiscalVEN?.ticket_ref, "")
                 }
             End If
-            oTrans.Factor = If(Not String.IsNullOrEmpty(oTr.oPayVEN.currency.rate), oTr.oPayVEN.currency.rate, 1)
+            oTrans.Factor = If(oTr.oPayVEN.currency.rate <> 0, oTr.oPayVEN.currency.rate, 1)
 
 
         End If
@@ -1138,7 +1137,7 @@ Public Class SELBERIXOdoo
                 End If
             End Get
             Set(value As String)
-                c_street = If(value Is Nothing OrElse value.ToLower() = "null", "", value)
+                c_street = If(value Is Nothing OrElse value.ToLower() = "null" OrElse value.ToLower() = "false", "", value)
             End Set
         End Property
 
@@ -1152,7 +1151,7 @@ Public Class SELBERIXOdoo
                 End If
             End Get
             Set(value As String)
-                c_street2 = If(value Is Nothing OrElse value.ToLower() = "null", "", value)
+                c_street2 = If(value Is Nothing OrElse value.ToLower() = "null" OrElse value.ToLower() = "false", "", value)
             End Set
         End Property
 
@@ -1166,7 +1165,7 @@ Public Class SELBERIXOdoo
                 End If
             End Get
             Set(value As String)
-                c_email = If(value Is Nothing OrElse value.ToLower() = "null", "", value)
+                c_email = If(value Is Nothing OrElse value.ToLower() = "null" OrElse value.ToLower() = "false", "", value)
             End Set
         End Property
 
@@ -1180,7 +1179,7 @@ Public Class SELBERIXOdoo
                 End If
             End Get
             Set(value As String)
-                c_phone = If(value Is Nothing OrElse value.ToLower() = "null", "", value)
+                c_phone = If(value Is Nothing OrElse value.ToLower() = "null" OrElse value.ToLower() = "false", "", value)
             End Set
         End Property
     End Class
