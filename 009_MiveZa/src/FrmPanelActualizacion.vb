@@ -293,7 +293,12 @@ Public Class FrmPanelActualizacion
         If num = 0 Then
 
             Dim lTrans As List(Of SageOdbcGateway.cSGEncabezado)
-            lTrans = SageOdbcGateway.getTransacciones(Now, oConfig)
+            Try
+                lTrans = SageOdbcGateway.getTransacciones(Now, oConfig)
+            Catch ex As Exception
+                ' getODBCtoTable has already logged and shown the ODBC error.
+                Exit Sub
+            End Try
 
             num = SpoolerQueries.getSafactNumeroTrans(oConfig)
 

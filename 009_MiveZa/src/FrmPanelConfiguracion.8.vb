@@ -325,8 +325,13 @@ Partial Public Class FrmPanelConfiguracion
             }
 
             ' FirstOrDefault gives Nothing when no company comes back, and the ?. check turns
-            ' that into the invalid message.
-            Dim oCompany = SageOdbcGateway.getCompany(oConfig).FirstOrDefault
+            ' that, or a failed query, into the invalid message.
+            Dim oCompany As SageOdbcGateway.cSGCompany = Nothing
+            Try
+                oCompany = SageOdbcGateway.getCompany(oConfig).FirstOrDefault
+            Catch ex As Exception
+                ' getODBCtoTable has already logged and shown the ODBC error.
+            End Try
 
             If oCompany?.CompanyName IsNot Nothing Then
                 sMsgBox = $"Licencia a nombre de: {oCompany.CompanyName}"

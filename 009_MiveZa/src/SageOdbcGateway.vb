@@ -206,7 +206,7 @@ Public Class SageOdbcGateway
 
             SharedServices.TextLogger.WriteTextFile(String.Format(My.Resources.LogEncabezado, FiscalGlobals.ErrorLogPath, Now), sSQL)
             Dim dlgResu As DialogResult = MessageBox.Show(My.Resources.LogEncabezadoConsultaODBC & ex.Message)
-            Return New DataTable
+            Throw
 
         End Try
 
