@@ -440,9 +440,9 @@ Public Class VmaxVe
             ' Each tax group gets its share of the global discount, e.g. 200.00 of TipoIVA 1 items
             ' at 10% sends b = "20.00", before comma removal.
             db = (((oTE.lItemsTrans.Where(Function(x As cItemTrans) x.EsExento = 1).Sum(Function(x As cItemTrans) x.TotalItem)) * oTE.DescuentosPorc) / 100).ToString("F").Replace(",", "")
-            b = (((oTE.lItemsTrans.Where(Function(x As cItemTrans) x.TipoIVA = 1).Sum(Function(x As cItemTrans) x.TotalItem)) * oTE.DescuentosPorc) / 100).ToString("F").Replace(",", "")
-            c = (((oTE.lItemsTrans.Where(Function(x As cItemTrans) x.TipoIVA = 2).Sum(Function(x As cItemTrans) x.TotalItem)) * oTE.DescuentosPorc) / 100).ToString("F").Replace(",", "")
-            d = (((oTE.lItemsTrans.Where(Function(x As cItemTrans) x.TipoIVA = 3).Sum(Function(x As cItemTrans) x.TotalItem)) * oTE.DescuentosPorc) / 100).ToString("F").Replace(",", "")
+            b = (((oTE.lItemsTrans.Where(Function(x As cItemTrans) x.EsExento <> 1 AndAlso x.TipoIVA = 1).Sum(Function(x As cItemTrans) x.TotalItem)) * oTE.DescuentosPorc) / 100).ToString("F").Replace(",", "")
+            c = (((oTE.lItemsTrans.Where(Function(x As cItemTrans) x.EsExento <> 1 AndAlso x.TipoIVA = 2).Sum(Function(x As cItemTrans) x.TotalItem)) * oTE.DescuentosPorc) / 100).ToString("F").Replace(",", "")
+            d = (((oTE.lItemsTrans.Where(Function(x As cItemTrans) x.EsExento <> 1 AndAlso x.TipoIVA = 3).Sum(Function(x As cItemTrans) x.TotalItem)) * oTE.DescuentosPorc) / 100).ToString("F").Replace(",", "")
             ' The DescuentoCF result is not checked. Only the Subtotal result can stop the close.
             nInCerr = oVmaxFiscalP.DescuentoCF("TODO", db, b, c, d, "110")
         End If
