@@ -18,6 +18,7 @@ Public Class WEBFILES
       ' A locked file could not be deleted or overwritten, so the method stops before any network
       ' call.
       If IsFileLocked(strFilePath) Then
+        client.Dispose()
         Return -1
       Else
         File.Delete(strFilePath)
@@ -29,6 +30,8 @@ Public Class WEBFILES
     Catch ex As Exception
       Dim msg As String = String.Format("Ocurrio un error al intentar descargar el archivo SISPOS.prn;Excepcion:{0}", ex.Message)
       Return -2
+    Finally
+      client.Dispose()
     End Try
   End Function
 
@@ -45,10 +48,10 @@ Public Class WEBFILES
     If isInstalled Then
       Dim isWrongSize As Boolean = (megaBytes < 11.5) AndAlso (iVersionSA < 9000604)
       Dim isWrongSize1 As Boolean = (megaBytes > 14) AndAlso (iVersionSA >= 9000604)
-      If (isWrongSize OrElse isWrongSize1) Then strIsValido = "SI"
+      If Not (isWrongSize OrElse isWrongSize1) Then strIsValido = "SI"
     End If
     ' Gives, for example, "Instalado: SI, Versión: X v1.0, Tamaño: 12.00MB, SA: 9000604,
-    ' Valido:NO".
+    ' Valido:SI".
     Return String.Format("Instalado: {0}{2}Versión: {1}{4}Tamaño: {3:F2}MB, SA: {5}{6}Valido:{7}", strIsInstalled, strVersionPRN, ", ", megaBytes, ", ", iVersionSA, ", ", strIsValido)
   End Function
 
