@@ -16,8 +16,8 @@ Partial Public Class ZohoApi
         Private _currencyPrecision As Integer
         Private _isBaseCurrency As Boolean
         Private _currencyNameFormatted As String
-        Private _outstandingReceivableAmount As Single
-        Private _totalUnpaidAmount As Single
+        Private _outstandingReceivableAmount As Decimal
+        Private _totalUnpaidAmount As Decimal
 
 
         ''' <summary>
@@ -67,11 +67,11 @@ Partial Public Class ZohoApi
         End Property
 
 
-        Public Property outstanding_receivable_amount() As Single
+        Public Property outstanding_receivable_amount() As Decimal
             Get
                 Return _outstandingReceivableAmount
             End Get
-            Set(value As Single)
+            Set(value As Decimal)
                 _outstandingReceivableAmount = value
             End Set
         End Property
@@ -81,11 +81,11 @@ Partial Public Class ZohoApi
         ''' This stores the value of the unused_credits_receivable_amount key in _totalUnpaidAmount.
         ''' Code reading that field gets this amount.
         ''' </summary>
-        Public Property unused_credits_receivable_amount() As Single
+        Public Property unused_credits_receivable_amount() As Decimal
             Get
                 Return _totalUnpaidAmount
             End Get
-            Set(value As Single)
+            Set(value As Decimal)
                 _totalUnpaidAmount = value
             End Set
         End Property
@@ -120,7 +120,7 @@ Partial Public Class ZohoApi
         Private _unitId As String
         Private _itemDescription As String
         ''' <summary>
-        ''' This is Decimal, unlike the Single amounts in the currency summary, so prices keep their
+        ''' This is Decimal, like the amounts in the currency summary, so prices keep their
         ''' exact decimal digits.
         ''' </summary>
         Private _itemRate As Decimal
@@ -128,7 +128,7 @@ Partial Public Class ZohoApi
         Private _accountName As String
         Private _taxId As String
         Private _taxName As String
-        Private _taxPercentage As Integer
+        Private _taxPercentage As Decimal
         Private _taxType As String
         Private _taxStatus As String
         Private _taxGroupsDetails As Object
@@ -138,7 +138,7 @@ Partial Public Class ZohoApi
         Private _purchaseTaxName As String
         Private _purchaseTaxInformation As Object
         Private _isDefaultTaxApplied As Boolean
-        Private _purchaseTaxPercentage As Integer
+        Private _purchaseTaxPercentage As Decimal
         Private _purchaseTaxType As String
         Private _associatedTemplateId As String
         Private _customFields As List(Of Object)
@@ -412,13 +412,13 @@ Partial Public Class ZohoApi
 
 
         ''' <summary>
-        ''' As an Integer, this holds whole percentages only.
+        ''' As a Decimal, this also holds fractional percentages.
         ''' </summary>
-        Public Property tax_percentage() As Integer
+        Public Property tax_percentage() As Decimal
             Get
                 Return _taxPercentage
             End Get
-            Set(value As Integer)
+            Set(value As Decimal)
                 _taxPercentage = value
             End Set
         End Property
@@ -527,13 +527,13 @@ Partial Public Class ZohoApi
 
 
         ''' <summary>
-        ''' Like tax_percentage, this is an Integer, so it holds whole percentages only.
+        ''' Like tax_percentage, this is a Decimal, so it also holds fractional percentages.
         ''' </summary>
-        Public Property purchase_tax_percentage() As Integer
+        Public Property purchase_tax_percentage() As Decimal
             Get
                 Return _purchaseTaxPercentage
             End Get
-            Set(value As Integer)
+            Set(value As Decimal)
                 _purchaseTaxPercentage = value
             End Set
         End Property
