@@ -92,14 +92,15 @@ Partial Public Class ZohoApi
         Property api_domain As String
         Property token_type As String
         Property expires_in As Integer
+        Private ReadOnly fRecibido As Date = Date.Now
         ''' <summary>
-        ''' Recomputed from the current clock on every read, not fixed when the token arrived, so
-        ''' the expiry moves forward over time. With expires_in = 3600, a read at 10:00 gives 11:00
-        ''' and a read at 10:30 gives 11:30. With expires_in = 0 it equals the current time.
+        ''' Computed from the time this object was created, when the token arrived, so the expiry
+        ''' stays fixed. With expires_in = 3600 and the token received at 10:00, every read gives 11:00.
+        ''' With expires_in = 0 it equals the time the token arrived.
         ''' </summary>
         ReadOnly Property Vence As Date
             Get
-                Dim f As Date = Date.Now
+                Dim f As Date = fRecibido
                 Return f.AddSeconds(expires_in)
             End Get
         End Property
