@@ -55,12 +55,12 @@ Public Class frm_Splash
     Private Sub frm_Splash_Shown(sender As Object, e As System.EventArgs) Handles MyBase.Shown
         Try
             Dim di As New IO.DirectoryInfo(Source)
-            Dim diar1 As IO.FileInfo() = di.GetFiles()
+            Dim diar1 As IO.FileInfo() = If(di.Exists, di.GetFiles(), New IO.FileInfo() {})
             Dim diar2 As IO.FileInfo()
 
-            ' FullName includes the folder path, so "Intermedio" may match anywhere in the path.
+            ' Only the file name is tested for "Intermedio".
             ' Both tests are case-sensitive, so ".EXE" is skipped.
-            diar2 = diar1.Where(Function(nombre) ((nombre.FullName.Contains("Intermedio")) And (nombre.Extension = ".exe"))).ToArray()
+            diar2 = diar1.Where(Function(nombre) ((nombre.Name.Contains("Intermedio")) And (nombre.Extension = ".exe"))).ToArray()
 
             ''Busca Arhchivos
             For Each dra As FileInfo In diar2
@@ -68,14 +68,19 @@ Public Class frm_Splash
             Next
             'Verifica que exista la carpeta, sino la crea para su uso
             If Not Directory.Exists(DestFolder) Then
-                ' If Source is missing, GetFiles throws first and this folder is not created.
+                ' Created even when Source is missing.
                 System.IO.Directory.CreateDirectory(DestFolder)
             End If
         Catch ex As Exception
             TXTLog(String.Format("Error al Borrar Archivos [{0}]", ex.Message), 1)
             MsgBox(ex.Message, vbCritical, "Borrar Archivos Antiguos")
         End Try
-        Dim Mensaje As String = ChequeaOtrasVersiones()
+        Dim Mensaje As String = ""
+        Try
+            Mensaje = ChequeaOtrasVersiones()
+        Catch ex As Exception
+            TXTLog(String.Format("Error al Chequear Versiones [{0}]", ex.Message), 1)
+        End Try
 
 
 
@@ -84,6 +89,10 @@ Public Class frm_Splash
         ' together.
         Me.Visible = False
         App.FiscalGlobals.MainForm.Show()
+        ' Shown after the main form, so the warning does not hold up the start.
+        If Mensaje <> "" Then
+            MsgBox(Mensaje, vbExclamation, "Versiones")
+        End If
     End Sub
 
     Private Function ChequeaOtrasVersiones() As String
@@ -93,14 +102,14 @@ Public Class frm_Splash
         Dim path As String = String.Format("{0}\MiveZa.exe", System.IO.Directory.GetCurrentDirectory())
         Dim appVersion As FileVersionInfo =
         FileVersionInfo.GetVersionInfo(path)
-        If CInt(Replace(appVersion.FileVersion, ".", "")) < 3000 Then
+        If New Version(appVersion.FileMajorPart, appVersion.FileMinorPart, appVersion.FileBuildPart, appVersion.FilePrivatePart) < New Version(3, 0, 0, 0) Then
             vColApps.Add("MiveZa")
         End If
         Dim path2 As String = String.Format("{0}\CydeTra.exe", System.IO.Directory.GetCurrentDirectory())
         Dim appVersion2 As FileVersionInfo =
         FileVersionInfo.GetVersionInfo(path2)
 
-        If CInt(Replace(appVersion2.FileVersion, ".", "")) < 2040 Then
+        If New Version(appVersion2.FileMajorPart, appVersion2.FileMinorPart, appVersion2.FileBuildPart, appVersion2.FilePrivatePart) < New Version(2, 0, 4, 0) Then
             vColApps.Add("CydeTra")
         End If
 
