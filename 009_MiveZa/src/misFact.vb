@@ -61,17 +61,15 @@ Public Class misFact
         ' Credenciales must hold at least four entries: username and password here, the provider
         ' at index 2, and the authorization number at index 3. The credentials travel in the query
         ' string.
-        Dim sServicio = String.Format("Auth?Username={0}&Password={1}", oFactElec.Credenciales(0), oFactElec.Credenciales(1))
+        Dim sServicio = String.Format("Auth?Username={0}&Password={1}", Uri.EscapeDataString(oFactElec.Credenciales(0)), Uri.EscapeDataString(oFactElec.Credenciales(1)))
         Dim oResp As cRestResponse = API(sServicio, "", Nothing, oFactElec.Testeo)
         If oResp.StatusCode = 200 Then
             ' The token arrives as a JSON string literal, so its quotes are removed to get the raw
             ' value.
             Return oResp.Content.Replace("""", "")
         Else
-            ' A failed login does not throw. The error text is returned in place of a token, and
-            ' callers do not check for the ERROR prefix, so the text is sent as the bearer value
-            ' on the next call.
-            Return String.Format("ERROR: Respuesta: {0}", oResp.Content)
+            ' A failed login throws with the error text, so it is never sent as a bearer value.
+            Throw New Exception(String.Format("ERROR: Respuesta: {0}", oResp.Content))
         End If
 
     End Function
@@ -88,8 +86,15 @@ Public Class misFact
         Else
             ' The error body is read as cMessage to surface the provider's message. An empty
             ' DocumentId with EsError set keeps the caller from polling status.
-            Dim oMessage = JsonConvert.DeserializeObject(Of cMessage)(oResp.Content)
-            Return New cRespDocumentId With {.DocumentId = "", .EsError = True, .ErrorDescripcion = String.Format("Respuesta API, Código {0}, Status {1}, Message: {2}", oResp.StatusCode, oResp.StatusDescription, oMessage.Message)}
+            Dim sMensaje As String = oResp.Content
+            Try
+                Dim oMessage = JsonConvert.DeserializeObject(Of cMessage)(oResp.Content)
+                If oMessage IsNot Nothing Then
+                    sMensaje = oMessage.Message
+                End If
+            Catch ex As JsonException
+            End Try
+            Return New cRespDocumentId With {.DocumentId = "", .EsError = True, .ErrorDescripcion = String.Format("Respuesta API, Código {0}, Status {1}, Message: {2}", oResp.StatusCode, oResp.StatusDescription, sMensaje)}
         End If
 
     End Function
@@ -139,8 +144,14 @@ Public Class misFact
             sTipoDoc = 2
         End If
         Dim oFactElec = oCfg.oFactElec
-        ' Each attachment signs in again with a fresh token.
-        Dim sToken = getToken(oCfg.oFactElec)
+        ' Each attachment signs in again with a fresh token. The caller only logs this result, so
+        ' a failed sign-in comes back as its text.
+        Dim sToken As String
+        Try
+            sToken = getToken(oCfg.oFactElec)
+        Catch ex As Exception
+            Return ex.Message
+        End Try
         Dim sServicio = String.Format("invoice/attachRG?provider={0}&documentId={1}&documentType={2}", oFactElec.Credenciales(2), sDocumentID, sTipoDoc)
         Dim oResp As cRestResponse = API(sServicio, sToken, Nothing, oFactElec.Testeo, sArchivoFull)
         ' The HTTP status code is returned as text: "200" on success and "0" when the request
@@ -490,7 +501,7 @@ Public Class misFact
             .TaxLevelCodeListName = 48
             .PostalZone = oTran.oClient.ZipCode
             .TaxSchemeCode = "01"
-            .TaxSchemeCode = "48"
+            .TaxSchemeName = "IVA"
             .FiscalResponsabilities = oTran.oClient.oInfoCol.ResponsabilidadesFiscales
             .PartecipationPercent = 100
         End With
