@@ -357,14 +357,15 @@ Public Class FiscalPrinterService
                 LP.Add($"92REFERENCIA: {oTE.oReferencia.NumeroD}")
                 Dim ok19 As Boolean = PrinterPanamaClass.SendCmd(LP.Last)
                 LP.Add($"93FECHA REF: {oTE.oReferencia.Fecha.stFecha}")
-                PrinterPanamaClass.SendCmd(LP.Last)
+                ok19 = PrinterPanamaClass.SendCmd(LP.Last) And ok19
                 LP.Add($"94MAQUINA REF: {oTE.oReferencia.NumeroP}")
-                Dim ok21 As Boolean = PrinterPanamaClass.SendCmd(LP.Last)
+                ok19 = PrinterPanamaClass.SendCmd(LP.Last) And ok19
+                ok14 = ok14 And ok19
 
         End Select
 
-        ' ok13 and ok14 keep only the last send of their group. The credit-note reference lines do
-        ' not affect this result.
+        ' ok13 and ok14 keep only the last send of their group; a rejected credit-note reference
+        ' line also fails the header.
         If ok11 = False Or ok12 = False Or ok13 = False Or ok14 = False Then
             PrintDocTrans = cRespProv.ctr
         Else

@@ -134,6 +134,7 @@ Friend Class PrinterBridge
                 CmdFmt001.Add(EmbeddedStrings.ReadString(325097) & oFac.oReferencia.NumeroD)
                 Dim Status5 = bFpCtrl.SendCmd(CmdFmt001.Last)
                 CmdFmt001.Add(String.Format(EmbeddedStrings.ReadString(311728), Status5))
+                Status = Status And Status5
 
         End Select
 
