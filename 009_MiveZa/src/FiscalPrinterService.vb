@@ -9,6 +9,7 @@ Public Class FiscalPrinterService
     Private Shared m_PrinterDataS1 As TfhkaNet.IF.PA.S1PrinterData
     Private Shared OutPanamaPrinter As Boolean
     Private Shared m_MaxString As cMaxString
+    Private Shared mPagDocOk As Boolean = False
 
     Private Shared PrinterPanamaClass As New TfhkaNet.IF.PA.Tfhka
 
@@ -208,7 +209,8 @@ Public Class FiscalPrinterService
     Public Shared Function getPagDoc() As Decimal
 
         Dim oS2 As TfhkaNet.IF.PA.S2PrinterData = PrinterPanamaClass.GetS2PrinterData()
-
+        ' mPagDocOk tells a failed read from nothing owed.
+        mPagDocOk = Not IsNothing(oS2)
         If Not IsNothing(oS2) Then Return oS2.AmountPayable
         Return 0
 
@@ -709,8 +711,9 @@ Public Class FiscalPrinterService
             Next
         End If
         ' The amount payable is read again after the payments. cmdTotal is sent only when a
-        ' balance remains. Otherwise Pago8 stays True.
+        ' balance remains. Otherwise Pago8 stays True, unless the read failed.
         Dim pagoD As Decimal = getPagDoc()
+        If Not mPagDocOk Then Pago8 = False
         If pagoD > 0 Then
             LP.Add(cmdTotal)
             Pago8 = PrinterPanamaClass.SendCmd(LP.Last)
