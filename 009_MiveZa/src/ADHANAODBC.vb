@@ -339,7 +339,7 @@ order by transacc.numunico desc, transacc.reng_neto desc
         auxTrans.oClient = oClinte
         auxTrans.lItemsTrans = lItemts
         auxTrans.lItemsTax = lItemsTax
-        If Not oClinte.TipoCli = 1 Then
+        If Not oClinte.TipoCli = 0 Then
             auxTrans.Descrip = oClinte.Descrip
             auxTrans.Direc1 = oClinte.Direc1
             auxTrans.Telef = oClinte.Telef
