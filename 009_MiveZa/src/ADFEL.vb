@@ -20,7 +20,7 @@ Public Class ADFEL
             'creo tabla adic al grupo
             Dim nTablaAdic As Integer = oGrp.TablaAdicUlt + 1
             Dim sNombreTablaAdic As String = String.Format("TADICIONAL{0}", nTablaAdic)
-            ConnectionString = String.Format("UPDATE TABLAS1 SET NOMBRETABLA{0} = '{1}' WHERE TABLA='C'", sNombreTablaAdic, sNombreTablaAdic)
+            ConnectionString = String.Format("UPDATE TABLAS1 SET NOMBRETABLA{0} = '{1}' WHERE TABLA='C'", nTablaAdic, sNombreTablaAdic)
             Dim bRes As Boolean = ConnectorPrimary.Ejecutar(ConnectionString)
 
             ConnectionString = String.Format("ALTER TABLE TADICIONAL{0} ADD EMAILFEL Varchar(50)", nTablaAdic, nTablaAdic, nTablaAdic, nTablaAdic, nTablaAdic, nTablaAdic)
