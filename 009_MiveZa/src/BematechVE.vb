@@ -426,7 +426,7 @@ Public Class BematechVE
         Dim sid As String = Space(18)
         Dim iRet As Integer = BematechPrinterApi.BematechFiVersionFirmware(sid)
 
-        Dim str As String = Regex.Replace(sid, "[1-9:,]", "")
+        Dim str As String = Regex.Replace(sid, "[:,]", "")
         Return str
     End Function
     Public Shared Function getFlag() As List(Of String)
