@@ -41,13 +41,13 @@ Public Class FrmPanelClientesTipoReten
 
         Dim res As Integer = CInt(SpoolerQueries.putClientesTipoReten(clienteTipo, LClientes))
 
-        ' A negative result means the update failed; the toast appears only on success, and
-        ' failure shows nothing.
+        ' A negative result means the update failed, and an error toast says so.
         If res >= 0 Then
             Dim msg As String = "Cliente Actualizado"
             ToastNotification.Show(Me,
                         msg, 4000, eToastPosition.BottomCenter)
-
+        Else
+            ToastNotification.Show(Me, "Error: los datos no pudieron ser guardados.", 4000, eToastPosition.BottomCenter)
         End If
 
     End Sub
