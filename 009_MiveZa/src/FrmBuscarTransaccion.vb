@@ -121,6 +121,7 @@ Public Class FrmBuscarTransaccion
 #Region "Enviar Correos"
     Private Sub btEnviar_Click(sender As Object, e As EventArgs) Handles btEnviar.Click
         If lbCliente.Text.Length > 0 Then
+            Me.Enabled = False
             bgw.RunWorkerAsync(Me.oTrans)
         Else
 
