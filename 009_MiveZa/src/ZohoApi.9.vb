@@ -119,9 +119,9 @@ Partial Public Class ZohoApi
         Private _taxNameValue As String
         Private _taxTypeValue As String
         ''' <summary>
-        ''' Declared Integer, so this holds whole percentages only.
+        ''' Declared Decimal, so fractional percentages such as 0.5 are kept.
         ''' </summary>
-        Private _taxPercentageValue As Integer
+        Private _taxPercentageValue As Decimal
         Private _itemTotalValue As Decimal
         Private _itemCustomFieldsValue As System.Collections.Generic.List(Of Object)
         Private _pricingSchemeValue As String
@@ -352,11 +352,11 @@ Partial Public Class ZohoApi
                 _taxTypeValue = value
             End Set
         End Property
-        Public Property tax_percentage As Integer
+        Public Property tax_percentage As Decimal
             Get
                 Return _taxPercentageValue
             End Get
-            Set(value As Integer)
+            Set(value As Decimal)
                 _taxPercentageValue = value
             End Set
         End Property
