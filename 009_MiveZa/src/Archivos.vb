@@ -81,7 +81,7 @@ Public Class Archivos
         Return retorno
     End Function
     Public Shared Sub BajarArchivosDesdeURL(urlDirectorio As String, sDirectorioLocal As String)
-        Dim wClient As New WebClient()
+        Using wClient As New WebClient()
         Try
             If Not Directory.Exists(sDirectorioLocal) Then Dim result As DirectoryInfo = Directory.CreateDirectory(sDirectorioLocal)
             Dim lArchivos = ObtenerArchivosInfoHF()
@@ -96,9 +96,10 @@ Public Class Archivos
         Catch ex As Exception
             SharedServices.TextLogger.TXTLogJson(String.Format(EmbeddedStrings.ReadString(3744), urlDirectorio, ex.Message))
         End Try
+        End Using
     End Sub
     Public Shared Sub BajarArchivoDesdeURL(sNombreArchivo As String, urlArchivo As String, sDirectorioLocal As String)
-        Dim wClient As New WebClient()
+        Using wClient As New WebClient()
         Try
             '  CONSULTAMOS SI EXISTE TEMPORARIO Y LO BORRAMOS PARA QUE SE DESCARGUE NUEVAMENTE
             Dim archivoLocal = Path.Combine(sDirectorioLocal, sNombreArchivo)
@@ -115,6 +116,7 @@ Public Class Archivos
         Catch ex As Exception
             SharedServices.TextLogger.TXTLogJson(String.Format(EmbeddedStrings.ReadString(3744), urlArchivo, ex.Message))
         End Try
+        End Using
     End Sub
     Public Shared Sub EliminarArchivosLocales(ByVal sDirectorioLocal As String)
         If Directory.Exists(sDirectorioLocal) Then
