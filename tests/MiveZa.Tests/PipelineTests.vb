@@ -134,8 +134,8 @@ Public Class PipelineTests
     ''' </summary>
     <Fact>
     Public Sub PendingInvoiceGoesToMisFactAndItsCufeIsSavedBack()
-        Dim oConfig = PendingColDocument("D", "COL-MISF", "usuario-mf", "clave-mf", "prov-mf", "18760000001")
-        Using s As New EInvoiceCOL2.MisFactStandIn("http://127.0.0.1:47621/", "usuario-mf", "clave-mf", "prov-mf")
+        Dim oConfig = PendingColDocument("D", "COL-MISF", "usuario-mf", "clave&mf+1", "prov-mf", "18760000001")
+        Using s As New EInvoiceCOL2.MisFactStandIn("http://127.0.0.1:47621/", "usuario-mf", "clave&mf+1", "prov-mf")
             Dim oTF = Assert.Single(TimerPass(oConfig, AddressOf EnviarDocFiscal.COL))
 
             Assert.False(oTF.oRespProv.EsError, oTF.oRespProv.WSRespuesta)

@@ -68,6 +68,16 @@ Public Class PrinterTests
         Assert.Equal(EmbeddedStrings.ReadString(313678), PrinterDispatcher.GetSerialNumber(c))
     End Sub
 
+    ''' <summary>A Z report that the offline TF printer refuses reaches the caller, which keeps the closure pending.</summary>
+    <Fact>
+    Public Sub TfhkaZReportOnAnOfflinePrinterFailsToTheCaller()
+        Dim c = Config("TF")
+        PrinterDispatcher.OpenPrinter(c)
+        File.WriteAllText(Path.Combine(_dir, "state.txt"), "Online=0")
+        PrinterDispatcher.OpenPrinter(c)
+        Assert.ThrowsAny(Of Exception)(Sub() PrinterDispatcher.PrintZReport(c))
+    End Sub
+
     <Fact>
     Public Sub ElectronicInvoiceSerialIsTheWindowsPrinterName()
         Dim c = Config("XX")

@@ -106,6 +106,19 @@ Public Class ScreensTests
             .CodSucu = "00001", .CodEsta = New List(Of String) From {"001"}, .Puerto = "COM1", .NoVerificarEjecucionApp = True}
     End Function
 
+    ''' <summary>Closing the stopped spooler and answering No keeps the window open, with its timer still off.</summary>
+    <Fact>
+    Public Sub ClosingTheStoppedSpoolerAndAnsweringNoLeavesItsTimerOff()
+        Using f As New FrmPpal
+            Dim e As New FormClosingEventArgs(CloseReason.UserClosing, False)
+            Using Watch(Of Form)(Nothing, DialogResult.No)
+                f.GetType().GetMethod("FrmPpal_FormClosing", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {f, e})
+            End Using
+            Assert.True(e.Cancel)
+            Assert.False(CType(Ctl(f, "Timer"), Timer).Enabled)
+        End Using
+    End Sub
+
     ''' <summary>FrmLogin opens FrmConf (with the settings panel) only for SYSDBA, SPECIAL or SOPORTE; another ERP user is refused.</summary>
     <Fact>
     Public Sub LoginRefusesAnOrdinaryUserAndOpensTheSettingsForSysdba()

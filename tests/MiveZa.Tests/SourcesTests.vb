@@ -80,18 +80,24 @@ Public Class SourcesTests
         Assert.Equal(2.1D, Assert.Single(tr.lItemsTax).Monto)
     End Sub
 
-    ''' <summary>SAPSQL: the SQLite stand-in of its database (stubs/ErpDatabase/sapsql_schema.sql) behind CNXVMAX.UDL.</summary>
-    <Fact>
-    Public Sub SapSqlReadsThePendingDocumentAndWritesItsAnswer()
+    ''' <summary>The SQLite stand-in of the SAPSQL database (stubs/ErpDatabase/sapsql_schema.sql) behind CNXVMAX.UDL, with the given rows.</summary>
+    Private Function SapSqlDatabase(rows As String) As TalteRex.Conectar
         Dim repo = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", ".."))
         File.WriteAllText(Path.Combine(_dir, "CNXVMAX.UDL"), "[oledb]" & vbCrLf & "Provider=SQLite;Data Source=sap.db" & vbCrLf)
         Dim cnx As New TalteRex.Conectar
         cnx.Conexion(Path.Combine(_dir, "CNXVMAX.UDL"))
-        Assert.True(cnx.Ejecutar(File.ReadAllText(Path.Combine(repo, "stubs", "ErpDatabase", "sapsql_schema.sql")) &
+        Assert.True(cnx.Ejecutar(File.ReadAllText(Path.Combine(repo, "stubs", "ErpDatabase", "sapsql_schema.sql")) & rows) >= 0)
+        Return cnx
+    End Function
+
+    ''' <summary>SAPSQL: the SQLite stand-in of its database (stubs/ErpDatabase/sapsql_schema.sql) behind CNXVMAX.UDL.</summary>
+    <Fact>
+    Public Sub SapSqlReadsThePendingDocumentAndWritesItsAnswer()
+        Dim cnx = SapSqlDatabase(
             "INSERT INTO DACABE (NroUnico, CodUsua, TipoFac, NumeroD, FechaE, CodClie, MtoTotal, Contado, CancelE, FechaRespDoc) VALUES
                (4, 'CAJA1', 'F', 'F4', '2026-12-13', 'C1', 1, 1, 1, '2026-12-13'), (5, 'CAJA1', 'F', 'F5', '2026-12-14', 'C1', 31.7, 31.7, 31.7, NULL);
              INSERT INTO DADETA VALUES (5, 'CAJA1', 1, 'A1', 'ARTICULO', 2, 10, 20, 'S', 0), (5, 'CAJA1', 2, 'A2', 'EXENTO', 1, 9.7, 9.7, '', 1);
-             INSERT INTO DACLIE VALUES ('C1', 'GOBIERNO', '8-1-2', 4, 'CALLE', 'CIUDAD', '555', 'g@x.pa');") >= 0)
+             INSERT INTO DACLIE VALUES ('C1', 'GOBIERNO', '8-1-2', 4, 'CALLE', 'CIUDAD', '555', 'g@x.pa');")
         Dim baseDir = App.FiscalGlobals.BaseDirectory
         App.FiscalGlobals.BaseDirectory = _dir
         Try
@@ -110,6 +116,78 @@ Public Class SourcesTests
         Finally
             App.FiscalGlobals.BaseDirectory = baseDir
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' SAPSQL: a final consumer's document keeps the name it was made out to, and a document the header query does not
+    ''' find gives an empty sale.
+    ''' </summary>
+    <Fact>
+    Public Sub SapSqlKeepsTheNameOnAFinalConsumersDocument()
+        SapSqlDatabase(
+            "INSERT INTO DACABE (NroUnico, CodUsua, TipoFac, NumeroD, FechaE, CodClie, Descrip, MtoTotal, Contado, CancelE) VALUES
+               (6, 'CAJA1', 'F', 'F6', '2026-12-14', 'C2', 'JUAN PEREZ', 1, 1, 1);
+             INSERT INTO DADETA VALUES (6, 'CAJA1', 1, 'A1', 'ARTICULO', 1, 1, 1, '', 1);
+             INSERT INTO DACLIE VALUES ('C2', 'CONSUMIDOR FINAL', 'V-1', 1, '', '', '', '');")
+        Dim baseDir = App.FiscalGlobals.BaseDirectory
+        App.FiscalGlobals.BaseDirectory = _dir
+        Try
+            Dim listed As List(Of cTransERP) = Nothing
+            Dim oTF = ReadFirst(Config("SAPSQL"), listed)
+            Assert.Equal((0, "JUAN PEREZ"), (oTF.oTransERP.oClient.TipoCli, oTF.oTransERP.Descrip))
+            Dim missing = ADSAPSQL.ObtenerDatos(New cCydeTra With {.oConfig = Config("SAPSQL"), .oTransERP = New cTransERP With {.NroUnico = 99, .CodUsua = "CAJA1"}})
+            Assert.Equal("", missing.NumeroD)
+            Assert.Empty(missing.lItemsTrans)
+        Finally
+            App.FiscalGlobals.BaseDirectory = baseDir
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' API_QBO: QBOToTran maps the invoice with its customer; a group's discount child is its sibling's discount, and a
+    ''' tax code missing from the list leaves the line exempt.
+    ''' </summary>
+    <Fact>
+    Public Sub QboMapsTheInvoiceWithItsCustomerGroupDiscountAndUnlistedTaxCode()
+        Dim r = Newtonsoft.Json.JsonConvert.DeserializeObject(Of ADAPIQBO.cTranResponse)("{
+            ""Invoice"": {""Id"": ""9"", ""DocNumber"": ""1001"", ""MetaData"": {""CreateTime"": ""2026-12-14T10:00:00""}, ""TotalAmt"": 60,
+              ""TxnTaxDetail"": {""TotalTax"": 1}, ""CustomerRef"": {""value"": ""80"", ""name"": ""CLIENTE QBO""},
+              ""Line"": [
+                {""Id"": ""1"", ""DetailType"": ""SalesItemLineDetail"", ""SalesItemLineDetail"": {""ItemRef"": {""value"": ""A1"", ""name"": ""A1""}, ""UnitPrice"": 10, ""Qty"": 3, ""TaxCodeRef"": {""value"": ""TAX""}}},
+                {""Id"": ""2"", ""DetailType"": ""GroupLineDetail"", ""Amount"": 30, ""GroupLineDetail"": {""GroupItemRef"": {""value"": ""G1"", ""name"": ""G1""}, ""Line"": [
+                  {""Id"": ""3"", ""DetailType"": ""SalesItemLineDetail"", ""SalesItemLineDetail"": {""ItemRef"": {""value"": ""B1"", ""name"": ""B1""}, ""UnitPrice"": 20, ""Qty"": 2}},
+                  {""Id"": ""4"", ""DetailType"": ""SalesItemLineDetail"", ""SalesItemLineDetail"": {""ItemRef"": {""value"": ""D1"", ""name"": ""Descuento""}, ""UnitPrice"": -5, ""Qty"": 1}}]}}]},
+            ""Cliente"": {""Customer"": {""Id"": ""80"", ""DisplayName"": ""CLIENTE QBO""}}, ""TaxCode"": [], ""TaxRate"": []}")
+        Dim tr = ADAPIQBO.QBOToTran("F", r)
+        Assert.Equal(("80", "CLIENTE QBO"), (tr.oClient.CodClie, tr.oClient.Descrip))
+        Assert.Equal({"A1 10 0", "G1 30 0", "B1 15 -5"}, tr.lItemsTrans.Select(Function(i) $"{i.CodItem} {i.Precio:0.##} {i.Descuento:0.##}"))
+        Assert.Empty(tr.lItemsTax)
+    End Sub
+
+    ''' <summary>
+    ''' ODOO: OdooToTrans prices a line of quantity 0 at its unit price, takes factor 1 when the currency has no rate, and
+    ''' reads Odoo's false for an empty address, mail or phone as empty.
+    ''' </summary>
+    <Fact>
+    Public Sub OdooMapsAZeroQuantityLineAMissingRateAndEmptyContactFields()
+        Dim oTr = Newtonsoft.Json.JsonConvert.DeserializeObject(Of SELBERIXOdoo.cAccount_Move)("{
+            ""id"": 7, ""name"": ""FAC/7"", ""move_type"": ""out_invoice"", ""narration"": """", ""partner_id"": [1, ""CLIENTE""], ""user_id"": [2, ""CAJA""],
+            ""lMove"": [{""quantity"": 0, ""price_unit"": 10, ""price_subtotal"": 0, ""price_total"": 0, ""product_id"": [5, ""SERVICIO""], ""tax_ids"": []},
+                      {""quantity"": 2, ""price_unit"": 10, ""price_subtotal"": 20, ""price_total"": 20, ""product_id"": [6, ""ARTICULO""], ""tax_ids"": []}],
+            ""lProd"": [], ""lTax"": [], ""oPayVEN"": {""currency"": {""name"": ""VES"", ""rate"": 0}, ""payments"": []},
+            ""oPartner"": {""id"": 1, ""vat"": ""J1"", ""name"": ""CLIENTE"", ""street"": false, ""street2"": false, ""email"": false, ""phone"": false}}")
+        Dim tr = SELBERIXOdoo.OdooToTrans(oTr, "VE")
+        Assert.Equal({10D, 10D}, tr.lItemsTrans.Select(Function(i) i.Precio))
+        Assert.Equal(1D, tr.Factor)
+        Assert.Equal(("", "", ""), (tr.oClient.Direc1, tr.oClient.Email, tr.oClient.Telef))
+    End Sub
+
+    ''' <summary>ZOHO: a fractional tax rate is read whole, on the items and on the invoice lines.</summary>
+    <Fact>
+    Public Sub ZohoReadsFractionalTaxRates()
+        Dim item = Newtonsoft.Json.JsonConvert.DeserializeObject(Of ZohoApi.cItem)("{""tax_percentage"": 0.5, ""purchase_tax_percentage"": 0.5}")
+        Assert.Equal((0.5D, 0.5D), (item.tax_percentage, item.purchase_tax_percentage))
+        Assert.Equal(0.5D, Newtonsoft.Json.JsonConvert.DeserializeObject(Of ZohoApi.cLine_Items)("{""tax_percentage"": 0.5}").tax_percentage)
     End Sub
 
     ''' <summary>

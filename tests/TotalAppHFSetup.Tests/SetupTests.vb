@@ -114,6 +114,12 @@ Public Class SetupTests
     End Sub
 
     <Fact>
+    Public Sub Update_FileMissingOnServer_IsReportedNotTakenForDownloaded()
+        WithUpdateServer(Sub() Assert.ThrowsAny(Of Net.WebException)(
+            Sub() Archivos.BajarArchivosDesdeURL("http://127.0.0.1:18461/Instalador/", NewTempDir(), New List(Of String) From {"NoExiste.exe"})))
+    End Sub
+
+    <Fact>
     Public Sub Shortcuts_PointIntoProgramFolder()
         Dim desktop = NewTempDir()
         Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", desktop)
