@@ -332,17 +332,17 @@ order by transacc.numunico desc, transacc.reng_neto desc
         }
         Dim auxTrans As cTransERP = (getEncabezados(oConfig, oTransBuscar)).FirstOrDefault
         If IsNothing(auxTrans) Then Return New cTransERP With {.NumeroD = "", .FechaE = Now, .lItemsTrans = New List(Of cItemTrans)}
-        Dim oClinte As cClient = getCliente(auxTrans, oConfig)
-        Dim lItemts As List(Of cItemTrans) = getDetalles(auxTrans, oConfig)
-        Dim lItemsTax As List(Of cTax) = ADSAPSQL.lItemsTransTolItemsTax(lItemts)
+        Dim oCliente As cClient = getCliente(auxTrans, oConfig)
+        Dim lItems As List(Of cItemTrans) = getDetalles(auxTrans, oConfig)
+        Dim lItemsTax As List(Of cTax) = ADSAPSQL.lItemsTransTolItemsTax(lItems)
         Dim oPays As cTransERP = getPagos(auxTrans, oConfig)
-        auxTrans.oClient = oClinte
-        auxTrans.lItemsTrans = lItemts
+        auxTrans.oClient = oCliente
+        auxTrans.lItemsTrans = lItems
         auxTrans.lItemsTax = lItemsTax
-        If Not oClinte.TipoCli = 0 Then
-            auxTrans.Descrip = oClinte.Descrip
-            auxTrans.Direc1 = oClinte.Direc1
-            auxTrans.Telef = oClinte.Telef
+        If Not oCliente.TipoCli = 0 Then
+            auxTrans.Descrip = oCliente.Descrip
+            auxTrans.Direc1 = oCliente.Direc1
+            auxTrans.Telef = oCliente.Telef
         End If
         With auxTrans
             .lPays = New List(Of cPay)

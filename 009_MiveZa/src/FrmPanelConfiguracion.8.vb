@@ -403,11 +403,11 @@ Partial Public Class FrmPanelConfiguracion
                    }
             }
 
-            Dim oCompabies = ADMasterCont.getTablas(oConfig, New String() {"Empresas"})
+            Dim oCompanies = ADMasterCont.getTablas(oConfig, New String() {"Empresas"})
 
             ' Success is judged only by Length being greater than 20; a result of 20 or less
             ' counts as invalid.
-            If oCompabies.Length > 20 Then
+            If oCompanies.Length > 20 Then
                 sMsgBox = EmbeddedStrings.ReadString(381254)
             Else
                 sMsgBox = $"Invalido para la empresa"
@@ -438,10 +438,10 @@ Partial Public Class FrmPanelConfiguracion
                    }
             }
 
-            Dim oCompabies = ZohoApi.getOrganizations(oConfig)
+            Dim oCompanies = ZohoApi.getOrganizations(oConfig)
 
             ' Whatever getOrganizations returns is shown as it is, with no check for success.
-            sMsgBox = oCompabies
+            sMsgBox = oCompanies
         Else
             sMsgBox = $"Ingresar los datos de conexion"
             txServicios0.Focus()

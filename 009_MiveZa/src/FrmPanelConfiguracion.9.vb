@@ -50,7 +50,7 @@ Partial Public Class FrmPanelConfiguracion
         End If
 
     End Function
-    Private Sub SetMaskedFieldPrompt(iNumeroPanel As Integer, sEtiqueta As String, sPlachaodlder As String, Optional ocultarPassword As Boolean = False)
+    Private Sub SetMaskedFieldPrompt(iNumeroPanel As Integer, sEtiqueta As String, sPlaceholder As String, Optional ocultarPassword As Boolean = False)
 
         Dim lbLabel As DevComponents.DotNetBar.LabelX = Me.Controls.Find(EmbeddedStrings.ReadString(370955) & iNumeroPanel.ToString, True).FirstOrDefault
         Dim ctxEntrada As DevComponents.DotNetBar.Controls.TextBoxX = Me.Controls.Find(EmbeddedStrings.ReadString(370980) & iNumeroPanel.ToString, True).FirstOrDefault
@@ -60,7 +60,7 @@ Partial Public Class FrmPanelConfiguracion
 
         ctxEntrada.Enabled = True
         ctxEntrada.Visible = True
-        ctxEntrada.WatermarkText = sPlachaodlder
+        ctxEntrada.WatermarkText = sPlaceholder
         ctxEntrada.PasswordChar = If(ocultarPassword, EmbeddedStrings.ReadString(71018), "")
     End Sub
 
@@ -69,7 +69,7 @@ Partial Public Class FrmPanelConfiguracion
     ''' fills. Label and field are looked up by name prefix plus panel number through nested
     ''' containers, and a missing control makes the property sets fail.
     ''' </summary>
-    Private Sub SetMaskedFieldPromptOther(iNumeroPanel As Integer, sEtiqueta As String, sPlachaodlder As String, Optional ocultarPassword As Boolean = False)
+    Private Sub SetMaskedFieldPromptOther(iNumeroPanel As Integer, sEtiqueta As String, sPlaceholder As String, Optional ocultarPassword As Boolean = False)
 
         Dim lbLabel As DevComponents.DotNetBar.LabelX = Me.Controls.Find(EmbeddedStrings.ReadString(382373) & iNumeroPanel.ToString, True).FirstOrDefault
         Dim ctxEntrada As DevComponents.DotNetBar.Controls.TextBoxX = Me.Controls.Find(EmbeddedStrings.ReadString(382396) & iNumeroPanel.ToString, True).FirstOrDefault
@@ -79,7 +79,7 @@ Partial Public Class FrmPanelConfiguracion
 
         ctxEntrada.Enabled = True
         ctxEntrada.Visible = True
-        ctxEntrada.WatermarkText = sPlachaodlder
+        ctxEntrada.WatermarkText = sPlaceholder
         ctxEntrada.PasswordChar = If(ocultarPassword, EmbeddedStrings.ReadString(71018), "")
     End Sub
 

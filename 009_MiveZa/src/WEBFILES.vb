@@ -6,13 +6,13 @@ Public Class WEBFILES
   ''' Returns 1 when the file is downloaded, -1 when the existing local copy is held open elsewhere,
   ''' and -2 when the download fails.
   ''' </summary>
-  Public Shared Function getPrnReports(ByVal iiSAVersion As Integer) As Int16
+  Public Shared Function getPrnReports(ByVal iSAVersion As Integer) As Int16
     Dim client As WebClient = New WebClient()
     Dim strFilePath As String = String.Format("{0}\SISPOS.prn", Directory.GetCurrentDirectory())
     Dim strPathServer As String = "garnovio/prn/SISPOS.prn"
     ' Keep this threshold the same as in getPrnReportsEstado, which checks the size against the
     ' same version split.
-    If (iiSAVersion >= 9000604) Then strPathServer = "garnovio/prn/SISPOS1.prn"
+    If (iSAVersion >= 9000604) Then strPathServer = "garnovio/prn/SISPOS1.prn"
     Dim strUrlServer As String = String.Format("https://documentos.example/{0}", strPathServer)
     If File.Exists(strFilePath) Then
       ' A locked file could not be deleted or overwritten, so the method stops before any network

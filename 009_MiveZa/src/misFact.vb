@@ -293,7 +293,7 @@ Public Class misFact
         If oTrans.TipoFac = "D" Then 'FACTURA
             Dim oTran As New cTransaccion
             With oTran
-                .CustomerInformation = getCustomreinforamtion(oTrans)
+                .CustomerInformation = getCustomerInformation(oTrans)
                 .InvoiceGeneralInformation = getInvoiceGeneralInformation(oTF)
                 .Delivery = New cDelivery
                 .AdditionalDocuments = New cAdditionaldocuments With {.OrderReference = "", .DespatchDocumentReference = "", .ReceiptDocumentReference = "", .AdditionalDocument = New List(Of Object)}
@@ -308,7 +308,7 @@ Public Class misFact
         Else 'NOTA CREDITO
             Dim oNotas As New cNotas
             With oNotas
-                .CustomerInformation = getCustomreinforamtion(oTrans)
+                .CustomerInformation = getCustomerInformation(oTrans)
                 .NoteGeneralInformation = getNoteGeneralInformation(oTF)
                 .Delivery = getDelivery(oTrans)
                 .AdditionalDocuments = New cAdditionaldocuments With {.OrderReference = "", .DespatchDocumentReference = "", .ReceiptDocumentReference = "", .AdditionalDocument = New List(Of Object)}
@@ -475,7 +475,7 @@ Public Class misFact
         Public Property PerUnitAmount As Nullable(Of Decimal)
     End Class
 
-    Private Shared Function getCustomreinforamtion(ByVal oTran As cTransERP) As cCustomerinformation
+    Private Shared Function getCustomerInformation(ByVal oTran As cTransERP) As cCustomerinformation
         Dim oCust As New cCustomerinformation
         With oCust
             .IdentificationType = oTran.oClient.oInfoCol.TipoIdentificacion
