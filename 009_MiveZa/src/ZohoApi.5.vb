@@ -12,24 +12,24 @@ Partial Public Class ZohoApi
         ''' are no JsonProperty attributes. Newtonsoft.Json therefore maps keys to properties by
         ''' name, so renaming a property leaves it at its default without any error.
         ''' </summary>
-        Private _currencyName As String
+        Private _currencySymbol As String
         Private _currencyPrecision As Integer
         Private _isBaseCurrency As Boolean
         Private _currencyNameFormatted As String
         Private _outstandingReceivableAmount As Decimal
-        Private _totalUnpaidAmount As Decimal
+        Private _unusedCreditsReceivableAmount As Decimal
 
 
         ''' <summary>
-        ''' This stores the value of the currency_symbol key in _currencyName. Code reading that
+        ''' This stores the value of the currency_symbol key in _currencySymbol. Code reading that
         ''' field gets the symbol.
         ''' </summary>
         Public Property currency_symbol() As String
             Get
-                Return _currencyName
+                Return _currencySymbol
             End Get
             Set(value As String)
-                _currencyName = value
+                _currencySymbol = value
             End Set
         End Property
 
@@ -78,15 +78,15 @@ Partial Public Class ZohoApi
 
 
         ''' <summary>
-        ''' This stores the value of the unused_credits_receivable_amount key in _totalUnpaidAmount.
+        ''' This stores the value of the unused_credits_receivable_amount key in _unusedCreditsReceivableAmount.
         ''' Code reading that field gets this amount.
         ''' </summary>
         Public Property unused_credits_receivable_amount() As Decimal
             Get
-                Return _totalUnpaidAmount
+                Return _unusedCreditsReceivableAmount
             End Get
             Set(value As Decimal)
-                _totalUnpaidAmount = value
+                _unusedCreditsReceivableAmount = value
             End Set
         End Property
 
