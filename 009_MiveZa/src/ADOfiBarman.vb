@@ -31,14 +31,14 @@ Public Class ADOfiBarman
 
 
         ' Only the first discount line counts. With none, the discount is 0.
-        Dim totimp As Decimal = If(itemsTrans.Where(Function(z) z.Descrip1 = "DESCUENTO PARCIAL").FirstOrDefault?.Precio, 0D)
+        Dim descuentoParcial As Decimal = If(itemsTrans.Where(Function(z) z.Descrip1 = "DESCUENTO PARCIAL").FirstOrDefault?.Precio, 0D)
 
-        If totimp > 0 Then
+        If descuentoParcial > 0 Then
 
             Dim totalItems = item.lItemsTrans.Sum(Function(x) x.TotalItem)
             ' The discount becomes a share of the summed line totals. For example, 10 off 200
             ' gives 5%, so a unit price of 40 gets 2 off and drops to 38.
-            Dim porcentaje = totimp * 100 / totalItems
+            Dim porcentaje = descuentoParcial * 100 / totalItems
             item.lItemsTrans.ForEach(Sub(z)
                                          z.Descuento = z.Precio * porcentaje / 100
                                          z.Precio -= z.Descuento
@@ -46,7 +46,7 @@ Public Class ADOfiBarman
                                          ' it matches the taxable base below.
                                          z.TotalItem = z.Precio * z.Cantidad
                                      End Sub)
-            item.DescuentosParcial = totimp
+            item.DescuentosParcial = descuentoParcial
 
         End If
 
