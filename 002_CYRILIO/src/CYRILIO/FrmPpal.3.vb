@@ -71,7 +71,7 @@ Partial Public Class FrmPpal
         StatusLb.Text = UtilityModule.GetBuildDate()
     End Sub
 
-    Private Sub OnOpenDialogClick(ByVal sender As Object, ByVal e As EventArgs) Handles MTGuardarZ.Click
+    Private Sub OnSaveZClick(ByVal sender As Object, ByVal e As EventArgs) Handles MTGuardarZ.Click
         ' Refresh first, so the ReservedText check uses the state just read.
         Call RefreshMainScreen()
         If AppState.ReservedText <> "" Then
@@ -79,7 +79,7 @@ Partial Public Class FrmPpal
         End If
     End Sub
 
-    Private Sub OnRefreshClick(ByVal sender As Object, ByVal e As EventArgs) Handles MTGaveta.Click
+    Private Sub OnDrawerClick(ByVal sender As Object, ByVal e As EventArgs) Handles MTGaveta.Click
         If _stateFlag Then
             ' The form is disabled while settings and printer data are reread, so no other button
             ' fires in the middle of the refresh.
@@ -91,13 +91,13 @@ Partial Public Class FrmPpal
         End If
     End Sub
 
-    Private Sub OnRunActionClick(ByVal sender As Object, ByVal e As EventArgs) Handles XReportTile.Click
+    Private Sub OnXReportClick(ByVal sender As Object, ByVal e As EventArgs) Handles XReportTile.Click
         If AppState.ReservedText <> "" Then
             Call FiscalPrinterCommands.RunXReport()
         End If
     End Sub
 
-    Private Sub OnPrintAllClick(ByVal sender As Object, ByVal e As EventArgs) Handles ZReportTile.Click
+    Private Sub OnZReportClick(ByVal sender As Object, ByVal e As EventArgs) Handles ZReportTile.Click
         If AppState.ReservedText <> "" Then
             Call FiscalPrinterCommands.RunZReport()
         End If
@@ -338,11 +338,11 @@ Partial Public Class FrmPpal
         btReset.Visible = wide
     End Sub
 
-    Private Sub OnReadSettingClick(ByVal sender As Object, ByVal e As EventArgs) Handles btBorrar.Click
+    Private Sub OnDeleteClick(ByVal sender As Object, ByVal e As EventArgs) Handles btBorrar.Click
         Dim iResult As Integer = Database.ExecuteCommand(StringTable.GetString(66847), False)
     End Sub
 
-    Private Sub OnShowStatusClick(ByVal sender As Object, ByVal e As EventArgs) Handles Status.DoubleClick
+    Private Sub OnStatusDoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles Status.DoubleClick
         UtilityModule.StartApplication()
     End Sub
 
