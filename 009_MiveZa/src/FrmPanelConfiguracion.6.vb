@@ -271,7 +271,7 @@ Partial Public Class FrmPanelConfiguracion
         End If
     End Sub
 
-    Private Sub OnSaveClicked(sender As Object, e As EventArgs) Handles btCrearPruebas.Click
+    Private Sub btCrearPruebas_Click(sender As Object, e As EventArgs) Handles btCrearPruebas.Click
         My.Forms.FrmColSetHabilitacion.oConf = _config
 
         ' The test-parameters form opens only after a saved config or once the COL additional
@@ -288,7 +288,7 @@ Partial Public Class FrmPanelConfiguracion
     ''' This reloads on every change to visible, so the data-source list is rebuilt each time the
     ''' panel appears.
     ''' </summary>
-    Private Sub OnFormShown(sender As Object, e As EventArgs) Handles PanelServicios.VisibleChanged
+    Private Sub PanelServicios_VisibleChanged(sender As Object, e As EventArgs) Handles PanelServicios.VisibleChanged
         If sender.Visible Then
             LoadOtherDataSource()
         End If

@@ -3,7 +3,7 @@ Imports App
 Partial Public Class FrmPanelConfiguracion
     Inherits DevComponents.DotNetBar.Metro.MetroForm
 
-    Private Sub OnDataSourceChanged(sender As Object, e As EventArgs) Handles btServicios00.Click
+    Private Sub btServicios00_Click(sender As Object, e As EventArgs) Handles btServicios00.Click
         ' The combo selection decides what btServicios00 does; a value matching none of the
         ' cases does nothing.
         Select Case cbFuentesDatos.SelectedValue
@@ -79,7 +79,7 @@ Partial Public Class FrmPanelConfiguracion
 
     End Sub
 
-    Private Sub OnSourceChangedSimple(sender As Object, e As EventArgs) Handles btServicios01.Click
+    Private Sub btServicios01_Click(sender As Object, e As EventArgs) Handles btServicios01.Click
         ' Only the first source has an action for this button.
         Select Case cbFuentesDatos.SelectedValue
             Case EmbeddedStrings.ReadString(210290)
@@ -178,7 +178,7 @@ Partial Public Class FrmPanelConfiguracion
         End Try
     End Function
 
-    Private Sub OnDataSourceChangedDetailed(sender As Object, e As EventArgs) Handles btServicios10.Click
+    Private Sub btServicios10_Click(sender As Object, e As EventArgs) Handles btServicios10.Click
         ' Each source has its own connection test on btServicios10; unmatched selections do
         ' nothing.
         Select Case cbFuentesDatos.SelectedValue

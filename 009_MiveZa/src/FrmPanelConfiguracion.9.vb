@@ -151,7 +151,7 @@ Partial Public Class FrmPanelConfiguracion
         End Try
     End Sub
 
-    Private Sub WarnNoDataSourceSelected(sender As Object, e As EventArgs) Handles lbServicios2.Click
+    Private Sub lbServicios2_Click(sender As Object, e As EventArgs) Handles lbServicios2.Click
 
         ' The hint applies only to the "MC" data source; other sources give no message.
         If (cbFuentesDatos.SelectedValue = "MC") Then
