@@ -20,7 +20,7 @@ Module ConfigStore
 
 	Public Function LoadConfig() As CydeTra.cConfig
 		Dim saveRequired As Boolean = False
-		Dim cGetODBCs As Boolean = False
+		Dim resetSettings As Boolean = False
 		Dim oRet As New CydeTra.cConfig
 		If IO.File.Exists(FiscalGlobals.ConfigFilePath) Then
 			Try
@@ -62,7 +62,7 @@ Module ConfigStore
 				Else
 					'Control Codigos diferentes
 					If oRet.BaseDatos.ToUpper <> SharedServices.ConnectionParameters.db.ToUpper And Left(System.Net.Dns.GetHostName(), 6) <> "FELVEN" Then
-						cGetODBCs = True
+						resetSettings = True
 						SharedServices.TextLogger.TXTLogJson($"Empresa {oRet.BaseDatos} vs Reg {SharedServices.ConnectionParameters.db}")
 						Dim iResult = MsgBox($"La empresa: {oRet.BaseDatos}, debería ser {SharedServices.ConnectionParameters.db}.",
 							MsgBoxStyle.Exclamation, ProgramSettings.ProgramInfo.sNombre)
@@ -84,14 +84,14 @@ Module ConfigStore
 				oRet.lPrefijoFEL = SpoolerQueries.getPrefijos(oRet)
 
 				' Runs only after a company mismatch.
-				If cGetODBCs Then
+				If resetSettings Then
 					Dim DefPrefijoPVenta = SpoolerQueries.getPrefijoFacturaPuntoVentas(oRet)
 					If oRet.PrefijoPVenta.Length = 0 Then
 						saveRequired = True
 						oRet.PrefijoPVenta = DefPrefijoPVenta.ToUpper
 					Else
 						If oRet.PrefijoPVenta.ToUpper <> DefPrefijoPVenta.ToUpper Then
-							cGetODBCs = True
+							resetSettings = True
 							SharedServices.TextLogger.TXTLogJson($"PrefijoPVenta {oRet.PrefijoPVenta} vs DFS {DefPrefijoPVenta}")
 							Dim iResult = MsgBox($"Prefijo de punto de venta: {oRet.PrefijoPVenta}, debería ser {DefPrefijoPVenta}.",
 								MsgBoxStyle.Exclamation, ProgramSettings.ProgramInfo.sNombre)
@@ -103,12 +103,12 @@ Module ConfigStore
 				If saveRequired Then SaveConfig(oRet)
 			Catch ex As Exception
 				SharedServices.TextLogger.TXTLogJson($"Error JSON: {ex.Message} {ex.StackTrace}")
-				If IsNothing(oRet) OrElse TypeOf ex Is Newtonsoft.Json.JsonException Then cGetODBCs = True
+				If IsNothing(oRet) OrElse TypeOf ex Is Newtonsoft.Json.JsonException Then resetSettings = True
 			End Try
 		End If
 		' Both files are deleted and the app restarts on a parse failure or a company mismatch, so
 		' the next run begins with fresh settings.
-		If cGetODBCs Then
+		If resetSettings Then
 			IO.File.Delete(FiscalGlobals.ConfigFilePath)
 			IO.File.Delete(FiscalGlobals.PaymentSetFilePath)
 			Application.Restart()
