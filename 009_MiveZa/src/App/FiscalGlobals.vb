@@ -199,15 +199,15 @@ Module FiscalGlobals
                     ' The document-type prefix defaults to string 111326 and changes only for the
                     ' two listed TipoFac values.
                     If config.oFactElec?.TipoRepresentacionGrafica = EmbeddedStrings.ReadString(209793) Then
-                        Dim cC_NC = EmbeddedStrings.ReadString(111326)
+                        Dim documentPrefix = EmbeddedStrings.ReadString(111326)
                         Select Case trans.TipoFac
                             Case EmbeddedStrings.ReadString(30953)
-                                cC_NC = EmbeddedStrings.ReadString(307039)
+                                documentPrefix = EmbeddedStrings.ReadString(307039)
                             Case EmbeddedStrings.ReadString(30956)
-                                cC_NC = EmbeddedStrings.ReadString(335147)
+                                documentPrefix = EmbeddedStrings.ReadString(335147)
                         End Select
 
-                        Dim documentName = String.Format(EmbeddedStrings.ReadString(307024), cC_NC, trans.NumeroD)
+                        Dim documentName = String.Format(EmbeddedStrings.ReadString(307024), documentPrefix, trans.NumeroD)
                         Dim documentPath = String.Format(EmbeddedStrings.ReadString(335156), BaseDirectory, documentName)
                         If response.TransBase64Bytes?.Length > 0 Then
                             Dim saved = Archivos.toFiles(documentPath, response.TransBase64Bytes)
