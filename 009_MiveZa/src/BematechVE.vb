@@ -31,7 +31,7 @@ Public Class BematechVE
         oConfig.LImp = oConfig.LImp.Where(Function(x) x.act).ToList
         Dim rp = New cRespProv
         Dim ri = cRespItem.ctr("", 0)
-        Dim rp2 = False
+        Dim pagosOk = False
 
         Dim oEi As cEstadoImpresora = getEstadoImpresora()
         ' getEstadoImpresora only ever sets EstadoNumero to "4", so this branch runs on every
@@ -45,10 +45,10 @@ Public Class BematechVE
                     ri = TxFst_Item_det(oTF)
                 End If
                 If ri.Procesado Then
-                    rp2 = TxFst_Pagos(oTF)
+                    pagosOk = TxFst_Pagos(oTF)
                 End If
 
-                If rp.Apertura = True And ri.Procesado = True And rp2 = True Then
+                If rp.Apertura = True And ri.Procesado = True And pagosOk = True Then
                     rp.Numero = TxFst_Ult_Fact(oTrans)
                     ' The reported Z is the reduction count plus one.
                     rp.NumeroZ = String.Format("ZRep#:{0}", GetZNumber())
@@ -59,7 +59,7 @@ Public Class BematechVE
                 ' Any failed stage cancels the receipt, including when opening itself failed.
                 Dim nTrans As Integer = BematechPrinterApi.BematechFiAnulaCupon()
                 lRetorno.Add(String.Format("Factura Cancelada NumeroTF:{0}", nTrans))
-                Return cRespProv.ctr(rp.Apertura, ri.Procesado, rp2, ri, lRetorno)
+                Return cRespProv.ctr(rp.Apertura, ri.Procesado, pagosOk, ri, lRetorno)
         End Select
 
         Return cRespProv.ctr()
@@ -141,7 +141,7 @@ Public Class BematechVE
             Dim Unidad As String = ""
             ' Three decimals with the period removed, e.g. 2.5 gives "2500". ToString uses the
             ' invariant culture's period, which the Replace strips.
-            Dim peso As String = it.Cantidad.ToString("0.000", System.Globalization.CultureInfo.InvariantCulture).Replace(".", "")
+            Dim cantidad As String = it.Cantidad.ToString("0.000", System.Globalization.CultureInfo.InvariantCulture).Replace(".", "")
             Dim price As String = it.Precio.stDO.Replace(".", "")
             Dim Desc1 As String = it.Descrip1
 
@@ -170,10 +170,10 @@ Public Class BematechVE
             Dim cod As String = Left(it.CodItem, 13)
             Dim desc As String = Left(it.Descrip1, 29)
 
-            iRetorno = BematechPrinterApi.BematechFiVendeArticulo(cod, desc, tax, Unidad, peso, 2, price, "%", " ")
+            iRetorno = BematechPrinterApi.BematechFiVendeArticulo(cod, desc, tax, Unidad, cantidad, 2, price, "%", " ")
             ' In this log, "Precio Unit" holds the quantity string and "Monto Total" holds the
             ' unit price.
-            Dim rTrans As String = String.Format("Estado_Respuesta:{0} Codigo PLU:{1} Nro de Linea:{2} Descripcion:{3} Precio Unit:{4} Monto Total:{5} IvaRep:{6} IvaMto:{7}", iRetorno, it.CodItem, it.NroLinea, Desc1, peso, price, it.EsExento, it.MtoTax)
+            Dim rTrans As String = String.Format("Estado_Respuesta:{0} Codigo PLU:{1} Nro de Linea:{2} Descripcion:{3} Precio Unit:{4} Monto Total:{5} IvaRep:{6} IvaMto:{7}", iRetorno, it.CodItem, it.NroLinea, Desc1, cantidad, price, it.EsExento, it.MtoTax)
             lRetorno.Add(rTrans)
 
             ' An item succeeds only when the printer returns 1. The first failure records that
