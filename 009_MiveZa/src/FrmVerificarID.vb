@@ -41,11 +41,11 @@ Public Class FrmVerificarID
     ''' </summary>
     Private Sub btBus_Click(sender As Object, e As EventArgs) Handles btBus.Click
         If IdTextBox.Text.Length > 0 Then
-            Dim oAClient = New cClient With {
+            Dim oConsulta = New cClient With {
                 .ID3 = IdTextBox.Text,
                 .TipoID3 = IIf(ckTipoID3.Checked, 1, 2)
                 }
-            Dim oAVta As New cTransERP With {.oClient = oAClient}
+            Dim oAVta As New cTransERP With {.oClient = oConsulta}
 
             Dim cydeTra = New cCydeTra With {.oConfig = oAConf, .oTransERP = oAVta}
 
@@ -83,11 +83,11 @@ Public Class FrmVerificarID
             ' during a lookup is ignored.
             If bgwBuscar.IsBusy Then Exit Sub
             CProg.IsRunning = True
-            Dim oAClient = New cClient With {
+            Dim oConsulta = New cClient With {
                 .ID3 = IdTextBox.Text,
                 .TipoID3 = IIf(ckTipoID3.Checked, 1, 2)
                 }
-            Dim oAVta As New cTransERP With {.oClient = oAClient}
+            Dim oAVta As New cTransERP With {.oClient = oConsulta}
 
             Dim cydeTra = New cCydeTra With {.oConfig = oAConf, .oTransERP = oAVta}
             bgwBuscar.RunWorkerAsync(cydeTra)
