@@ -105,11 +105,11 @@ Public Class misFact
 
         ' Document type is 1 for invoices and 2 for credit notes ("N"). AttachRG uses the same
         ' mapping.
-        Dim sTipoDoc As Integer = 1
+        Dim iTipoDoc As Integer = 1
         If oTrans.TipoFac = "N" Then
-            sTipoDoc = 2
+            iTipoDoc = 2
         End If
-        Dim sServicio = String.Format("invoice/status?provider={0}&documentType={1}&documentId={2}", oFactElec.Credenciales(2), sTipoDoc, sDocumentId)
+        Dim sServicio = String.Format("invoice/status?provider={0}&documentType={1}&documentId={2}", oFactElec.Credenciales(2), iTipoDoc, sDocumentId)
         Dim oResp As cRestResponse = API(sServicio, sAToken, Nothing, oFactElec.Testeo)
         If oResp.StatusCode = 200 Then
             Dim oDeserialized = JsonConvert.DeserializeObject(Of cGetDocumentStatus)(oResp.Content)
@@ -139,9 +139,9 @@ Public Class misFact
         Dim oTrans = oTF.oTransERP
         Dim oCfg = oTF.oConfig
 
-        Dim sTipoDoc As Integer = 1
+        Dim iTipoDoc As Integer = 1
         If oTrans.TipoFac = "N" Then
-            sTipoDoc = 2
+            iTipoDoc = 2
         End If
         Dim oFactElec = oCfg.oFactElec
         ' Each attachment signs in again with a fresh token. The caller only logs this result, so
@@ -152,7 +152,7 @@ Public Class misFact
         Catch ex As Exception
             Return ex.Message
         End Try
-        Dim sServicio = String.Format("invoice/attachRG?provider={0}&documentId={1}&documentType={2}", oFactElec.Credenciales(2), sDocumentID, sTipoDoc)
+        Dim sServicio = String.Format("invoice/attachRG?provider={0}&documentId={1}&documentType={2}", oFactElec.Credenciales(2), sDocumentID, iTipoDoc)
         Dim oResp As cRestResponse = API(sServicio, sToken, Nothing, oFactElec.Testeo, sArchivoFull)
         ' The HTTP status code is returned as text: "200" on success and "0" when the request
         ' threw.
