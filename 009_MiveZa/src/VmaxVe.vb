@@ -297,7 +297,7 @@ Public Class VmaxVe
         Dim oConfFisc As cConfig = oTF.oConfig
         Dim nInTime, nInVal As UInt32
         ' "105" is used only for type "F". Every other type, including "D", gets "108".
-        Dim nTip As Integer = If(oTE.TipoFac = "F", "105", "108")
+        Dim nTip As Integer = If(oTE.TipoFac = "F", 105, 108)
 
         Dim sNFac As String = ""
         Dim sNCon As String = ""
