@@ -119,7 +119,7 @@ Public Class FrmPanelMetodosPagos
             PrinterDispatcher.ClosePrinter(cConfig)
         End If
 
-        Dim Timer = ToastNotification.Show(Me, strMsg, 4000)
+        ToastNotification.Show(Me, strMsg, 4000)
     End Sub
 
     Private Sub btImpTarj_Click(sender As Object, e As EventArgs) Handles btImpTarj.Click

@@ -100,8 +100,7 @@ Partial Public Class ZohoApi
         ''' </summary>
         ReadOnly Property Vence As Date
             Get
-                Dim f As Date = fRecibido
-                Return f.AddSeconds(expires_in)
+                Return fRecibido.AddSeconds(expires_in)
             End Get
         End Property
     End Class
