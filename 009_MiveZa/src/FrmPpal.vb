@@ -597,7 +597,7 @@ Public Class FrmPpal
 
   Private Sub btReporteX_Click(sender As Object, e As EventArgs) Handles btReporteX.Click
     Select Case oConfig.CodFabricante
-      ' For "01", FrmDevoPedido opens in place of the X report.
+      ' For "01", FrmReporteX opens in place of the printed X report.
       Case "01"
         My.Forms.FrmReporteX.oaConfig = oConfig
         My.Forms.FrmReporteX.Show()
