@@ -20,14 +20,14 @@ Public Class FrmColSetHabilitacion
         End If
     End Sub
     Private Sub btEliminarSetTransacciones_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btEliminarSetTransacciones.Click
-        Dim sErrorMsg As String = "El set de documentos para habilitación ha sido eliminado exitosamente."
+        Dim sMsg As String = "El set de documentos para habilitación ha sido eliminado exitosamente."
         Dim oRet As cRespTran = ADColVP.putEliminarTransacciones(Me.oConf.CodSucu, Me.oConf.CodEsta(0))
         If (oRet.EsError = True) Then
-            sErrorMsg = oRet.ErrorMsg
+            sMsg = oRet.ErrorMsg
         End If
         ' Shows the error text from oRet when EsError is set, otherwise the success text, for 4000
         ' ms.
-        Dim oToast As IntPtr = ToastNotification.Show(Me, sErrorMsg, 4000)
+        Dim oToast As IntPtr = ToastNotification.Show(Me, sMsg, 4000)
         If (oRet.EsError = True) Then
             Exit Sub
         End If
