@@ -41,8 +41,13 @@ namespace UpdateServer
             {
                 HttpListenerContext ctx;
                 try { ctx = listener.GetContext(); } catch (Exception) { return; }
-                try { Handle(ctx); } catch (Exception) { ctx.Response.StatusCode = 500; }
-                ctx.Response.Close();
+                // The listener may be closed while a response is still being made or sent.
+                try
+                {
+                    try { Handle(ctx); } catch (Exception) { ctx.Response.StatusCode = 500; }
+                    ctx.Response.Close();
+                }
+                catch (Exception) { }
             }
         }
 
