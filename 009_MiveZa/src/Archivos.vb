@@ -142,9 +142,7 @@ Public Class Archivos
                     While Not streamReader.EndOfStream
                         lArchivos.Add(streamReader.ReadLine())
                     End While
-                    streamReader.Close()
                 End Using
-                response.Close()
             End Using
         Catch ex As Exception
             SharedServices.TextLogger.TXTLogJson(String.Format(EmbeddedStrings.ReadString(4094), ex.Message))
