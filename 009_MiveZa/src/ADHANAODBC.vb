@@ -331,7 +331,7 @@ order by transacc.numunico desc, transacc.reng_neto desc
             .Estacion = oTran.CodUsua
         }
         Dim auxTrans As cTransERP = (getEncabezados(oConfig, oTransBuscar)).FirstOrDefault
-        If IsNothing(auxTrans) Then Return New cTransERP With {.NumeroD = "", .FechaE = Now, .lItemsTrans = New List(Of cItemTrans)}
+        If IsNothing(auxTrans) Then Return SELBERIX.EmptySale()
         Dim oCliente As cClient = getCliente(auxTrans, oConfig)
         Dim lItems As List(Of cItemTrans) = getDetalles(auxTrans, oConfig)
         Dim lItemsTax As List(Of cTax) = ADSAPSQL.lItemsTransTolItemsTax(lItems)

@@ -192,7 +192,7 @@ Public Class ADOfiBarman
         ' The header query returns a blank CodClie, so the client code comes from the incoming
         ' transaction.
         tran = getTransacciones(oTran.TipoFac, oTran.NumeroD, oTF.oConfig).FirstOrDefault
-        If tran Is Nothing Then Return New cTransERP With {.NumeroD = "", .FechaE = Now, .lItemsTrans = New List(Of cItemTrans)}
+        If tran Is Nothing Then Return SELBERIX.EmptySale()
         cli = getCliente(oTran.CodClie)
         items = getItems(tran)
         tran.oClient = cli

@@ -111,7 +111,7 @@ Public Class ADSAPSQL
 
         'Encabezado
         Dim oTran As CydeTra.cTransERP = getEncabezados(oConfig, oBuscar).FirstOrDefault
-        If oTran Is Nothing Then Return New CydeTra.cTransERP With {.NumeroD = "", .FechaE = Now, .lItemsTrans = New List(Of CydeTra.cItemTrans)}
+        If oTran Is Nothing Then Return SELBERIX.EmptySale()
         'Cliente
         Dim oClie As CydeTra.cClient = getCliente(oTran)
         'Detalles 

@@ -20,6 +20,14 @@ Public Class SELBERIX
     Friend Const cnASAZoho As String = "API_ZOHO"
     Friend Const cnASAOfiBarman As String = "OFIBARMAN"
 
+    ''' <summary>
+    ''' An empty sale (no number, no items): what an unknown source, or a document its source does not find, yields.
+    ''' ProcessTransaction records it as a document without items and sends nothing.
+    ''' </summary>
+    Friend Shared Function EmptySale() As CydeTra.cTransERP
+        Return New CydeTra.cTransERP With {.NumeroD = "", .FechaE = Now, .lItemsTrans = New List(Of CydeTra.cItemTrans)}
+    End Function
+
     Public Shared Function getObtenerDatos(oTF As CydeTra.cCydeTra) As CydeTra.cCydeTra
         ' APICredPA is handed this incoming transaction, while every other source receives oTF.
         Dim oTransERP1 As CydeTra.cTransERP = oTF.oTransERP
@@ -78,7 +86,7 @@ Public Class SELBERIX
             Case Else
                 ' An unknown source yields an empty sale with no items, so later steps still get a
                 ' non-null list.
-                oTransERP1 = New CydeTra.cTransERP With {.NumeroD = "", .FechaE = Now, .lItemsTrans = New List(Of CydeTra.cItemTrans)}
+                oTransERP1 = EmptySale()
         End Select
 
 

@@ -130,7 +130,7 @@ Public Class SELBERIXAlegra
         Dim oConfig As cConfig = oTF.oConfig
 
         Dim oAlegra As cAlegraTrans = getTransacciones(oTrans.TipoFac, oTrans.ONumero, oConfig).FirstOrDefault
-        If oAlegra Is Nothing Then Return New cTransERP With {.NumeroD = "", .FechaE = Now, .lItemsTrans = New List(Of cItemTrans)}
+        If oAlegra Is Nothing Then Return SELBERIX.EmptySale()
         ' This replaces the embedded client with the record from the clients endpoint.
         ' AlegraToTrans reads identification, email and address from it.
         oAlegra.client = getClientes(oAlegra.client.id, oConfig)

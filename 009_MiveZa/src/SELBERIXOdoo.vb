@@ -365,7 +365,7 @@ Public Class SELBERIXOdoo
         ' "ADTransaccion" converts ONumero with CInt, so it must be a numeric move id. A move that
         ' is not found gives an empty sale.
         Dim oTr As cAccount_Move = (From oAM In getTransacciones(iUsuario, "ADTransaccion", oTrans.ONumero, oConfig)).FirstOrDefault
-        If oTr Is Nothing Then Return New cTransERP With {.NumeroD = "", .FechaE = Now, .lItemsTrans = New List(Of cItemTrans)}
+        If oTr Is Nothing Then Return SELBERIX.EmptySale()
 
         ' Recuperar ítems de la transacción
         oTr.lMove = getItemsTrans(iUsuario, oTr.name.ToString(), oTr.invoice_line_ids, oConfig)
