@@ -52,5 +52,15 @@ namespace Senders.VEDO.Tests
             Assert.True(rejected.EsError);
             Assert.Equal("Rechazado<br>1 - FechaVencimientoSecuencia es requerida", rejected.WSRespuesta);
         }
+
+        [Fact]
+        public void CreditNoteWithinThirtyDaysOfItsInvoiceIsIndicatedZero()
+        {
+            var tf = Data.Transaction("E340000000001", "101010101", 1, Cred("34:31-12-2026"));
+            tf.oTransERP.TipoFac = "NotaCredito";
+            tf.oTransERP.oReferencia = new CydeTra.cReferencia { NumeroD = "E310000000001", Fecha = DateTime.Now.AddDays(-5) };
+            TelteVan.CyneNex.Envio.putTransaccion("", tf);
+            Assert.Equal("0", (string)server.On("enviar").Last().Json["DocumentoElectronico"]["Encabezado"]["IdentificacionDocumento"]["IndicadorNotaCredito"]);
+        }
     }
 }

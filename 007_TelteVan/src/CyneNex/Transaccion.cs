@@ -411,12 +411,12 @@ namespace TelteVan.CyneNex
                 new() { Forma = "1", Monto = oTransERP.MtoTotal.stDO() }
             };
             string IndicadorNotaCredito = null;
-            // For credit notes, the indicator is "1" when the referenced document is at most 30
-            // days old at the current time, and the payment table is dropped. oReferencia must be
-            // set here, or this line throws.
+            // For credit notes, the indicator is "0" when the referenced document is at most 30
+            // days old at the current time and "1" after that, and the payment table is dropped.
+            // oReferencia must be set here, or this line throws.
             if (oTransERP.TipoFac == "NotaCredito")
             {
-                IndicadorNotaCredito = (DateTime.Now - oTransERP.oReferencia.Fecha).TotalDays <= 30 ? "1" : "0";
+                IndicadorNotaCredito = (DateTime.Now - oTransERP.oReferencia.Fecha).TotalDays <= 30 ? "0" : "1";
                 TablaFormasPago = null;
             }
             string IndicadorEnvioDiferido = null;
