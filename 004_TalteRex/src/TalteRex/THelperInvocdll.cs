@@ -12,6 +12,7 @@ namespace TalteRex
         public static extern string TDllImport_SAINT_Vd(string sServer, string sUser, string sPass, string sDb);
 
         [DllImport("Help.dll", EntryPoint = "VerificarUsuario", SetLastError = true, CharSet = CharSet.Ansi)]
+        [return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalTypeRef = typeof(TCharPtrMarshaler))]
         public static extern string TDllImport_SAINT_User(string sServer, string sUser, string sPass, string sDb, string sUserSaint);
 
         //PrintReport 
