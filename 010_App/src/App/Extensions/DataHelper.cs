@@ -772,7 +772,7 @@ namespace App.Extensions
 				// An existing transaction is reused, so calling this twice does not open a nested
 				// transaction.
 				if(dbTransaction == null)
-					dbTransaction = DbFactory.CreateTransaction(dbLevel);
+					dbTransaction = dbConnection.BeginTransaction();
 
 				// The command created when the connection was opened is bound to the transaction;
 				// commands created later pick it up through PrepareCommand.
