@@ -109,7 +109,7 @@ Public Class FrmPanelActualizacion
         If dRes = vbYes Then
             Dim sDirPkg As String = $"c:\Milavik\{App.FiscalGlobals.BaseDirectory}"
             '20242606 llamar al Function solo aqui que estamos en single thread
-            Shell($"start {sDirPkg}", vbNormalFocus)
+            Shell($"explorer ""{sDirPkg}""", vbNormalFocus)
             Dim iVersionUpdate As Integer = Shell($"taskkill /f /im {App.FiscalGlobals.BaseDirectory}", vbNormalFocus)
 
             My.Forms.FrmPpal.Close()
