@@ -128,7 +128,8 @@ Public Class FrmControl
 
     Private Sub Worker_DoWork(sender As Object, e As DoWorkEventArgs) Handles Worker.DoWork
         CProg.IsRunning = True
-        addItems()
+        ' The tiles are rebuilt on the window's thread, which also draws them.
+        Me.Invoke(New MethodInvoker(AddressOf addItems))
     End Sub
 
     Private Sub Worker_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles Worker.RunWorkerCompleted
