@@ -229,7 +229,8 @@ Public Class ADAPPAN
             .Credito = Credito,
             .CancelE = CanceladoEfec,
             .CancelC = CanceladoChqe,
-            .Contado = CanceladoEfec + CanceladoChqe,
+            .CancelT = CanceladoTarj,
+            .Contado = CanceladoEfec + CanceladoChqe + CanceladoTarj + CanceladoDevoluc + CanceladoOtros,
             .InfoAdd = jGetValue(Encabezado, 27, ""),
             .FELSucursal = jGetValue(Encabezado, 28, "")
         }

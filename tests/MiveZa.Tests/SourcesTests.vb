@@ -33,7 +33,7 @@ Public Class SourcesTests
         Dim inDir = Directory.CreateDirectory(Path.Combine(_dir, "in")).FullName
         Dim outDir = Path.Combine(_dir, "out")
         File.WriteAllLines(Path.Combine(inDir, "FG0042.txt"), {
-            "FG|42|14/12/2026|14/12/2026|CLIENTE UNO|8-123-456|8-123-456|CALLE 1|c@x.pa|555|CALLE 1|NOTA|OC1|0|0|F0041|14/12/2026|AUT1|||C01",
+            "FG|42|14/12/2026|14/12/2026|CLIENTE UNO|8-123-456|8-123-456|CALLE 1|c@x.pa|555|CALLE 1|NOTA|OC1|0|0|F0041|14/12/2026|AUT1|||C01|0|10|0|20|5|1",
             "A1|ARTICULO UNO|D10|R1|2|10.50|0|x|1|UND",
             "A2|ARTICULO DOS|D10|R2|1|5|0|x|0|UND"})
         File.WriteAllText(Path.Combine(inDir, "XX0001.txt"), "not a document of the credit-note pattern")
@@ -47,6 +47,7 @@ Public Class SourcesTests
         Assert.Equal({"A1", "A2"}, tr.lItemsTrans.Select(Function(i) i.CodItem))
         Assert.Equal(7D, Assert.Single(tr.lItemsTax).MtoTax)
         Assert.Equal("F0041", tr.oReferencia.NumeroD)
+        Assert.Equal((20D, 36D), (tr.CancelT, tr.Contado))
 
         oTF.oRespProv = New cRespProv With {.HaciendaRespuesta = "H1", .ProveedorRespuesta = "P1"}
         Assert.True(SELBERIX.putTransaccion(oTF))
