@@ -163,6 +163,13 @@ namespace PellaRa.Tests
             var e = QuanoTro.Envio.putTransaccion(Secur.sClave(), noItems);
             Assert.True(e.EsError);
             Assert.Equal("0300-El documento no tiene items", e.WSRespuesta);
+
+            // A taxed item with no tax row of its own goes out with no tax.
+            var noTaxRow = NewTF("QT", "F", "Q102", cred);
+            noTaxRow.oTransERP.lItemsTax.Clear();
+            var t = QuanoTro.Envio.putTransaccion(Secur.sClave(), noTaxRow);
+            Assert.False(t.EsError, t.WSRespuesta + t.ExceptionMensaje);
+            Assert.Equal("0.00", (string)JObject.Parse(srv.Last("/putTransFT").Files["comprobante"]).SelectToken("Requerimiento.Detalles.Detalle[0].Impuestos.Impuesto.Valor"));
         }
 
         private static readonly string[] CredDF = { "user", "pass", "2.155-1-2.37", "Emisor", "Calle 50", "0001,01", "600", "8-8-1,Panama,Panama,Bella Vista" };

@@ -164,8 +164,8 @@ namespace PellaRa.QuanoTro
                 }
 
                 // Matches on both line number and item code; the single '&' evaluates both
-                // comparisons. FirstOrDefault yields null when no tax row matches, and the lookups
-                // below then throw for non-exempt items.
+                // comparisons. FirstOrDefault yields null when no tax row matches, and such an
+                // item is then sent with no tax, as an exempt one.
                 CydeTra.cTax oTax = oTrans.lItemsTax
                     .Where(tax => 
                         tax.NroLinea == oItem.NroLinea
@@ -200,13 +200,13 @@ namespace PellaRa.QuanoTro
                 // Exempt items (EsExento != 0) report zero rate and zero tax with the whole item
                 // total as the taxable base, and never touch oTax.
                 decimal porcentaje = oItem.EsExento == 0 
-                    ? oTax.MtoTax : 0.00m;
+                    ? oTax?.MtoTax ?? 0.00m : 0.00m;
 
                 decimal baseImponible = oItem.EsExento == 0
-                    ? oTax.TGravable : oItem.TotalItem;
+                    ? oTax?.TGravable ?? oItem.TotalItem : oItem.TotalItem;
 
                 decimal valor = oItem.EsExento == 0 
-                    ? oTax.MontoOri : 0.00m;
+                    ? oTax?.MontoOri ?? 0.00m : 0.00m;
 
                 oDetalle.Impuestos = new PellaRa.QuanoTro.cImpuestos
                 {
