@@ -102,7 +102,7 @@ namespace JalviMex.Propio
                     break;
             }
 
-            var oEnvioResp = EnvioX(sUriFacCred, cTrans, oFactElec.Credenciales[0], oFactElec.Testeo);
+            var oEnvioResp = EnvioX(sUriFacCred, cTrans, oFactElec.Credenciales[0], !oFactElec.Testeo);
             var oResp = oEnvioResp.Deserialize<cPropioRespuesta>();
             try
             {
@@ -121,7 +121,7 @@ namespace JalviMex.Propio
                             oRespProv.HaciendaRespuesta = oResp.sCUFE;
                             oRespProv.XMLBase64Bytes = oResp.Invoicexml;
                             oRespProv.ProveedorRespuesta = oResp.QRStr;
-                            sUriFacCred = Url(oFactElec.Testeo ? Produccion : Desarrollo);
+                            sUriFacCred = Url(oFactElec.Testeo ? Desarrollo : Produccion);
                             sUriFacCred = sUriFacCred.Replace("api/ubl2.1/", "");
                             var sUri = sUriFacCred + "anexo/" + oFactElec.Credenciales[1] + "/?jwt=" + sTipoDoc + "&numero=" + oTransERP.NumeroD + "/pdf";
                             var traba64 = RemoteFileFetcher.DownloadAsBase64(sUri);
