@@ -110,6 +110,10 @@ namespace JalviMexTests
             Assert.Equal("NitFac:9001234567", qr[2]);
             Assert.EndsWith("documentkey=abc123", qr[9]);
             Assert.Equal("abc123", qr[10]);
+
+            var produccion = Prueba.Factura("SETP", 5, "FA");
+            produccion.oConfig.oFactElec.Testeo = false;
+            Assert.Equal("QR:https://catalogo-vpfe.dian.gov.co/document/searchqr?documentkey=abc123", JalviMex.Datos.getQR(produccion, "abc123").Split(new[] { Environment.NewLine }, StringSplitOptions.None)[9]);
         }
     }
 }

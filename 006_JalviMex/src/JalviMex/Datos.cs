@@ -482,7 +482,7 @@ namespace JalviMex
             // transaction, or a null client on it, throws NullReferenceException below.
             CydeTra.cTransERP oTr = oTF.oTransERP;
             // The configuration supplies the issuer's tax ID and the test-mode flag used for the
-            // software identifier.
+            // software identifier and the catalogue the QR link points at.
             CydeTra.cConfig cConf = oTF.oConfig;
 
             // The software identifier is non-empty only when Testeo is set. The "documentkey=" of
@@ -506,7 +506,7 @@ namespace JalviMex
             @"ValOtroIm:" + "0.00" + Environment.NewLine +
             @"ValTot: " + oTr.MtoTotal.stDO() + Environment.NewLine +
             @"CUFE:" + sCUFE + Environment.NewLine +
-            @"QR:" + "https://catalogo-vpfe-hab.dian.gov.co/document/searchqr?documentkey=" + sCUFE + Environment.NewLine +
+            @"QR:" + (cConf.oFactElec.Testeo ? "https://catalogo-vpfe-hab.dian.gov.co" : "https://catalogo-vpfe.dian.gov.co") + "/document/searchqr?documentkey=" + sCUFE + Environment.NewLine +
             sCUFE;
 
             // The returned string has no trailing newline, because the final CUFE is appended
