@@ -100,6 +100,9 @@ Public Class FrmIGTF
             rta = True
             Me.Close()
         Else
+            ' What this click added is taken back, so a retry adds the payment once.
+            t.lPays.RemoveAll(AddressOf pagos.Contains)
+            If cbPagoIGTF.SelectedValue = "CANCELADO_DIVISA" Then t.CancelE -= mtoigtf
             App.SharedServices.TextLogger.TXTLogJson("Pago IGTF: " & rpta.ErrorMsg)
             MsgBox(rpta.ErrorMsg, MsgBoxStyle.OkOnly, "Aviso")
         End If

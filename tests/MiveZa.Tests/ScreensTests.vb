@@ -106,6 +106,28 @@ Public Class ScreensTests
             .CodSucu = "00001", .CodEsta = New List(Of String) From {"001"}, .Puerto = "COM1", .NoVerificarEjecucionApp = True}
     End Function
 
+    ''' <summary>
+    ''' The IGTF payment dialog (opened by FiscalTransactionHelpers.ApplyIgtfTax): a payment whose save fails (the ERP
+    ''' stand-in can't run the save's T-SQL) is taken back out of the sale, so trying again adds it once, not twice.
+    ''' </summary>
+    <Fact>
+    Public Sub IgtfPaymentWhoseSaveFailsIsTakenBackBeforeTheRetry()
+        Setup(PrinterConfig())
+        Dim t As New CydeTra.cTransERP With {.MtoTotal = 100, .MtoIGTF = 1.5D, .TGravableIGTF = 50, .lPays = New List(Of CydeTra.cPay),
+            .iPagDesc = New CydeTra.cIntrPagoImpFiscal With {.liPag = New List(Of CydeTra.cIntTarImpFiscal) From {New CydeTra.cIntTarImpFiscal With {.Nro = 2, .CodIP = "TDD", .Descrip = "DEBITO"}}}}
+        Dim f As New FrmIGTF With {.FiscalApp = New CydeTra.cCydeTra With {.oConfig = PrinterConfig(), .oTransERP = t}}
+        Using Watch(Of Form)(Nothing)
+            ShowDialogAnd(f, Sub()
+                                 Choose(CType(Ctl(f, "cbPagoIGTF"), ComboBox), 1)
+                                 CType(Ctl(f, "btActualizar"), Button).PerformClick()
+                                 CType(Ctl(f, "btActualizar"), Button).PerformClick()
+                                 ' The dialog closes only after a save.
+                                 f.GetType().GetField("rta", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, True)
+                             End Sub)
+        End Using
+        Assert.Empty(t.lPays)
+    End Sub
+
     ''' <summary>Closing the stopped spooler and answering No keeps the window open, with its timer still off.</summary>
     <Fact>
     Public Sub ClosingTheStoppedSpoolerAndAnsweringNoLeavesItsTimerOff()
