@@ -904,15 +904,15 @@ Public Class QbdAdapter
             .Precio = Math.Abs(oQBDTranDtl1.Rate),
             .Descuento = Decimal.Zero,
             .NroLinea = iFila,
-            .EsExento = If(esExento, nCERO, nUNO),
-            .TipoIVA = If(esExento, nUNO, nCERO),
+            .EsExento = If(esExento, nUNO, nCERO),
+            .TipoIVA = If(esExento, nCERO, nUNO),
             .Unidad = sCant
         }
             lItemsTrans.Add(oItem)
 
-            ' Only these lines get a TaxLine. The item's TipoIVA is then replaced with the type
+            ' Only taxed lines get a TaxLine. The item's TipoIVA is then replaced with the type
             ' worked out by getItemTax.
-            If esExento Then
+            If Not esExento Then
                 ' The rate and tax item name come from the invoice header, not from the line, so
                 ' every taxed line uses the same percentage.
                 Dim oTaxTran As cTax = getItemTax(oQBDTranDtl1.Amount, oInvoiceret.ItemSalesTaxRef.FullName, oInvoiceret.SalesTaxPercentage, oAConf)

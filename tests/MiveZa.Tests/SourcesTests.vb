@@ -63,9 +63,10 @@ Public Class SourcesTests
         File.WriteAllText(company, "<Company>
             <CustomerRet><ListID>80-1</ListID><FullName>CLIENTE QBD</FullName><Phone>555</Phone><Fax>RUC.8-1-2.33</Fax></CustomerRet>
             <InvoiceRet><TxnID>T1</TxnID><TxnNumber>7</TxnNumber><CustomerRef><ListID>80-1</ListID><FullName>CLIENTE QBD</FullName></CustomerRef>
-              <TxnDate>2026-12-14</TxnDate><RefNumber>1001</RefNumber><Subtotal>30.00</Subtotal><SalesTaxPercentage>7</SalesTaxPercentage>
+              <TxnDate>2026-12-14</TxnDate><RefNumber>1001</RefNumber><Subtotal>35.00</Subtotal><SalesTaxPercentage>7</SalesTaxPercentage>
               <SalesTaxTotal>2.10</SalesTaxTotal><ItemSalesTaxRef><FullName>ITBMS</FullName></ItemSalesTaxRef>
-              <InvoiceLineRet><ItemRef><ListID>I-1</ListID></ItemRef><Desc>SERVICIO</Desc><Quantity>3</Quantity><Rate>10</Rate><Amount>30</Amount><SalesTaxCodeRef><FullName>Non</FullName></SalesTaxCodeRef></InvoiceLineRet>
+              <InvoiceLineRet><ItemRef><ListID>I-1</ListID></ItemRef><Desc>SERVICIO</Desc><Quantity>3</Quantity><Rate>10</Rate><Amount>30</Amount><SalesTaxCodeRef><FullName>Tax</FullName></SalesTaxCodeRef></InvoiceLineRet>
+              <InvoiceLineRet><ItemRef><ListID>I-1</ListID></ItemRef><Desc>EXENTO</Desc><Quantity>1</Quantity><Rate>5</Rate><Amount>5</Amount><SalesTaxCodeRef><FullName>Non</FullName></SalesTaxCodeRef></InvoiceLineRet>
             </InvoiceRet>
             <InvoiceRet><TxnNumber>8</TxnNumber><CustomerRef><ListID>80-1</ListID></CustomerRef><TxnDate>2026-12-14</TxnDate><RefNumber>1002</RefNumber><Subtotal>1</Subtotal><SalesTaxTotal>0</SalesTaxTotal></InvoiceRet>
             <ItemServiceRet><ListID>I-1</ListID><Name>SERVICIO</Name></ItemServiceRet>
@@ -73,12 +74,14 @@ Public Class SourcesTests
         Dim listed As List(Of cTransERP) = Nothing
         Dim oTF = ReadFirst(Config("API_QBD", company, "2024"), listed, New cTransaccion With {.Tipo = "F", .Numero = "1001"})
 
-        Assert.Equal(("1001", "80-1", 32.1D), (Assert.Single(listed).NumeroD, listed(0).CodClie, listed(0).MtoTotal))
+        Assert.Equal(("1001", "80-1", 37.1D), (Assert.Single(listed).NumeroD, listed(0).CodClie, listed(0).MtoTotal))
         Dim tr = oTF.oTransERP
         Assert.Equal(("F", "1001", "CLIENTE QBD", "555"), (tr.TipoFac, tr.NumeroD, tr.oClient.Descrip, tr.oClient.Telef))
-        Dim item = Assert.Single(tr.lItemsTrans)
+        Dim item = tr.lItemsTrans(0)
         Assert.Equal(("I-1", 3D, 10D), (item.CodItem, item.Cantidad, item.Precio))
-        Assert.Equal(2.1D, Assert.Single(tr.lItemsTax).Monto)
+        ' The line of code Tax is the taxed one, the line of code Non the exempt one.
+        Assert.Equal({0S, 1S}, tr.lItemsTrans.Select(Function(i) i.EsExento))
+        Assert.Equal((1, 2.1D), (Assert.Single(tr.lItemsTax).NroLinea, tr.lItemsTax(0).Monto))
     End Sub
 
     ''' <summary>The SQLite stand-in of the SAPSQL database (stubs/ErpDatabase/sapsql_schema.sql) behind CNXVMAX.UDL, with the given rows.</summary>
