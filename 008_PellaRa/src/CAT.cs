@@ -194,9 +194,9 @@ namespace PellaRa
 
 				CydeTra.cTax oTAX = ot.lItemsTax.Where(f => f.NroLinea == oIT.NroLinea && f.CodItem == oIT.CodItem).FirstOrDefault();
 
-				// Exempt items carry zero tax; for taxed items a tax line with the same line
-				// number and item code must exist, or the null result throws here.
-				decimal dValITBMS = oIT.EsExento == 0 ? oTAX.MontoOri : decimal.Zero ;
+				// Exempt items carry zero tax; a taxed item takes the tax line with the same line
+				// number and item code, and zero tax when there is none.
+				decimal dValITBMS = oIT.EsExento == 0 ? oTAX?.MontoOri ?? decimal.Zero : decimal.Zero ;
 
 				string dDescProd = oIT.DescripCompleta.Trim();
 				if (oIT.Descrip10.Length > 0)

@@ -265,8 +265,9 @@ namespace PellaRa
                 // The tax row is matched on both line number and item code; for a non-exempt line
                 // with no matching row, tax is null and MontoOri throws.
                 var tax = oTransERP.lItemsTax.Where(p => p.NroLinea == items.NroLinea && p.CodItem == items.CodItem).FirstOrDefault();
-                // Exempt lines always carry zero tax, whatever the tax row holds.
-                var ItbmsAmount = items.EsExento == 0 ? tax.MontoOri : 0.0m;
+                // Exempt lines always carry zero tax, whatever the tax row holds, and so does a
+                // taxed line with no tax row.
+                var ItbmsAmount = items.EsExento == 0 ? tax?.MontoOri ?? 0.0m : 0.0m;
 
                 var cDescripCompleta = items.DescripCompleta.Trim();
                 var cDescripUnidad = items.Descrip10;

@@ -254,8 +254,8 @@ namespace PellaRa
                 }
                 var cTax = oTransERP.lItemsTax.Where(d => d.NroLinea == cItemTrans.NroLinea & d.CodItem == cItemTrans.CodItem).FirstOrDefault();
                 // Non-exempt items take their tax from the first tax line matching both line
-                // number and item code. If no such line exists, cTax is null and this throws.
-                var num = (cItemTrans.EsExento == 0) ? cTax.MontoOri : 0m;
+                // number and item code. If no such line exists, cTax is null and the tax is 0.
+                var num = (cItemTrans.EsExento == 0) ? cTax?.MontoOri ?? 0m : 0m;
                 var text2 = cItemTrans.DescripCompleta.Trim();
                 var stringBuilder = new StringBuilder();
                 if (cItemTrans.Descrip10.Length > 0)

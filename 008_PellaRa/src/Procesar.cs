@@ -149,9 +149,9 @@ namespace PellaRa
                 CydeTra.cTax oTaxTran = cFactura.lItemsTax.Where(x => x.NroLinea == strRenglon.NroLinea && x.CodItem == strRenglon.CodItem).FirstOrDefault();
 
                 // The tax line is matched on both line number and item code. If no tax line
-                // matches, oTaxTran is null and non-exempt lines throw here. Exempt lines
-                // (EsExento != 0) always send an amount of 0.
-                decimal importeExportacion = strRenglon.EsExento == 0 ? oTaxTran.MontoOri : 0;
+                // matches, oTaxTran is null and non-exempt lines send 0, as exempt lines
+                // (EsExento != 0) always do.
+                decimal importeExportacion = strRenglon.EsExento == 0 ? oTaxTran?.MontoOri ?? 0 : 0;
 
                 string strProdDescrip = strRenglon.DescripCompleta.Trim();
                 string strInfo = strRenglon.NroLote.Length > 0 ? "Lote: " + strRenglon.NroLote : "";

@@ -88,6 +88,11 @@ namespace PellaRa.Tests
             var again = HKAFEL.Envio.putTransaccion(Secur.sClave(), NewTF("CYTAVIA-PAN", "FA", "H100", CredHKA));
             Assert.False(again.EsError, again.WSRespuesta + again.ExceptionMensaje);
             Assert.Equal(r.HaciendaRespuesta, again.HaciendaRespuesta);
+
+            // A taxed item with no tax row of its own goes out with no tax.
+            var noTaxRow = NewTF("CYTAVIA-PAN", "FA", "H102", CredHKA);
+            noTaxRow.oTransERP.lItemsTax.Clear();
+            Assert.False(HKAFEL.Envio.putTransaccion(Secur.sClave(), noTaxRow).EsError);
         }
 
         [Fact]
@@ -142,6 +147,11 @@ namespace PellaRa.Tests
             var e = FacturaFacil.Envio.putTransaccion(Secur.sClave(), noItems);
             Assert.True(e.EsError);
             Assert.Equal("Codigo: E001 mensaje El documento no tiene items", e.WSRespuesta);
+
+            // A taxed item with no tax row of its own goes out with no tax.
+            var noTaxRow = NewTF("FF", "FAST", "F102", cred);
+            noTaxRow.oTransERP.lItemsTax.Clear();
+            Assert.False(FacturaFacil.Envio.putTransaccion(Secur.sClave(), noTaxRow).EsError);
         }
 
         [Fact]
@@ -193,6 +203,11 @@ namespace PellaRa.Tests
             var e = DigiFact.Envio.putTransaccion(Secur.sClave(), noItems);
             Assert.True(e.EsError);
             Assert.Equal("[3]-Error de datos.El documento no tiene items", e.WSRespuesta);
+
+            // A taxed item with no tax row of its own goes out with no tax.
+            var noTaxRow = NewTF("DF", "F", "D102", CredDF);
+            noTaxRow.oTransERP.lItemsTax.Clear();
+            Assert.False(DigiFact.Envio.putTransaccion(Secur.sClave(), noTaxRow).EsError);
         }
 
         private static readonly string[] CredTR = { "usr", "pwd", "QR", "certpw", "Emisor", "2.155-1-2.37", "0001,01", "Calle 50", "e@example.com", "600" };
@@ -215,6 +230,11 @@ namespace PellaRa.Tests
             var e = Torrinia.Envio.putTransaccion(Torrinia.cConst.SISTECK_TOKEN, noItems);
             Assert.True(e.EsError);
             Assert.Equal("Codigo '1'. Detalle: 2;Rechazado;El documento no tiene items", e.WSRespuesta);
+
+            // A taxed item with no tax row of its own goes out with no tax.
+            var noTaxRow = NewTF("TR", "J", "T102", CredTR);
+            noTaxRow.oTransERP.lItemsTax.Clear();
+            Assert.False(Torrinia.Envio.putTransaccion(Torrinia.cConst.SISTECK_TOKEN, noTaxRow).EsError);
         }
 
         [Fact]
@@ -229,6 +249,11 @@ namespace PellaRa.Tests
             var dup = SYRERA.Envio.putTransaccion("RUT de Prueba", NewTF("SY", "F", "S100", cred));
             Assert.True(dup.EsError);
             Assert.Equal("StatusCode: 400 - Content: Documento duplicado", dup.WSRespuesta);
+
+            // A taxed item with no tax row of its own goes out with no tax.
+            var noTaxRow = NewTF("SY", "F", "S102", cred);
+            noTaxRow.oTransERP.lItemsTax.Clear();
+            Assert.False(SYRERA.Envio.putTransaccion("RUT de Prueba", noTaxRow).EsError);
         }
     }
 }

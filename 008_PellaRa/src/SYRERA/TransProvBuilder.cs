@@ -340,9 +340,9 @@ namespace PellaRa.SYRERA
                 }
                 CydeTra.cTax tax = oTransERP.lItemsTax.Where(t => t.NroLinea == item.NroLinea & t.CodItem == item.CodItem).FirstOrDefault();
                 // tax is null when no lItemsTax entry has the same NroLinea and CodItem, so a
-                // non-exempt item without a matching tax row throws here; exempt items never read
-                // it and report zero tax.
-                decimal montoOri = (item.EsExento == 0) ? tax.MontoOri : decimal.Zero;
+                // non-exempt item without a matching tax row reports zero tax, as exempt items,
+                // which never read it, do.
+                decimal montoOri = (item.EsExento == 0) ? tax?.MontoOri ?? decimal.Zero : decimal.Zero;
                 string text2 = item.DescripCompleta.Trim();
                 // Descrip10 is removed from anywhere in the description, not only from its start
                 // or end. This call would throw if Descrip10 were null.
