@@ -171,7 +171,7 @@ Public Class FrmBuscarTransaccion
 
     Private Sub Status_MouseClick(sender As Object, e As MouseEventArgs) Handles Status.MouseClick
         If e.Button = Windows.Forms.MouseButtons.Right Then
-            Call Shell($"{App.FiscalGlobals.ErrorLogPath}", vbNormalFocus)
+            Call Shell($"explorer ""{App.FiscalGlobals.ErrorLogPath}""", vbNormalFocus)
         End If
     End Sub
 
