@@ -262,8 +262,8 @@ namespace PellaRa
                         taxCode = "00";
                         break;
                 }
-                // The tax row is matched on both line number and item code; for a non-exempt line
-                // with no matching row, tax is null and MontoOri throws.
+                // The tax row is matched on both line number and item code; for a line with no
+                // matching row, tax is null.
                 var tax = oTransERP.lItemsTax.Where(p => p.NroLinea == items.NroLinea && p.CodItem == items.CodItem).FirstOrDefault();
                 // Exempt lines always carry zero tax, whatever the tax row holds, and so does a
                 // taxed line with no tax row.
