@@ -42,7 +42,7 @@ Public Class ADAPIEXPAN
                                         And n.Numero = .NumeroD).ToList
                 ' Hacer la Transaccion con el Encabezado y los Detalles
                 If oEncabezadoX IsNot Nothing Then
-                    oTransERP = ExPanToTrans(oEncabezadoX, oDetalles)
+                    oTF.oTransERP = ExPanToTrans(oEncabezadoX, oDetalles)
                 End If
             End If
 
@@ -50,8 +50,8 @@ Public Class ADAPIEXPAN
             ' Buscar en BD en base al Numero de Factura...
             oTransERP = TransactionAdjuster.AjustarTransaccion(oTF).oTransERP
 
-            ' This returns the transaction from TransactionAdjuster, so the one built from the
-            ' spreadsheet above is replaced, not merged.
+            ' TransactionAdjuster adjusts the transaction built from the spreadsheet, when its header
+            ' was found, and the incoming one otherwise.
             Return oTransERP
         End With
     End Function

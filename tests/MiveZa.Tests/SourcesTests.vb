@@ -27,6 +27,26 @@ Public Class SourcesTests
         Return SELBERIX.getObtenerDatos(New cCydeTra With {.oConfig = c, .oTransERP = listed(0)})
     End Function
 
+    ''' <summary>EXPAN: the document's header and lines come from the two sheets of its spreadsheet, adjusted.</summary>
+    <Fact>
+    Public Sub ExpanReadsTheDocumentOfTheSpreadsheet()
+        Dim sLibro = Path.Combine(_dir, "expan.xlsx")
+        Using wb As New ClosedXML.Excel.XLWorkbook()
+            For Each h In {({App.EmbeddedStrings.ReadString(111793), "Tipo", "Numero", "DescripCli", "IDCli"}, {"", "FA", "7", "CLIENTE HOJA", "8-1-2"}),
+                           ({App.EmbeddedStrings.ReadString(111776), "Tipo", "Numero", "CodItem", "Cantidad", "Precio"}, {"", "FA", "7", "A1", "2", "10"})}
+                Dim ws = wb.AddWorksheet(h.Item1(0))
+                For i = 1 To h.Item1.Length - 1
+                    ws.Cell(1, i).Value = h.Item1(i)
+                    ws.Cell(2, i).Value = h.Item2(i)
+                Next
+            Next
+            wb.SaveAs(sLibro)
+        End Using
+        Dim oTF = SELBERIX.getObtenerDatos(New cCydeTra With {.oConfig = Config("ADAPIEXPAN"), .oTransERP = New cTransERP With {.Descrip = sLibro, .TipoFac = "FA", .NumeroD = "7"}})
+        Dim tr = oTF.oTransERP
+        Assert.Equal(("0000000007", "CLIENTE HOJA", 20D), (tr.NumeroD, tr.Descrip, Assert.Single(tr.lItemsTrans).TotalItem))
+    End Sub
+
     ''' <summary>APPAN: the pipe-separated files of the source folder; the answer goes to Procesados next to the file.</summary>
     <Fact>
     Public Sub AppanReadsTheFolderFileAndMovesItWithItsAnswer()
