@@ -508,13 +508,14 @@ namespace App.Extensions
 
         /// <summary>
         /// This sends at once through SendJson. Attachments added afterwards are not part of that
-        /// send. The recipient is appended, not substituted, so calling Configure again sends to
-        /// every recipient collected so far.
+        /// send. The recipient replaces any earlier one, so calling Configure again sends the new
+        /// message to its own recipient only.
         /// </summary>
         public void Configure(string fromAddress, string recipient, string subject, string body, string senderName, bool isHtml = true, bool appendStamp = false)
         {
             this.Url = EmbeddedStringReader.ReadString(20159);
             this.FromAddress = fromAddress;
+            this.Recipients.Clear();
             this.Recipients.Add(recipient);
             this.Subject = subject;
             this.IsHtml = isHtml;
