@@ -155,13 +155,14 @@ Public Class EnviarDocFiscal
                     IsNumeric(oTransERP.NumeroD) = True Then
                 oRespTran = ADCOL.putCorrelativoFacturaElectronica(oTransERP)
                 ' "Error32" marks the case where no correlatives exist, and the transaction is
-                ' returned without being sent.
+                ' returned as an error without being sent.
                 If oRespTran.NUMEROD <> "Error32" Then
                     oTransERP.NumeroD = oRespTran.NUMEROD
                 Else
                     ' The message joins prefix and number, for example ValueStr "SETP" with
                     ' ValueInt 5 gives "SETP5".
                     oRespProvCOL.WSRespuesta = $"No hay Correlativos en la Empresa para el Cod Sucursal: {oTransERP.oCorrelativos.ValueStr}{oTransERP.oCorrelativos.ValueInt.ToString}"
+                    oRespProvCOL.EsError = True
                     Return oRespProvCOL
                 End If
             End If
