@@ -41,6 +41,13 @@ namespace Senders.VEDO.Tests
             Assert.Matches(@"^00-\d{8}$", oRP.HaciendaRespuesta);
             Assert.Equal("Autorizado " + oRP.HaciendaRespuesta, oRP.ProveedorRespuesta);
             Assert.Contains("Control " + oRP.HaciendaRespuesta, Encoding.UTF8.GetString(Convert.FromBase64String(oRP.TransBase64Bytes)));
+
+            // A FactorOper holding both markers: the items keep the operation amounts at rate 1, as the header totals do.
+            var marker = typeof(DefaultText).Assembly.GetType("FiscalBridge.StringTable").GetMethod("ReadPackedString");
+            var cred = Cred("clave-ve");
+            cred[9] = (string)marker.Invoke(null, new object[] { 447 }) + (string)marker.Invoke(null, new object[] { 450 });
+            GarreTec.TFVeImpD.Envio.putTransaccion(DefaultText.LookupText(), Data.Transaction("00001002", "J-12345678-9", 4, cred));
+            Assert.Equal("100.00", (string)server.On("enviar").Last().Json["documentoElectronico"]["detallesItems"][0]["precioItem"]);
         }
 
         [Fact]

@@ -64,11 +64,11 @@ namespace FiscalBridge
                 // Si el factor es dolar y lo aplica en operacion
                 string factorOperation = credentials.FactorOper;
                 // The first marker multiplies the operation prices by Factor. The second divides
-                // the other-currency prices by it. If both are present, both conversions apply.
-                // For example, Precio 10 with Factor 4 gives 40 and 2.5.
+                // the other-currency prices by it. If both are present, only the second applies,
+                // as in the header totals. For example, Precio 10 with Factor 4 gives 40, or 2.5.
                 if (factorOperation.Contains(StringTable.ReadPackedString(447)) || factorOperation.Contains(StringTable.ReadPackedString(450)))
                 {
-                    if (factorOperation.Contains(StringTable.ReadPackedString(447)))
+                    if (factorOperation.Contains(StringTable.ReadPackedString(447)) && !factorOperation.Contains(StringTable.ReadPackedString(450)))
                     {
                         unitPrice = (item.Precio * trans.Factor).stDO();
                         itemPrice = (item.TotalItem * trans.Factor).stDO();
