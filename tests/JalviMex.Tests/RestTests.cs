@@ -17,6 +17,8 @@ namespace JalviMexTests
         public void EnviaFacturaYLuegoElCorreoConElPdf()
         {
             var oTF = Doc(1);
+            oTF.oTransERP.lItemsTrans[0].PriceO = 55000;
+            oTF.oTransERP.lItemsTrans[0].DescuentoPorc = 9.09m;
             var r = JalviMex.eMision.Envio.putTransaccion(Prueba.Clave, oTF);
             oTF.oRespProv = r;
             var sCorreo = JalviMex.eMision.Envio.EnviarArchivosAdjuntos(oTF, Encoding.ASCII.GetBytes("%PDF-1.4"));
@@ -26,6 +28,9 @@ namespace JalviMexTests
             Assert.StartsWith("%PDF", Encoding.ASCII.GetString(Convert.FromBase64String(r.TransBase64Bytes)));
             Assert.Contains(r.HaciendaRespuesta, Encoding.UTF8.GetString(Convert.FromBase64String(r.XMLBase64Bytes)));
             Assert.Equal("800765432", (string)s.EMision.Recibidos["SETE1"].SelectToken("customer.identification_number"));
+            // The line discount goes as its amount, the price drop times quantity, over its base.
+            Assert.Equal((10000m, 110000m), ((decimal)s.EMision.Recibidos["SETE1"].SelectToken("invoice_lines[0].allowance_charges[0].amount"),
+                (decimal)s.EMision.Recibidos["SETE1"].SelectToken("invoice_lines[0].allowance_charges[0].base_amount")));
             Assert.Contains("Correo Enviado con éxito", sCorreo);
             var correo = s.EMision.Correos.Single();
             Assert.Equal("SETE1.pdf", (string)correo.SelectToken("attachments[0].filename"));

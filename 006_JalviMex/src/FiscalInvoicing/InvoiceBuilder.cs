@@ -147,7 +147,8 @@ namespace FiscalInvoicing
                 // regardless of how the ERP listed them.
                 line.tax_totals = subtotals.OrderBy(subtotal => subtotal.tax_code).ToList();
                 // Math.Abs means a negative discount is still sent as an allowance with a positive
-                // amount; a zero discount leaves the empty list set above.
+                // amount, the price drop times quantity; a zero discount leaves the empty list set
+                // above.
                 if (Math.Abs(item.DescuentoPorc) > 0)
                 {
                     List<AllowanceCharge> discounts = new List<AllowanceCharge>()
@@ -156,7 +157,7 @@ namespace FiscalInvoicing
                         {
                             charge_indicator = false,
                             allowance_charge_reason = "ZZ",
-                            amount = Math.Abs(item.DescuentoPorc),
+                            amount = Math.Abs((item.PriceO - item.Precio) * item.Cantidad),
                             base_amount = item.PriceO * item.Cantidad
                         }
                     };
