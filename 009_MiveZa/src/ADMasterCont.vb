@@ -263,11 +263,12 @@ Public Class ADMasterCont
         Select Case sPrefBase
             Case "NCE", "NCF"
                 Dim oTRef = getREF(oTR.Tipo, oTR.NroUnico, oConfig)
-                ' MCToTrans has already created oReferencia for the same NCE/NCF prefixes. oTRef
-                ' is read without a Nothing check, so a credit note needs a matching referenced
-                ' row.
-                oTrans.oReferencia.Fecha = oTRef.FechaE
-                oTrans.oReferencia.NumeroD = oTRef.NumeroD
+                ' MCToTrans has already created oReferencia for the same NCE/NCF prefixes. With no
+                ' matching referenced row it keeps the reference MCToTrans made.
+                If oTRef IsNot Nothing Then
+                    oTrans.oReferencia.Fecha = oTRef.FechaE
+                    oTrans.oReferencia.NumeroD = oTRef.NumeroD
+                End If
 
         End Select
 

@@ -237,6 +237,8 @@ Public Class SourcesTests
               VALUES (1, 'Factura', 'FAC0001', '2026-12-14', 'CLIENTE MC', 'MC1', 100, 118, 1, 'AV 1', 11, 118, 0, 0, 0, 0);
             INSERT INTO DF_VENTA (iD3, TipoFac, NumeroD, FechaE, Descrip, CodClie, Monto, MtoTotal, Factor, numerounicoi, Contado, Credito, Retencion, Retencion1, Retencion2)
               VALUES (2, 'Factura', 'FAC0002', '2026-12-14', 'OTRO', 'MC2', 1, 1, 1, 12, 1, 0, 0, 0, 0);
+            INSERT INTO DF_VENTA (iD3, TipoFac, NumeroD, FechaE, Descrip, CodClie, Monto, MtoTotal, Factor, numerounicoi, Contado, Credito, Retencion, Retencion1, Retencion2)
+              VALUES (3, 'Factura', 'NCE0001', '2026-12-14', 'OTRO', 'MC2', 1, 1, 1, 13, 1, 0, 0, 0, 0);
             COMMIT;
             GRANT ALL ON DF_VENTA TO USER MCUSER; GRANT ALL ON s TO USER MCUSER; COMMIT;")
         ' The embedded engine makes the file before the server starts (the server then holds the security database).
@@ -256,6 +258,12 @@ Public Class SourcesTests
                 Assert.Equal("FAC0001", Assert.Single(listed).NumeroD)
                 Dim tr = oTF.oTransERP
                 Assert.Equal(("FAC0001", "MC1", 118D, "CLIENTE MC", "AV 1"), (tr.NumeroD, tr.CodClie, tr.MtoTotal, tr.oClient.Descrip, tr.oClient.Direc1))
+                ' A credit note whose referenced row isn't read (its message box is closed) keeps the reference it was given.
+                Using closer As New Windows.Forms.Timer With {.Interval = 200, .Enabled = True}
+                    AddHandler closer.Tick, Sub() Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList().ForEach(Sub(f) f.Close())
+                    Dim nc = ReadFirst(Config("MASTERCONT", "MCUSER", "mcpass", db), listed, New cTransaccion With {.Numero = "13"}).oTransERP
+                    Assert.Equal(("NCE0001", ""), (nc.NumeroD, nc.oReferencia.NumeroD))
+                End Using
             Finally
                 server.Kill()
                 cm.GetMethod("ChangeConfigurationSystem", flags).Invoke(Nothing, {clientConfig})
