@@ -287,7 +287,8 @@ case when pos_otros.CodOperView = 'MONTO_BS_IMP' Or pos_otros.CodOperView = 'MON
     pos_movto.fec_hor_ini_fac    as Fecha,
     right(pos_movto.num_fact,7)   as NumeroUnico,
     pos_movto.num_estac    as CodUsua,
-    like fact.%%%CODCLIF%%%
+    transacc.reng_neto  as ItemNumero,
+    transacc.paren2 as TipoOper,
     0 as Paren1,
     0 as TotalItems,
     '1' as TipoFact,
