@@ -210,6 +210,7 @@ Public Class FrmPanelActualizacion
 
 #Region "2024-03-04 ALMACENAR QR TOTALAPP"
     Private Sub btActualizarQR_Click(sender As Object, e As EventArgs) Handles btActualizarQR.Click
+        btActualizarQR.Enabled = False
         bwgFE.RunWorkerAsync()
     End Sub
     Private Sub FE_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
@@ -236,6 +237,7 @@ Public Class FrmPanelActualizacion
         lbActualizarQR.Text = e.UserState
     End Sub
     Private Sub FE_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
+        btActualizarQR.Enabled = True
         Dim msg As String = $"Proceso ejecutado."
         ToastNotification.Show(Me, msg, 4000, eToastPosition.TopCenter)
     End Sub
