@@ -47,7 +47,7 @@ Public Class ADMasterCont
             End Using
         Catch ex As Exception
             gbSinConex = False
-            App.SharedServices.TextLogger.WriteTextFile(String.Format("Error : getDataTable ERP Intente mas Tarde {1}", oCnf.oOtraFuenteDatos.FuenteDatos, Now), sSql)
+            App.SharedServices.TextLogger.WriteTextFile(String.Format("Error getDataTable ERP Intente mas Tarde {1:yyyyMMdd_HHmmss}", oCnf.oOtraFuenteDatos.FuenteDatos, Now), sSql)
             Dim dr As DialogResult = MessageBox.Show("Error getDataTable : " & ex.Message)
             dt = New DataTable
         End Try
