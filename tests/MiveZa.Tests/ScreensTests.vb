@@ -66,7 +66,7 @@ Public Class ScreensTests
     End Sub
 
     ''' <summary>While it runs, every message box and every form of type T that opens is answered/closed (after look(form)).</summary>
-    Private Shared Function Watch(Of T As Form)(look As Action(Of T), Optional answer As DialogResult = DialogResult.Yes) As Timer
+    Friend Shared Function Watch(Of T As Form)(look As Action(Of T), Optional answer As DialogResult = DialogResult.Yes) As Timer
         Dim w As New Timer With {.Interval = 200}
         AddHandler w.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()

@@ -258,9 +258,8 @@ Public Class SourcesTests
                 Assert.Equal("FAC0001", Assert.Single(listed).NumeroD)
                 Dim tr = oTF.oTransERP
                 Assert.Equal(("FAC0001", "MC1", 118D, "CLIENTE MC", "AV 1"), (tr.NumeroD, tr.CodClie, tr.MtoTotal, tr.oClient.Descrip, tr.oClient.Direc1))
-                ' A credit note whose referenced row isn't read (its message box is closed) keeps the reference it was given.
-                Using closer As New Windows.Forms.Timer With {.Interval = 200, .Enabled = True}
-                    AddHandler closer.Tick, Sub() Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList().ForEach(Sub(f) f.Close())
+                ' A credit note whose referenced row isn't read (its message box is answered) keeps the reference it was given.
+                Using ScreensTests.Watch(Of Windows.Forms.Form)(Nothing)
                     Dim nc = ReadFirst(Config("MASTERCONT", "MCUSER", "mcpass", db), listed, New cTransaccion With {.Numero = "13"}).oTransERP
                     Assert.Equal(("NCE0001", ""), (nc.NumeroD, nc.oReferencia.NumeroD))
                 End Using
